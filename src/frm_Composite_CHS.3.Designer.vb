@@ -1,0 +1,57 @@
+Partial Class frm_Composite_CHS
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lst_Rolled_Profiles As System.Windows.Forms.ListBox
+    Friend WithEvents DataGridViewTextBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents img_Expert As System.Windows.Forms.PictureBox
+    Friend WithEvents rtxt_fy As System.Windows.Forms.RichTextBox
+    Friend WithEvents lbl_fy_Unit As System.Windows.Forms.Label
+    Friend WithEvents txt_fy As System.Windows.Forms.TextBox
+    Friend WithEvents chk_FyImposed As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_galbevex1 As System.Windows.Forms.Label
+    Friend WithEvents lnk_galbevex As System.Windows.Forms.LinkLabel
+    Friend WithEvents lbl_galbevex2 As System.Windows.Forms.Label
+    Friend WithEvents lbl_VersionSteels As System.Windows.Forms.Label
+    Friend WithEvents lbl_VersionProfiles As System.Windows.Forms.Label
+    Friend WithEvents grp_CHS As System.Windows.Forms.GroupBox
+    Friend WithEvents lst_CHS_Profile As System.Windows.Forms.ListBox
+    Friend WithEvents lst_CHS_Serie As System.Windows.Forms.ListBox
+    Friend WithEvents lbl_CHS_Serie As System.Windows.Forms.Label
+    Friend WithEvents lbl_CHS_Profile As System.Windows.Forms.Label
+    Friend WithEvents lbl_VersionCHS As System.Windows.Forms.Label
+    Friend WithEvents grp_RHS As System.Windows.Forms.GroupBox
+    Friend WithEvents lbl_VersionRHS As System.Windows.Forms.Label
+    Friend WithEvents lst_RHS_Profile As System.Windows.Forms.ListBox
+    Friend WithEvents lst_RHS_Serie As System.Windows.Forms.ListBox
+    Friend WithEvents lbl_RHS_Serie As System.Windows.Forms.Label
+    Friend WithEvents lbl_RHS_Profile As System.Windows.Forms.Label
+    Friend WithEvents grp_SHS As System.Windows.Forms.GroupBox
+    Friend WithEvents lbl_VersionSHS As System.Windows.Forms.Label
+    Friend WithEvents lst_SHS_Profile As System.Windows.Forms.ListBox
+    Friend WithEvents lst_SHS_Serie As System.Windows.Forms.ListBox
+    Friend WithEvents lbl_SHS_Serie As System.Windows.Forms.Label
+    Friend WithEvents lbl_SHS_Profile As System.Windows.Forms.Label
+    Friend WithEvents col_Steel_Grade As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents col_Steel_Quality As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents col_Steel_Curve As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents col_Steel_Standard As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents grp_CHSDimensions As System.Windows.Forms.GroupBox
+    Friend WithEvents lbl_CHSDimensions_Profile As System.Windows.Forms.Label
+    Friend WithEvents lst_CHSDimensions_Profiles As System.Windows.Forms.ListBox
+    Friend WithEvents btn_CHSDimensions_Remove As System.Windows.Forms.Button
+    Friend WithEvents grp_CHSDimensions_Geometry As System.Windows.Forms.GroupBox
+    Friend WithEvents rtxt_CHSDimensions_t As System.Windows.Forms.RichTextBox
+    Friend WithEvents rtxt_CHSDimensions_Dext As System.Windows.Forms.RichTextBox
+    Friend WithEvents lbl_CHSDimensions_t_Unit As System.Windows.Forms.Label
+    Friend WithEvents txt_CHSDimensions_t As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_CHSDimensions_Dext_Unit As System.Windows.Forms.Label
+    Friend WithEvents txt_CHSDimensions_Dext As System.Windows.Forms.TextBox
+    Friend WithEvents btn_CHSDimensions_Add As System.Windows.Forms.Button
+    Friend WithEvents grp_SHSDimensions As System.Windows.Forms.GroupBox
+    Friend WithEvents lbl_SHSDimensions_Profile As System.Windows.Forms.Label
+    Friend WithEvents lst_SHSDimensions_Profiles As System.Windows.Forms.ListBox
+    Friend WithEvents btn_SHSDimensions_Remove As System.Windows.Forms.Button
+    Friend WithEvents grp_SHSDimensions_Geometry As System.Windows.Forms.GroupBox
+    Friend WithEvents rtxt_SHSDimensions_Rint As System.Windows.Forms.RichTextBox
+End Class

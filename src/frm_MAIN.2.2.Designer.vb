@@ -1,0 +1,4 @@
+Partial Class frm_MAIN
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,53 @@
+Partial Class frm_MAIN
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnu_frmMAIN As System.Windows.Forms.MenuStrip
+    Friend WithEvents mnu_File As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_New As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_Open As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_Save As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_SaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_CloseAll_Separateur As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_File_RecentFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_RecentFiles_Separateur As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_File_Exit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Tools As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Help As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Help_Help As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Help_About As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Tools_Configuration As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Project As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Project_References As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Project_LateralRestraints As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Project_Loads As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Project_References_Separateur As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Project_Restraints_Separateur As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Project_Combinaisons As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Project_MemberData As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Tools_NationalFactors_Separateur As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Project_Combinaisons_Separateur As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Project_Calculation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Project_CalculationSheet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tip_frmMAIN As System.Windows.Forms.ToolTip
+    Friend WithEvents mnu_View_Toolbars As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View_Toolbars_Standard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenu_toolbars As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ContextMenu_toolbars_Standard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenu_toolbars_Status As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View_Toolbars_Status As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Split_frmMAIN_h As System.Windows.Forms.SplitContainer
+    Friend WithEvents Split_frmMAIN_h2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Time As System.Windows.Forms.Timer
+    Friend WithEvents mnu_File_New_Separateur As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_File_Open_Separateur As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_File_SaveAs_Separateur As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_File_Close As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_CloseAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StandardToolbar As System.Windows.Forms.ToolStrip
+    Friend WithEvents StandardToolbar_btn_New As System.Windows.Forms.ToolStripButton
+    Friend WithEvents StandardToolbar_btn_Open As System.Windows.Forms.ToolStripButton
+    Friend WithEvents StandardToolbar_btn_Save As System.Windows.Forms.ToolStripButton
+    Friend WithEvents StandardToolbar_Save_Separateur As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents StandardToolbar_btn_References As System.Windows.Forms.ToolStripButton
+End Class

@@ -1,0 +1,54 @@
+Partial Class frm_Section
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lbl_Rolled_Serie As System.Windows.Forms.Label
+    Friend WithEvents lbl_Rolled_Number As System.Windows.Forms.Label
+    Friend WithEvents pic_Section As System.Windows.Forms.PictureBox
+    Friend WithEvents grp_TypeOfProfile As System.Windows.Forms.GroupBox
+    Friend WithEvents grp_Properties As System.Windows.Forms.GroupBox
+    Friend WithEvents btn_Cancel As System.Windows.Forms.Button
+    Friend WithEvents tip_Section As System.Windows.Forms.ToolTip
+    Friend WithEvents btn_OK As System.Windows.Forms.Button
+    Friend WithEvents grid_Rolled_Profiles As System.Windows.Forms.DataGridView
+    Friend WithEvents lst_Rolled_Serie As System.Windows.Forms.ListBox
+    Friend WithEvents grid_Properties As System.Windows.Forms.DataGridView
+    Friend WithEvents grp_PRSDimensions_Geometry As System.Windows.Forms.GroupBox
+    Friend WithEvents lbl_PRSDimensions_Tw_Unit As System.Windows.Forms.Label
+    Friend WithEvents txt_PRSDimensions_Tw As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_PRSDimensions_Tf_Unit As System.Windows.Forms.Label
+    Friend WithEvents txt_PRSDimensions_Tf As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_PRSDimensions_Bf_Unit As System.Windows.Forms.Label
+    Friend WithEvents txt_PRSDimensions_Bf As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_PRSDimensions_Hw_Unit As System.Windows.Forms.Label
+    Friend WithEvents txt_PRSDimensions_Hw As System.Windows.Forms.TextBox
+    Friend WithEvents btn_PRSDimensions_Add As System.Windows.Forms.Button
+    Friend WithEvents err_Section As System.Windows.Forms.ErrorProvider
+    Friend WithEvents grp_Rolled_SteelGrade As System.Windows.Forms.GroupBox
+    Friend WithEvents cmb_SteelGrade As System.Windows.Forms.ComboBox
+    Friend WithEvents lbl_PRSDimensions_Rc_Unit As System.Windows.Forms.Label
+    Friend WithEvents txt_PRSDimensions_Rc As System.Windows.Forms.TextBox
+    Friend WithEvents hlp_Section As System.Windows.Forms.HelpProvider
+    Friend WithEvents rtxt_PRSDimensions_bf As System.Windows.Forms.RichTextBox
+    Friend WithEvents rtxt_PRSDimensions_r As System.Windows.Forms.RichTextBox
+    Friend WithEvents rtxt_PRSDimensions_Hw As System.Windows.Forms.RichTextBox
+    Friend WithEvents rtxt_PRSDimensions_tw As System.Windows.Forms.RichTextBox
+    Friend WithEvents rtxt_PRSDimensions_tf As System.Windows.Forms.RichTextBox
+    Friend WithEvents chk_HiStar As System.Windows.Forms.CheckBox
+    Friend WithEvents grp_PRSDimensions As System.Windows.Forms.GroupBox
+    Friend WithEvents grp_Rolled As System.Windows.Forms.GroupBox
+    Friend WithEvents btn_PRSDimensions_Remove As System.Windows.Forms.Button
+    Friend WithEvents lst_PRSDimensions_Profiles As System.Windows.Forms.ListBox
+    Friend WithEvents lst_TypeOfProfile As System.Windows.Forms.ListBox
+    Friend WithEvents grp_PRSCatalogue As System.Windows.Forms.GroupBox
+    Friend WithEvents lst_PRSCatalogue_Serie As System.Windows.Forms.ListBox
+    Friend WithEvents lbl_PRSCatalogue_Serie As System.Windows.Forms.Label
+    Friend WithEvents lbl_PRSCatalogue_Profile As System.Windows.Forms.Label
+    Friend WithEvents lbl_PRSDimensions_Profile As System.Windows.Forms.Label
+    Friend WithEvents lst_PRSCatalogue_Profile As System.Windows.Forms.ListBox
+    Friend WithEvents grp_BarsDiameter As System.Windows.Forms.GroupBox
+    Friend WithEvents lbl_TransDiameter_mm As System.Windows.Forms.Label
+    Friend WithEvents lbl_LongDiameter_mm As System.Windows.Forms.Label
+    Friend WithEvents cmb_TransDiameter As System.Windows.Forms.ComboBox
+    Friend WithEvents cmb_LongDiameter As System.Windows.Forms.ComboBox
+    Friend WithEvents grp_Layers As System.Windows.Forms.GroupBox
+End Class
