@@ -15,6 +15,8 @@ Public Enum Enum_ElementTypes As Integer
     ''' Fully encased steel element
     ''' </summary>
     FullyEncased = 2
+    CHS_I = 3
+    Circular_I = 4
 End Enum
 
 ''' <summary>
@@ -25,6 +27,13 @@ Public Enum enu_TypeOfProfile As Integer
     Rolled = 0
     Welded_Catalogue = 1
     Welded_Dimensions = 2
+    Rolled_Catalogue = 0
+    CHS_Catalogue = 3
+    CHS_Dimensions = 4
+    SHS_Catalogue = 5
+    SHS_Dimensions = 6
+    RHS_Catalogue = 7
+    RHS_Dimensions = 8
 End Enum
 
 ''' <summary>
@@ -189,6 +198,7 @@ End Enum
 Public Enum Enum_BendingAxis As Integer
     yy = 0
     zz = 1
+    BiAxial = 2
 End Enum
 
 Public Enum Enum_TypeOfSupport As Integer

@@ -14,7 +14,6 @@ Partial Module Mod_CalculationSheet
     ''' Row heights passed to InitialiseLigne: HLIGNE for data rows and HLIGNEENTETE for header
     ''' rows.
     ''' </summary>
-    Public Const HLIGNE As Single = 1.4F, HLIGNEENTETE As Single = 1.8F
 
 #Region "Efforts internes en situation d'incendie"
     ''' <summary>

@@ -4,7 +4,6 @@ Partial Module Mod_CalculationSheet
 
 
 
-    Public Const HLIGNE As Single = 1.4
 
 
     Private Sub EditionLateralRestraints(ByVal MyMember As cls_Member)

@@ -6,7 +6,6 @@ Partial Module Mod_CalculationSheet
     ''' <summary>
     ''' Row height passed to every InitialiseLigne call, so all tables share one row height.
     ''' </summary>
-    Public Const HLIGNE As Single = 1.4
 
     ''' <summary>
     ''' Writes one titled block per load case in list order. Each block can hold self-weight (first

@@ -7,7 +7,6 @@ Partial Module Mod_CalculationSheet
     ''' <summary>
     ''' Height of a data row, passed to InitialiseLigne. Header rows use the taller HLIGNEENTETE.
     ''' </summary>
-    Public Const HLIGNE As Single = 1.4
 
 #Region "Road Tunnel"
 

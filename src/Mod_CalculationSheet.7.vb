@@ -19,7 +19,6 @@ Partial Module Mod_CalculationSheet
     ''' <summary>
     ''' Row height passed to InitialiseLigne for the data rows of the per-section tables.
     ''' </summary>
-    Public Const HLIGNE As Single = 1.4
 
 #Region "Constant"
 #End Region

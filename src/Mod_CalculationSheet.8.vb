@@ -3,7 +3,6 @@ Partial Module Mod_CalculationSheet
     ''' <summary>
     ''' Cell height of a 'normal' line.
     ''' </summary>
-    Public Const HLIGNE As Single = 1.4
 
 #Region "Deflections"
 

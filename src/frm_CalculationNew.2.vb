@@ -267,7 +267,7 @@ Partial Public Class frm_CalculationNew
             grid_Steel.Top = img_ReductionCurve.Top
         End If
 
-        lnk_galbevex.Text = "support@profiles.example"
+        lnk_tecom.Text = "support@profiles.example"
 
         ' Indice is padded to two digits, so 3 shows as "03" and 12 stays "12".
         lbl_VersionProfiles.Text = "v " & OptionsDataBase.VersionBaseProfiles.Year & "_" & VB.Format(OptionsDataBase.VersionBaseProfiles.Indice, "00")
@@ -447,8 +447,8 @@ Partial Public Class frm_CalculationNew
 
         ' This runs even when the block above failed, using whatever str_Galbevex1 and
         ' str_Galbevex2 held before.
-        lbl_galbevex1.Text = str_Galbevex1 + "."
-        lbl_galbevex2.Text = str_Galbevex2 + ":"
+        lbl_tecom1.Text = str_Galbevex1 + "."
+        lbl_tecom2.Text = str_Galbevex2 + ":"
 
 #End Region
 

@@ -208,9 +208,9 @@ Partial Public Class frm_CalculationNew
                      MySection.TypeOfProfile = enu_TypeOfProfile.Welded_Dimensions) AndAlso
                     (MySection.AcierNew.Nuance = "S235" OrElse MySection.AcierNew.Nuance = "S275") Then
                 btn_Add.Enabled = False
-                lbl_galbevex1.Visible = True
-                lbl_galbevex2.Visible = True
-                lnk_galbevex.Visible = True
+                lbl_tecom1.Visible = True
+                lbl_tecom2.Visible = True
+                lnk_tecom.Visible = True
             ElseIf MySection.TypeOfProfile = enu_TypeOfProfile.CHS_Catalogue Then
                 ' Evaluated after AcierNew is filled above, so it sees the newly chosen steel. A
                 ' class 4 circular section cannot be added.
@@ -231,9 +231,9 @@ Partial Public Class frm_CalculationNew
                 End If
             Else
                 btn_Add.Enabled = True
-                lbl_galbevex1.Visible = False
-                lbl_galbevex2.Visible = False
-                lnk_galbevex.Visible = False
+                lbl_tecom1.Visible = False
+                lbl_tecom2.Visible = False
+                lnk_tecom.Visible = False
             End If
             img_ReductionCurve.Visible = True
             img_ReductionCurve.Invalidate()
@@ -246,9 +246,9 @@ Partial Public Class frm_CalculationNew
                 .Reduction = String.Empty
             End With
             btn_Add.Enabled = False
-            lbl_galbevex1.Visible = False
-            lbl_galbevex2.Visible = False
-            lnk_galbevex.Visible = False
+            lbl_tecom1.Visible = False
+            lbl_tecom2.Visible = False
+            lnk_tecom.Visible = False
             img_ReductionCurve.Visible = False
         End If 'IsNothing
     End Sub

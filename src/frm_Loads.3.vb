@@ -7,8 +7,6 @@ Imports Elnevik_LTBN_A3C
 Partial Public Class frm_Loads
     Inherits System.Windows.Forms.Form
 
-    Dim str_PG As String
-    Dim str_PBottom As String
 
     ''' <summary>
     ''' Deletes the selected load case after a yes/no confirmation, then rebuilds the load-case grid

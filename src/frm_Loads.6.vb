@@ -3,8 +3,6 @@ Partial Public Class frm_Loads
 
 #Region "Variables Membres"
 
-    ''' <summary>Titre placé devant la valeur minimale</summary>
-    Private str_Bottom As String
 
 
 #End Region

@@ -2,7 +2,6 @@ Option Explicit On
 
 
 Imports A3C
-Namespace Global.WELNONOR
 Partial Public Class cls_Member
 
     Public LateralRestraints As cls_LateralRestraints
@@ -358,4 +357,3 @@ Public Class cls_ProtectionMaterial
     End Function
 
 End Class
-End Namespace

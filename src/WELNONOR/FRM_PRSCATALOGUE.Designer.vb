@@ -1,5 +1,4 @@
 Imports A3C
-Namespace Global.WELNONOR
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frm_PRSCatalogue
     Inherits System.Windows.Forms.Form
@@ -513,4 +512,3 @@ Partial Class frm_PRSCatalogue
     Friend WithEvents col_Parameter As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents col_Value As System.Windows.Forms.DataGridViewTextBoxColumn
 End Class
-End Namespace

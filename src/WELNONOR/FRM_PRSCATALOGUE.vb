@@ -1,7 +1,6 @@
 Option Explicit On
 
 Imports A3C
-Namespace Global.WELNONOR
 Public Class frm_PRSCatalogue
 
 #Region "Langue"
@@ -784,4 +783,3 @@ Public Class frm_PRSCatalogue
         DrawSectionProfile(MySection, e.Graphics, pic_Section.Width, pic_Section.Height, False, True)
     End Sub
 End Class
-End Namespace

@@ -7,7 +7,6 @@ Imports System.Security.AccessControl
 '* Module : Mod_AccesFiles     entite jaune 
 '* Usage : fonctions d'acces aux fichiers
 '************************************************************
-Namespace Global.WELNONOR
 Module Mod_AccesFiles
 
     Public Sub WriteToTextFile(ByVal Filename As String, ByVal Lines As List(Of String))
@@ -121,4 +120,3 @@ Module Mod_AccesFiles
 
 
 End Module
-End Namespace

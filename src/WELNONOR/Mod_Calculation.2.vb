@@ -1,5 +1,4 @@
 Imports A3C
-Namespace Global.WELNONOR
 Partial Module Mod_Calculation
 
     'Calcul du moment résistant d'une section encastrée partiellement
@@ -356,4 +355,3 @@ Partial Module Mod_Calculation
     End Sub
 
 End Module
-End Namespace

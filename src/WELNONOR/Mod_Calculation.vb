@@ -3,7 +3,6 @@ Imports VB = Microsoft.VisualBasic
 Imports System.Math
 Imports Microsoft.VisualBasic.FileIO
 
-Namespace Global.WELNONOR
     Partial Module Mod_Calculation
 
 #Region "Elastic Verifications"
@@ -1970,4 +1969,3 @@ Namespace Global.WELNONOR
 #End Region
 
     End Module
-End Namespace

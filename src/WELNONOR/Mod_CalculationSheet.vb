@@ -1,7 +1,6 @@
 Option Explicit On
 Imports A3C
 Imports VB = Microsoft.VisualBasic
-Namespace Global.WELNONOR
 Partial Module Mod_CalculationSheet
     Public Const HLIGNE As Single = 1.4F
     ''' <summary>
@@ -278,4 +277,3 @@ Partial Module Mod_CalculationSheet
     End Sub
 
 End Module
-End Namespace

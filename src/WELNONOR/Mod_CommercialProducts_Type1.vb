@@ -1,5 +1,4 @@
 Imports A3C
-Namespace Global.WELNONOR
 ''' <summary>
 ''' Reads the fire-protection catalogue with FileOpen/FileGet in Binary mode, where the record
 ''' number is a 1-based byte position. Every routine opens file number 11 and closes it in Finally,
@@ -610,4 +609,3 @@ Module Mod_CommercialProducts_Type1
 #End Region  ' Definition of the File (Type 1)
 
 End Module
-End Namespace

@@ -1,5 +1,4 @@
 Imports A3C
-Namespace Global.WELNONOR
 Partial Public Class frm_Calculation
    Inherits System.Windows.Forms.Form
 
@@ -352,4 +351,3 @@ Partial Public Class frm_Calculation
 
 
 End Class
-End Namespace

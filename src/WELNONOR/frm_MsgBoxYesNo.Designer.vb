@@ -1,5 +1,4 @@
 Imports A3C
-Namespace Global.WELNONOR
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frm_MsgBoxYesNo
     Inherits System.Windows.Forms.Form
@@ -94,4 +93,3 @@ Partial Class frm_MsgBoxYesNo
     Friend WithEvents lbl_Msgbox_Question As System.Windows.Forms.Label
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
 End Class
-End Namespace

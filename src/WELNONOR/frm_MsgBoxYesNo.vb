@@ -1,5 +1,4 @@
 Imports A3C
-Namespace Global.WELNONOR
 Public Class frm_MsgBoxYesNo
 
 
@@ -21,4 +20,3 @@ Public Class frm_MsgBoxYesNo
     End Sub
 
 End Class
-End Namespace

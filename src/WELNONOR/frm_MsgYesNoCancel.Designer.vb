@@ -1,5 +1,4 @@
 Imports A3C
-Namespace Global.WELNONOR
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frm_MsgYesNoCancel
     Inherits System.Windows.Forms.Form
@@ -95,4 +94,3 @@ Partial Class frm_MsgYesNoCancel
     Friend WithEvents btn_Yes As System.Windows.Forms.Button
     Friend WithEvents btn_Cancel As System.Windows.Forms.Button
 End Class
-End Namespace

@@ -1,5 +1,4 @@
 Imports A3C
-Namespace Global.WELNONOR
 Public Class frm_MsgYesNoCancel
 
 
@@ -24,4 +23,3 @@ Public Class frm_MsgYesNoCancel
     End Sub
 
 End Class
-End Namespace

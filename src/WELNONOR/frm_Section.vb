@@ -5,53 +5,9 @@ Imports System
 Imports System.Drawing
 Imports System.Math
 Imports System.Windows.Forms
-Namespace Global.WELNONOR
 Partial Public Class frm_Section
     Inherits System.Windows.Forms.Form
 
-    ' Déclaration des variables
-    Private MyCompositeSection As cls_CompositeSection
-    ''' <summary>
-    ''' Message texts: entries 1 to 4 go to every ErrorTextBox call, and entry 6 is the message for
-    ''' an odd bar count.
-    ''' </summary>
-    Private Mots() As String
-    ''' <summary>
-    ''' While True, the check routines, txt_TextChanged and the grid resizing exit at once, so
-    ''' filling or clearing controls from code does not validate them.
-    ''' </summary>
-    Private lBuild As Boolean
-    ''' <summary>
-    ''' The selection state last applied to the controls. SelectedSection only re-enables and
-    ''' repopulates the controls when this changes.
-    ''' </summary>
-    Private lSelectedSection As Boolean
-
-    Friend WithEvents pic_Section As System.Windows.Forms.PictureBox
-    Friend WithEvents err_Section As System.Windows.Forms.ErrorProvider
-    Friend WithEvents cmb_TransDiameter As System.Windows.Forms.ComboBox
-    Friend WithEvents cmb_LongDiameter As System.Windows.Forms.ComboBox
-    Friend WithEvents grid_LayersPosition As System.Windows.Forms.DataGridView
-    Friend WithEvents txt_hc As System.Windows.Forms.TextBox
-    Friend WithEvents txt_bc As System.Windows.Forms.TextBox
-    Friend WithEvents txt_csz As System.Windows.Forms.TextBox
-    Friend WithEvents txt_csy As System.Windows.Forms.TextBox
-    Friend WithEvents grid_BarsPosition As System.Windows.Forms.DataGridView
-    Friend WithEvents lbl_NotAvailableSection As System.Windows.Forms.Label
-    Friend WithEvents lbl_NotAvailableDrawing As System.Windows.Forms.Label
-    Friend WithEvents btn_UniformiseBars As System.Windows.Forms.Button
-    Friend WithEvents btn_UniformiseLayers As System.Windows.Forms.Button
-    Friend WithEvents cmb_ExposureClass As System.Windows.Forms.ComboBox
-    Friend WithEvents cmb_StructuralClass As System.Windows.Forms.ComboBox
-    Friend WithEvents nud_nbBars As System.Windows.Forms.NumericUpDown
-    Friend WithEvents nud_nbLayers As System.Windows.Forms.NumericUpDown
-    Friend WithEvents txt_cnom As System.Windows.Forms.TextBox
-    Friend WithEvents txt_caz As System.Windows.Forms.TextBox
-    Friend WithEvents txt_cay As System.Windows.Forms.TextBox
-    Friend WithEvents cmb_BarsSteelGrade As System.Windows.Forms.ComboBox
-    Friend WithEvents cmb_ConcreteClass As System.Windows.Forms.ComboBox
-    Friend WithEvents txt_AgeLoading As System.Windows.Forms.TextBox
-    Friend WithEvents txt_RH As System.Windows.Forms.TextBox
 
     ''' <summary>
     ''' Brings the form in line with MyCompositeSection. A change of selection state enables and
@@ -642,4 +598,3 @@ Partial Public Class frm_Section
         Update_grid_BarsPosition_Size()
     End Sub
 End Class
-End Namespace
