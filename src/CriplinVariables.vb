@@ -507,6 +507,10 @@ Public Structure strucEurocodesFactors
 
     Public SecondOrder As Enum_SecondOrder
 
+    Public lMax2Variables As Boolean 'Combinaisons avec deux actions variables au plus
+
+    Public LTBAnslysis As Enum_LTBAnalysis 'Analyse du déversement : LTBeamN ou EN1993
+
 End Structure
 
 

@@ -527,7 +527,7 @@ Public Class cls_GenericMaterial
     Public Sub Initialise()
 
         ' The minimum thickness is 100 divided by the millimetre entry of kLengthUnits.
-        ThicknessMin = 100 / kLengthUnits(enu_LengthUnits.mm)
+        ThicknessMin = 100 / kLengthUnits(Enum_LengthUnits.mm)
 
         nbPointsCP = 2
         ' Row 0 holds the temperatures and row 1 the cp values, with nbPointsCP columns.
@@ -787,7 +787,7 @@ Public Class cls_GenericMaterial
             ' A difference in name, minimum thickness or any point count returns False at
             ' once, before any array is read. This also keeps the loops below within the
             ' bounds of MyMaterial's arrays.
-            If Me.Name = .Name AndAlso Math.Abs(Me.ThicknessMin - .ThicknessMin) <= 0.00001 / kLengthUnits(enu_LengthUnits.mm) AndAlso
+            If Me.Name = .Name AndAlso Math.Abs(Me.ThicknessMin - .ThicknessMin) <= 0.00001 / kLengthUnits(Enum_LengthUnits.mm) AndAlso
                 Me.nbPointsCP = .nbPointsCP AndAlso Me.nbPointsLambda = .nbPointsLambda AndAlso Me.nbPointsRho = .nbPointsRho Then
                 IsTheSame = True
             Else
@@ -798,24 +798,24 @@ Public Class cls_GenericMaterial
             ' curves are skipped once IsTheSame is False.
             If IsTheSame Then
                 For i As Integer = 0 To nbPointsCP - 1
-                    If Math.Abs(Me.CP(0, i) - .CP(0, i)) > 0.00001 / kLengthUnits(enu_LengthUnits.mm) OrElse
-                        Math.Abs(Me.CP(1, i) - .CP(1, i)) > 0.00001 / kLengthUnits(enu_LengthUnits.mm) Then
+                    If Math.Abs(Me.CP(0, i) - .CP(0, i)) > 0.00001 / kLengthUnits(Enum_LengthUnits.mm) OrElse
+                        Math.Abs(Me.CP(1, i) - .CP(1, i)) > 0.00001 / kLengthUnits(Enum_LengthUnits.mm) Then
                         IsTheSame = False
                     End If
                 Next
             End If
             If IsTheSame Then
                 For i As Integer = 0 To nbPointsLambda - 1
-                    If Math.Abs(Me.Lambda(0, i) - .Lambda(0, i)) > 0.00001 / kLengthUnits(enu_LengthUnits.mm) OrElse
-                        Math.Abs(Me.Lambda(1, i) - .Lambda(1, i)) > 0.00001 / kLengthUnits(enu_LengthUnits.mm) Then
+                    If Math.Abs(Me.Lambda(0, i) - .Lambda(0, i)) > 0.00001 / kLengthUnits(Enum_LengthUnits.mm) OrElse
+                        Math.Abs(Me.Lambda(1, i) - .Lambda(1, i)) > 0.00001 / kLengthUnits(Enum_LengthUnits.mm) Then
                         IsTheSame = False
                     End If
                 Next
             End If
             If IsTheSame Then
                 For i As Integer = 0 To nbPointsRho - 1
-                    If Math.Abs(Me.Rho(0, i) - .Rho(0, i)) > 0.00001 / kLengthUnits(enu_LengthUnits.mm) OrElse
-                        Math.Abs(Me.Rho(1, i) - .Rho(1, i)) > 0.00001 / kLengthUnits(enu_LengthUnits.mm) Then
+                    If Math.Abs(Me.Rho(0, i) - .Rho(0, i)) > 0.00001 / kLengthUnits(Enum_LengthUnits.mm) OrElse
+                        Math.Abs(Me.Rho(1, i) - .Rho(1, i)) > 0.00001 / kLengthUnits(Enum_LengthUnits.mm) Then
                         IsTheSame = False
                     End If
                 Next

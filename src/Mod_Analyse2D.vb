@@ -125,20 +125,20 @@ Module Mod_Analyse2D
       .CH_BARRES.FCX = New Double(1, MyLoadCase.ConcentratedLoads_zz.Count, .BARRES.NBT) {}
       .CH_BARRES.FCY = New Double(1, MyLoadCase.ConcentratedLoads_zz.Count, .BARRES.NBT) {}
       .CH_BARRES.FCZ = New Double(1, MyLoadCase.ConcentratedLoads_zz.Count, .BARRES.NBT) {}
-      .CH_BARRES.XFR1 = New Double(1, MyLoadCase.DistributedLoads_zz.Count, .BARRES.NBT) {}
-      .CH_BARRES.FRX1 = New Double(1, MyLoadCase.DistributedLoads_zz.Count, .BARRES.NBT) {}
-      .CH_BARRES.FRY1 = New Double(1, MyLoadCase.DistributedLoads_zz.Count, .BARRES.NBT) {}
-      .CH_BARRES.XFR2 = New Double(1, MyLoadCase.DistributedLoads_zz.Count, .BARRES.NBT) {}
-      .CH_BARRES.FRX2 = New Double(1, MyLoadCase.DistributedLoads_zz.Count, .BARRES.NBT) {}
-      .CH_BARRES.FRY2 = New Double(1, MyLoadCase.DistributedLoads_zz.Count, .BARRES.NBT) {}
+      .CH_BARRES.XFR1 = New Double(1, MyLoadCase.DistributedLoads_zz.Count + 1, .BARRES.NBT) {}
+      .CH_BARRES.FRX1 = New Double(1, MyLoadCase.DistributedLoads_zz.Count + 1, .BARRES.NBT) {}
+      .CH_BARRES.FRY1 = New Double(1, MyLoadCase.DistributedLoads_zz.Count + 1, .BARRES.NBT) {}
+      .CH_BARRES.XFR2 = New Double(1, MyLoadCase.DistributedLoads_zz.Count + 1, .BARRES.NBT) {}
+      .CH_BARRES.FRX2 = New Double(1, MyLoadCase.DistributedLoads_zz.Count + 1, .BARRES.NBT) {}
+      .CH_BARRES.FRY2 = New Double(1, MyLoadCase.DistributedLoads_zz.Count + 1, .BARRES.NBT) {}
 
       For l = 1 To .BARRES.NBT
         .CH_BARRES.NBTR(1, l) = 1
       Next l
       '
       'moments
-      .CH_NOEUDS.FN(1, 3, 1) = MyLoadCase.EndMoments_zz.Item(0)
-      .CH_NOEUDS.FN(1, 3, .NOEUDS.NNT) = MyLoadCase.EndMoments_zz.Item(1)
+      .CH_NOEUDS.FN(1, 3, 1) = MyLoadCase.EndMoments_zz(0)
+      .CH_NOEUDS.FN(1, 3, .NOEUDS.NNT) = MyLoadCase.EndMoments_zz(1)
 
       'efforts concentres
       For m = 0 To MyLoadCase.ConcentratedLoads_zz.Count - 1

@@ -9,7 +9,7 @@ Partial Module Mod_Calculation
     ''' evaluated ratio exceeds 1. With no checked combination nothing is written and
     ''' IsSatisfied stays True.
     ''' </summary>
-    Sub ULSChecking_Steel(MyMember As cls_Member, MySection As cls_Section, ByRef IsSatisfied As Boolean, NiveauNDC As Enum_NiveauDetailNDC)
+    Sub ULSChecking_Steel(MyMember As cls_Member, MySection As cls_Section, ByRef IsSatisfied As Boolean, NiveauNDC As Enum_NiveauDetailNDC, Optional lTableA3C As Boolean = False)
 
         Dim n As Integer
 
@@ -70,7 +70,7 @@ Partial Module Mod_Calculation
             Dim lambdabar_0 As Double, lambdabar_0_lim As Double, lambdabar_max As Double, Mcr0 As Double, epsilon_y As Double
             'Internal forces and resistances
             Dim NEd As Double, MEd As Double, VEd As Double, MEdMax As Double, MEdEff As Double, VEdMax As Double
-            Dim [Class] As Short, Nc_Rd As Double, Vpl_Rd As Double, Mc_Rd As Double, M_f_Rd As Double, Mb_Rd As Double
+            Dim [Class] As Short, ClassWeb As Short, ClassFlange As Short, Nc_Rd As Double, Vpl_Rd As Double, Mc_Rd As Double, M_f_Rd As Double, Mb_Rd As Double
             Dim MN_Rd As Double, MN_Rd_Eff As Double, MV_Rd As Double, MNV_Rd As Double
             Dim nPl As Double, nRatio As Double, nRatioEff As Double, aWeb As Double, aWebEff As Double, nLimV As Double, RhoV As Double, W_Mod As Double
             Dim Psi As Double, Mh As Double, Ms As Double, MaxMoment As Double, DeflectionMax As Double, DeflectionRel As Double
@@ -88,16 +88,18 @@ Partial Module Mod_Calculation
             Dim ColWidthsBy As Integer(), TableWidthBy As Integer
 
             MyGamma = MyMember.Gamma
-            ' The yield strength depends on the steel standard and on the thicker of web and
-            ' flange.
-            fy = MySection.LimiteFy(MyMember.ECFactors.SteelStandard, Max(MySection.Tw, MySection.Tf))
+            ' The yield strength comes from the section's steel, the lower of the flange and
+            ' web values.
+            fy = MySection.LimiteFy()
             ' fy is in the same units as 235000. fy = 235000 gives epsilon = 1; fy = 355000
             ' gives epsilon ≈ 0.81. epsilon feeds the web slenderness, the web buckling limit,
             ' the member slenderness and the effective flange.
             epsilon = Sqrt(235000 / fy)
             ' Aeff and the effective moduli are used only in the class 4 branches below, and
             ' in the tension and epsilon_y steps when the class is above 3.
-            MySection.SectionEfficace(MyMember.ECFactors.SteelStandard, Aeff, Weff_y_com, Weff_y_ten, Weff_z_com, Weff_z_ten)
+            Aeff = MySection.AireEfficace(4, 4, epsilon)
+            MySection.ModuleEfficace_yy(4, 4, epsilon, Weff_y_com, Weff_y_ten)
+            MySection.ModuleEfficace_zz(4, 4, epsilon, Weff_z_com, Weff_z_ten)
             ' The smaller of the compression and tension moduli is taken, so the weaker fibre
             ' governs.
             Weff_y = Min(Weff_y_com, Weff_y_ten)
@@ -105,7 +107,10 @@ Partial Module Mod_Calculation
             ' EffSection starts from MySection, and only its flange width is then changed. It
             ' is used for the flange moment resistance and for the web interaction check.
             EffSection = New cls_Section(MySection)
-            EffSection.Bf = MySection.EffectiveFlange(epsilon, 1.0)
+            ' Hollow sections (CHS, SHS, RHS) have no flanges and web of this kind: they skip the
+            ' effective flange, the web buckling and take their own M-N and M-V resistances.
+            Dim lSectionI As Boolean = MySection.TypeOfProfile = enu_TypeOfProfile.Rolled_Catalogue OrElse MySection.TypeOfProfile = enu_TypeOfProfile.Welded_Catalogue OrElse MySection.TypeOfProfile = enu_TypeOfProfile.Welded_Dimensions
+            If lSectionI Then EffSection.Bf = MySection.EffectiveFlange(epsilon, 1.0)
 
             'Governing criteria for all combinations
             Dim GovCrit As Double() = {-1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0}
@@ -494,7 +499,15 @@ Partial Module Mod_Calculation
                     iSegment = 0
                     ' One class for the whole member per combination, derived from NEd and the
                     ' largest absolute moment.
-                    [Class] = ClassifySection(MyMember, NEd, MEdMax, MySection)
+                    Select Case MySection.TypeOfProfile
+                        Case enu_TypeOfProfile.CHS_Catalogue, enu_TypeOfProfile.CHS_Dimensions
+                            ClassWeb = MySection.Classe_CHS() : ClassFlange = ClassWeb
+                        Case enu_TypeOfProfile.SHS_Catalogue, enu_TypeOfProfile.SHS_Dimensions, enu_TypeOfProfile.RHS_Catalogue, enu_TypeOfProfile.RHS_Dimensions
+                            If MyMember.BendingAxis = Enum_BendingAxis.yy Then ClassifySectionHS(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange) Else ClassifySectionHS_zz(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange)
+                        Case Else
+                            If MyMember.BendingAxis = Enum_BendingAxis.yy Then ClassifySection(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange) Else ClassifySection_zz(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange)
+                    End Select
+                    [Class] = Max(ClassWeb, ClassFlange)
 
                     'Axial resistance
                     If NEd >= 0 Then
@@ -638,7 +651,9 @@ Partial Module Mod_Calculation
 
                         'Bending and axial force
                         If CritN(iSect) <= 1 AndAlso CritM(iSect) <= 1 Then
-                            If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                            If Not lSectionI Then
+                                MN_Rd = MplN_HS(MyMember, MySection, fy / MyGamma.GammaM0, NEd)
+                            ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
                                 ' About y-y the plastic moment is not reduced while |N| is
                                 ' below both a quarter of the squash load and half the web
                                 ' yield force.
@@ -655,7 +670,7 @@ Partial Module Mod_Calculation
                                     ' The two strength arguments are equal here. In the
                                     ' shear-reduced calls below, one of them is multiplied by
                                     ' (1 - RhoV).
-                                    MN_Rd = MySection.CalculMply(fy / MyGamma.GammaM0, fy / MyGamma.GammaM0, NEd, MEd)
+                                    MN_Rd = MySection.CalculMply(fy / MyGamma.GammaM0, fy / MyGamma.GammaM0, MySection.Bf, NEd, MEd)
                                 End If
                             ElseIf Abs(NEd) < MySection.Hw() * MySection.Tw * fy / MyGamma.GammaM0 Then
                                 MN_Rd = MySection.Wplz() * fy / MyGamma.GammaM0
@@ -707,7 +722,20 @@ Partial Module Mod_Calculation
                                 ' or below there is no reduction.
                                 RhoV = (2 * VEd / Vpl_Rd - 1) ^ 2
                             End If
-                            If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                            If Not lSectionI Then
+                                ' Hollow sections reduce Wpl as in the fire check: the whole tube for
+                                ' CHS, the two walls parallel to the shear for SHS / RHS.
+                                Select Case MySection.TypeOfProfile
+                                    Case enu_TypeOfProfile.CHS_Catalogue, enu_TypeOfProfile.CHS_Dimensions
+                                        MV_Rd = Min(MySection.Wply() * (1 - RhoV) * fy / MyGamma.GammaM0, Mc_Rd)
+                                    Case Else
+                                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                            MV_Rd = Min((MySection.Wply() - 2 * RhoV * (MySection.H_HS() * MySection.t) ^ 2 / MySection.t / 4) * fy / MyGamma.GammaM0, Mc_Rd)
+                                        Else
+                                            MV_Rd = Min((MySection.Wplz() - 2 * RhoV * (MySection.B * MySection.t) ^ 2 / MySection.t / 4) * fy / MyGamma.GammaM0, Mc_Rd)
+                                        End If
+                                End Select
+                            ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
                                 ' The shear reduction removes RhoV × hw² × tw / 4 from Wpl.
                                 ' The result is capped at Mc_Rd so the class-based resistance
                                 ' still bounds it.
@@ -724,7 +752,9 @@ Partial Module Mod_Calculation
                             If CritV(iSect) <= 0.5 Then
                                 CritMNV(iSect) = CritMN(iSect)
                             Else
-                                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                If Not lSectionI Then
+                                    MNV_Rd = MplN_HS(MyMember, MySection, fy * (1 - RhoV) / MyGamma.GammaM0, NEd)
+                                ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
                                     MNV_Rd = (MySection.Wply() - RhoV * (MySection.Hw() * MySection.Tw) ^ 2 / MySection.Tw / 4) * fy / MyGamma.GammaM0 - NEd ^ 2 / ((1 - RhoV) * fy / MyGamma.GammaM0) / MySection.Tw / 4
                                     If MyMember.ECFactors.PlasticMoment = Enum_PlasticMoment.Simplified Then
                                         nRatio = Abs(NEd) / (MySection.Area() * fy / MyGamma.GammaM0)
@@ -734,7 +764,7 @@ Partial Module Mod_Calculation
                                         nLimV = 1 - RhoV + 2 * RhoV * (MySection.Bf * MySection.Tf) / MySection.Area()
                                         MNV_Rd = Min(MySection.Wply() * fy / MyGamma.GammaM0 * (nLimV - nRatio) / (1 - 0.5 * aWeb), MV_Rd)
                                     Else
-                                        MNV_Rd = MySection.CalculMply(fy / MyGamma.GammaM0, fy * (1 - RhoV) / MyGamma.GammaM0, NEd, MEd)
+                                        MNV_Rd = MySection.CalculMply(fy / MyGamma.GammaM0, fy * (1 - RhoV) / MyGamma.GammaM0, MySection.Bf, NEd, MEd)
                                     End If
                                 ElseIf Abs(NEd) < MySection.Hw() * MySection.Tw * fy * (1 - RhoV) / MyGamma.GammaM0 Then
                                     MNV_Rd = MySection.Wplz() * fy * (1 - RhoV) / MyGamma.GammaM0
@@ -762,7 +792,7 @@ Partial Module Mod_Calculation
                         'Shear buckling of the web
                         If MyMember.BendingAxis = Enum_BendingAxis.yy Then
                             eta3(iSect) = VEd / Vbw_Rd
-                            If MySection.c_tw() > 72 * epsilon / MyMember.ECFactors.Eta Then
+                            If lSectionI AndAlso MySection.c_tw() > 72 * epsilon / MyMember.ECFactors.Eta Then
                                 CritVb(iSect) = eta3(iSect)
                                 If Abs(NEd) <= 0.25 * EffSection.Area() * fy / MyGamma.GammaM0 AndAlso Abs(NEd) <= 0.5 * EffSection.Hw() * EffSection.Tw * fy / MyGamma.GammaM0 Then
                                     MN_Rd_Eff = EffSection.Wply() * fy / MyGamma.GammaM0
@@ -847,7 +877,7 @@ Partial Module Mod_Calculation
                         End If
 
                         'Member checks for each segment between lateral restraints
-                        If (Not MyMember.LateralRestraints.IsContinue AndAlso Abs(MyCombinations.xSections(iSect) - MyMember.LateralRestraints.xSections(iSegment)) <= 0.000001 AndAlso iSegment < MyMember.LateralRestraints.xSections.Count - 1) OrElse (MyMember.LateralRestraints.IsContinue AndAlso iSect = MyCombinations.xSections.Count - 1) Then
+                        If (Not MyMember.LateralRestraints.IsContinue AndAlso Abs(MyCombinations.xSections(iSect) - MyMember.LateralRestraints.xSections(iSegment).x) <= 0.000001 AndAlso iSegment < MyMember.LateralRestraints.xSections.Count - 1) OrElse (MyMember.LateralRestraints.IsContinue AndAlso iSect = MyCombinations.xSections.Count - 1) Then
                             KeyPointStart = RestraintToKeyPoints(MyMember, MyCombinations, iSegment)
                             KeyPointEnd = RestraintToKeyPoints(MyMember, MyCombinations, iSegment + 1)
                             ' From here on MEdMax is the maximum over this segment only. After
@@ -887,9 +917,9 @@ Partial Module Mod_Calculation
                                     Lcr_y(iSegment) = MyMember.Length
                                 End If
                             ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
-                                Lcr_z(iSegment) = MyMember.LateralRestraints.xSections(iSegment + 1) - MyMember.LateralRestraints.xSections(iSegment)
+                                Lcr_z(iSegment) = MyMember.LateralRestraints.xSections(iSegment + 1).x - MyMember.LateralRestraints.xSections(iSegment).x
                             Else
-                                Lcr_y(iSegment) = MyMember.LateralRestraints.xSections(iSegment + 1) - MyMember.LateralRestraints.xSections(iSegment)
+                                Lcr_y(iSegment) = MyMember.LateralRestraints.xSections(iSegment + 1).x - MyMember.LateralRestraints.xSections(iSegment).x
                             End If
 
                             'Flexural buckling out of the bending plane
@@ -938,9 +968,9 @@ Partial Module Mod_Calculation
                             ' lateral-torsional buckling is not computed.
                             If MEdMax > 0.000001 Then
                                 ChiLT(iSegment) = 1.0
-                                'Lateral torsional buckling
-                                If Not MyMember.LateralRestraints.IsContinue Then
-                                    CriticalMoment(MyCombinations, MySection, KeyPointStart, KeyPointEnd, Mcr(iSegment), C1Factor(iSegment), C2Factor(iSegment), CritMomentAux(iSegment))
+                                'Lateral torsional buckling (not for CHS, SHS and square RHS)
+                                If Not MyMember.LateralRestraints.IsContinue AndAlso MySection.IsDeversement() Then
+                                    CriticalMoment(MyMember, MyCombinations, MySection, KeyPointStart, KeyPointEnd, IsMcrAnalytique(MyMember, MyCombinations), Mcr(iSegment), C1Factor(iSegment), C2Factor(iSegment), CritMomentAux(iSegment))
                                     ' W_Mod follows the class, with Weff_y for class 4. It is
                                     ' reused for lambdabar_0 below.
                                     Select Case [Class]
@@ -1424,7 +1454,7 @@ Partial Module Mod_Calculation
                             AddTitre(3, Bloc("WEBRESISTANCE"))
                             If VEdMax <= 0.000001 Then
                                 AddLigneNDC(TABW2 & Bloc("NOVERIFICATION") & " " & Bloc("BECAUSE") & ": \T60V\-Ed\= = 0")
-                            ElseIf MySection.c_tw() > 72 * epsilon / MyMember.ECFactors.Eta Then
+                            ElseIf lSectionI AndAlso MySection.c_tw() > 72 * epsilon / MyMember.ECFactors.Eta Then
                                 AddLigneNDC(TABW2 & Bloc("WEBBUCKLING") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCritCombo(6), Enum_TypeOfVariable.Length, True) & "): \T60\SG\s\-Vb,max\= \T68" & CriteriaInNDC(GovCritCombo(6)))
                                 If GovCritCombo(7) <= 0.000001 Then
                                     AddLigneNDC(TABW2 & Bloc("WEBINTERACTION") & ": \T60" & Bloc("NOVERIFICATION"))
@@ -1539,7 +1569,7 @@ Partial Module Mod_Calculation
                                 For iRow As Integer = 0 To MyCombinations.xSections.Count - 1
                                     ' Walks segments with the same matching rule as the
                                     ' checks.
-                                    If Abs(MyCombinations.xSections(iRow) - MyMember.LateralRestraints.xSections(iSegment)) <= 0.000001 AndAlso iSegment < MyMember.LateralRestraints.xSections.Count - 1 Then
+                                    If Abs(MyCombinations.xSections(iRow) - MyMember.LateralRestraints.xSections(iSegment).x) <= 0.000001 AndAlso iSegment < MyMember.LateralRestraints.xSections.Count - 1 Then
                                         InitialiseLigne(5, 1.4F)
                                         AddCellule(ColWidthsBz(0), 15, PositionTexteInCell.Centre, CStr(iSegment + 1) & " & " & CStr(iSegment + 2))
                                         AddCellule(ColWidthsBz(1), 15, PositionTexteInCell.Centre, GetStringInUnit(Lcr_z(iSegment), Enum_TypeOfVariable.Length, False))
@@ -1621,7 +1651,7 @@ Partial Module Mod_Calculation
                                 NeglectedCount = 0
                                 iSegment = 0
                                 For iRow As Integer = 0 To MyCombinations.xSections.Count - 1
-                                    If Abs(MyCombinations.xSections(iRow) - MyMember.LateralRestraints.xSections(iSegment)) <= 0.000001 AndAlso iSegment < MyMember.LateralRestraints.xSections.Count - 1 Then
+                                    If Abs(MyCombinations.xSections(iRow) - MyMember.LateralRestraints.xSections(iSegment).x) <= 0.000001 AndAlso iSegment < MyMember.LateralRestraints.xSections.Count - 1 Then
                                         InitialiseLigne(5, 1.4F)
                                         AddCellule(ColWidthsBy(0), 15, PositionTexteInCell.Centre, CStr(iSegment + 1) & " & " & CStr(iSegment + 2))
                                         AddCellule(ColWidthsBy(1), 15, PositionTexteInCell.Centre, GetStringInUnit(Lcr_y(iSegment), Enum_TypeOfVariable.Length, False))
@@ -1654,6 +1684,8 @@ Partial Module Mod_Calculation
                             AddTitre(3, Bloc("MEMBERRESISTANCE") & " - " & Bloc("LTBUCKLING"))
                             If MyMember.LateralRestraints.IsContinue Then
                                 AddLigneNDC(TABW2 & Bloc("NOVERIFICATION") & " " & Bloc("BECAUSE") & " " & Bloc("CONTINUOUS"))
+                            ElseIf Not MySection.IsDeversement() Then
+                                AddLigneNDC(TABW2 & Bloc("NOVERIFICATION"))
                             ElseIf MEdMax <= 0.000001 Then
                                 AddLigneNDC(TABW2 & Bloc("NOVERIFICATION") & " " & Bloc("BECAUSE") & ":\T60M\-Ed\= = 0")
                             ElseIf NEd < 0 AndAlso MEdEff <= 0.000001 Then
@@ -1785,7 +1817,7 @@ Partial Module Mod_Calculation
                             iSegment = 0
                             For iPos As Integer = 0 To MyCombinations.xSections.Count - 1
                                 ' Same trigger as the segment checks.
-                                If (Not MyMember.LateralRestraints.IsContinue AndAlso Abs(MyCombinations.xSections(iPos) - MyMember.LateralRestraints.xSections(iSegment)) <= 0.000001 AndAlso iSegment < MyMember.LateralRestraints.xSections.Count - 1) OrElse (MyMember.LateralRestraints.IsContinue AndAlso iPos = MyCombinations.xSections.Count - 1) Then
+                                If (Not MyMember.LateralRestraints.IsContinue AndAlso Abs(MyCombinations.xSections(iPos) - MyMember.LateralRestraints.xSections(iSegment).x) <= 0.000001 AndAlso iSegment < MyMember.LateralRestraints.xSections.Count - 1) OrElse (MyMember.LateralRestraints.IsContinue AndAlso iPos = MyCombinations.xSections.Count - 1) Then
                                     If Not MyMember.LateralRestraints.IsContinue Then
                                         AddLigneNDC("\TW2\G" & Bloc("SEGMENT") & " " & CStr(iSegment + 1) & " (" & Bloc("BETWEENRESTRAINTS") & " " & CStr(iSegment + 1) & " & " & CStr(iSegment + 2) & ")\g")
                                     End If
@@ -1928,7 +1960,7 @@ Partial Module Mod_Calculation
                     AddTitre(3, Bloc("WEBRESISTANCE"))
                     If VEdMax <= 0.000001 Then
                         AddLigneNDC(TABW2 & Bloc("NOVERIFICATION") & " (V\-Ed\= = 0)")
-                    ElseIf MySection.c_tw() > 72 * epsilon / MyMember.ECFactors.Eta Then
+                    ElseIf lSectionI AndAlso MySection.c_tw() > 72 * epsilon / MyMember.ECFactors.Eta Then
                         AddLigneNDC(TABW2 & Bloc("WEBBUCKLING") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCrit(6), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(6)).Name & "): ")
                         AddLigneNDC("\T60\SG\s\-Vb,max\= \T68" & CriteriaInNDC(GovCrit(6)))
                         SauteLigne()
@@ -2019,6 +2051,25 @@ Partial Module Mod_Calculation
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' Plastic moment of a hollow section under NEd about the member's bending axis, at the yield
+    ''' strength fyd (reduced by the caller for shear). SHS / RHS: EN 1993-1-1 (6.39) / (6.40),
+    ''' Mpl (1 - n) / (1 - 0.5 a) with a = (A - 2 b t) / A ≤ 0.5, b the wall width across the
+    ''' bending plane; CHS: the linear N-M interaction of the fire check.
+    ''' </summary>
+    Private Function MplN_HS(MyMember As cls_Member, MySection As cls_Section, fyd As Double, NEd As Double) As Double
+        Dim nRatio As Double = Abs(NEd) / (MySection.Area() * fyd)
+        Select Case MySection.TypeOfProfile
+            Case enu_TypeOfProfile.CHS_Catalogue, enu_TypeOfProfile.CHS_Dimensions
+                Return MySection.Wply() * fyd * Max(1 - nRatio, 0.0)
+            Case Else
+                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                    Return MySection.Wply() * fyd * Max(Min((1 - nRatio) / (1 - 0.5 * Min((MySection.Area() - 2 * MySection.B * MySection.t) / MySection.Area(), 0.5)), 1), 0.0)
+                End If
+                Return MySection.Wplz() * fyd * Max(Min((1 - nRatio) / (1 - 0.5 * Min((MySection.Area() - 2 * MySection.H_HS() * MySection.t) / MySection.Area(), 0.5)), 1), 0.0)
+        End Select
+    End Function
 
 #End Region
 

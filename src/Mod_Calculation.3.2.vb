@@ -16,8 +16,8 @@ Partial Module Mod_Calculation
         Dim kesi As Double
         Dim ksigma As Double
 
-        ' The yield strength is taken for the thicker of web and flange.
-        FyfTf = MySection.LimiteFy(MyMember.ECFactors.SteelStandard, Math.Max(MySection.Tw, MySection.Tf))
+        ' The yield strength is the section's, the lower of the flange and web values.
+        FyfTf = MySection.LimiteFy()
         ' fy is in kN/m². Example: fy = 355000 gives epsilon = Sqrt(0.662), about 0.814.
         epsilon = Sqrt(235000 / FyfTf)
         ' Stress ratio from the axial force. Example: N = 0 gives -1 (pure bending), and N = Area

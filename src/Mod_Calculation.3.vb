@@ -592,15 +592,15 @@ Partial Module Mod_Calculation
             ' C2·zg falls as C2·zg grows.
             Case enu_TypeOfProfile.Rolled_Catalogue, enu_TypeOfProfile.Welded_Catalogue, enu_TypeOfProfile.Welded_Dimensions
                 'Eq. 54 (DGUV 2009/3)
-                Mcr = (C1 * Math.PI ^ 2 * E * MySection.Izz) / L ^ 2 * (Math.Sqrt(MySection.Iw / MySection.Izz + L ^ 2 * GSHEAR * MySection.It / (Math.PI ^ 2 * E * MySection.Izz) + (C2 * zg) ^ 2) - C2 * zg)
+                Mcr = (C1 * Math.PI ^ 2 * EYOUNG * MySection.Izz) / L ^ 2 * (Math.Sqrt(MySection.Iw / MySection.Izz + L ^ 2 * GSHEAR * MySection.It / (Math.PI ^ 2 * EYOUNG * MySection.Izz) + (C2 * zg) ^ 2) - C2 * zg)
             Case enu_TypeOfProfile.RHS_Catalogue, enu_TypeOfProfile.RHS_Dimensions
                 If IsGreater(MySection.H_HS, MySection.B) Then 'Section rectangulaire
                     Dim Chi As Double
                     ' Chi divides the leading term and multiplies the torsion term. With Chi = 1
                     ' the tube expression reduces to the I-section one.
-                    Chi = (1 - MySection.Izz / MySection.Iyy) * (1 - GSHEAR * MySection.It / (2 * E * MySection.Iyy)) 'Eq. 59 (DGUV 2009/3)
-                    Mcr = (C1 * Math.PI ^ 2 * E * MySection.Izz) / L ^ 2 / Chi * _
-                            (Math.Sqrt(MySection.Iw / MySection.Izz + L ^ 2 * GSHEAR * MySection.It / (Math.PI ^ 2 * E * MySection.Izz) * Chi + (C2 * zg) ^ 2) - C2 * zg) 'Eq. 58 (DGUV 2009/3)
+                    Chi = (1 - MySection.Izz / MySection.Iyy) * (1 - GSHEAR * MySection.It / (2 * EYOUNG * MySection.Iyy)) 'Eq. 59 (DGUV 2009/3)
+                    Mcr = (C1 * Math.PI ^ 2 * EYOUNG * MySection.Izz) / L ^ 2 / Chi * _
+                            (Math.Sqrt(MySection.Iw / MySection.Izz + L ^ 2 * GSHEAR * MySection.It / (Math.PI ^ 2 * EYOUNG * MySection.Izz) * Chi + (C2 * zg) ^ 2) - C2 * zg) 'Eq. 58 (DGUV 2009/3)
                 End If
         End Select
 

@@ -941,6 +941,20 @@ Partial Module Mod_Calculation
     End Sub
 
     ''' <summary>
+    ''' Standard fire resistance classes valued in minutes, so that "R" and the value give R30.
+    ''' </summary>
+    Public Enum enu_Fireclass
+        r0 = 0
+        r15 = 15
+        r30 = 30
+        r60 = 60
+        r90 = 90
+        r120 = 120
+        r180 = 180
+        r240 = 240
+    End Enum
+
+    ''' <summary>
     ''' Maps a duration in minutes to the next lower standard rating, for example 45 gives r30. The
     ''' tolerances let values such as 14.999995 count as 15. Above 240.00001 the function falls
     ''' through and returns the Integer default 0.

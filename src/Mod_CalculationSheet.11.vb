@@ -24,6 +24,10 @@ Partial Module Mod_CalculationSheet
         Parameters
         TableOfContents
     End Enum
+    ' Indice du cas de charge de l'action (G = cas 0, charges permanentes), passé à coefELS
+    Private Enum Enum_TypeOfAction
+        G = 0
+    End Enum
 #End Region
 
 #Region "Variables Globales"

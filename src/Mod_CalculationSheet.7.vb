@@ -251,7 +251,7 @@ Partial Module Mod_CalculationSheet
 
                         ' The per-section table is printed only at Detail level or higher, based
                         ' on the enum ordering.
-                        If InformationMEMBER.NiveauNDC >= Enum_NiveauDetailNDC.Detail Then
+                        If InformationMEMBER.NiveauNDC >= Enum_NiveauDetailNDC.Detaillee Then
 
                             SauteLigne()
                             ' Starts a new page if the header and a few rows would not fit. For
@@ -288,7 +288,7 @@ Partial Module Mod_CalculationSheet
                                     AddCelluleFond(w(2), 15, PositionTexteInCell.Centre, "V\-y,L\= (" & tabForceUnits(indForceUnit) & ")")
                                     AddCelluleFond(w(3), 15, PositionTexteInCell.Centre, "V\-y,R\= (" & tabForceUnits(indForceUnit) & ")")
                                 End If
-                                AddCelluleFond(w(4), 15, PositionTexteInCell.Left, "M (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
+                                AddCelluleFond(w(4), 15, PositionTexteInCell.Gauche, "M (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
 
                                 ' One row per analysed section, numbered from 1; x is shown in the
                                 ' current length unit without a unit suffix.
@@ -337,7 +337,7 @@ Partial Module Mod_CalculationSheet
                                                 AddCelluleFond(w(2), 15, PositionTexteInCell.Centre, "V\-y,L\= (" & tabForceUnits(indForceUnit) & ")")
                                                 AddCelluleFond(w(3), 15, PositionTexteInCell.Centre, "V\-y,R\= (" & tabForceUnits(indForceUnit) & ")")
                                             End If
-                                            AddCelluleFond(w(4), 15, PositionTexteInCell.Left, "M (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
+                                            AddCelluleFond(w(4), 15, PositionTexteInCell.Gauche, "M (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
                                         End If
 
                                     End If
@@ -364,10 +364,10 @@ Partial Module Mod_CalculationSheet
                                 ' shears, M_z).
                                 AddCelluleFond(w(2), 15, PositionTexteInCell.Centre, "V\-z,L\= (" & tabForceUnits(indForceUnit) & ")")
                                 AddCelluleFond(w(3), 15, PositionTexteInCell.Centre, "V\-z,R\= (" & tabForceUnits(indForceUnit) & ")")
-                                AddCelluleFond(w(4), 15, PositionTexteInCell.Left, "M\-y\= (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
+                                AddCelluleFond(w(4), 15, PositionTexteInCell.Gauche, "M\-y\= (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
                                 AddCelluleFond(w(5), 15, PositionTexteInCell.Centre, "V\-y,L\= (" & tabForceUnits(indForceUnit) & ")")
                                 AddCelluleFond(w(6), 15, PositionTexteInCell.Centre, "V\-y,R\= (" & tabForceUnits(indForceUnit) & ")")
-                                AddCelluleFond(w(7), 15, PositionTexteInCell.Left, "M\-z\= (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
+                                AddCelluleFond(w(7), 15, PositionTexteInCell.Gauche, "M\-z\= (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
 
                                 ' Biaxial rows use the same dash rules as the uniaxial table,
                                 ' applied separately to VEd and VEd_zz.
@@ -423,10 +423,10 @@ Partial Module Mod_CalculationSheet
                                             AddCelluleFond(w(1), 15, PositionTexteInCell.Centre, "x (" & tabLengthUnits(indLengthUnit) & ")")
                                             AddCelluleFond(w(2), 15, PositionTexteInCell.Centre, "V\-z,L\= (" & tabForceUnits(indForceUnit) & ")")
                                             AddCelluleFond(w(3), 15, PositionTexteInCell.Centre, "V\-z,R\= (" & tabForceUnits(indForceUnit) & ")")
-                                            AddCelluleFond(w(4), 15, PositionTexteInCell.Left, "M\-y\= (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
+                                            AddCelluleFond(w(4), 15, PositionTexteInCell.Gauche, "M\-y\= (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
                                             AddCelluleFond(w(5), 15, PositionTexteInCell.Centre, "V\-y,L\= (" & tabForceUnits(indForceUnit) & ")")
                                             AddCelluleFond(w(6), 15, PositionTexteInCell.Centre, "V\-y,R\= (" & tabForceUnits(indForceUnit) & ")")
-                                            AddCelluleFond(w(7), 15, PositionTexteInCell.Left, "M\-z\= (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
+                                            AddCelluleFond(w(7), 15, PositionTexteInCell.Gauche, "M\-z\= (" & tabForceUnits(indForceUnit) & "." & tabLengthUnits(indLengthUnit) & ")")
                                         End If
 
                                     End If

@@ -25,6 +25,7 @@ Partial Friend Module Mod_CalculationSheet
     Private Const TAB01 As String = "\T40"
     Private Const TAB02 As String = "\T55"
     Private Const TAB03 As String = "\T45"
+    Private Const BSL As String = "\"
 
     Public Const RAPPORTA4 As Single = 1.4142857F
 
@@ -59,7 +60,7 @@ Partial Friend Module Mod_CalculationSheet
     ''' CreateCalculationSheet calls Clear on this list, so it must already exist before any sheet
     ''' is built.
     ''' </summary>
-    Public LinesA3CR As List(Of String)
+    Public LinesA3CR As New List(Of String)
 
 #End Region ' Common variables
 

@@ -31,8 +31,8 @@ Module Mod_LTBeamN
             ' The solver works in cm-based units, so each modulus is scaled by the force factor
             ' over the squared length factor. The same conversion runs through every value below,
             ' and Mcr is converted back at the end.
-            .E = CType(2.1 * 10 ^ 8 * kForceUnits(Enum_kUnits.cm) / kLengthUnits(Enum_kUnits.cm) ^ 2, Single)
-            .G = CType(GSHEAR * kForceUnits(Enum_kUnits.cm) / kLengthUnits(Enum_kUnits.cm) ^ 2, Single)
+            .E = CType(2.1 * 10 ^ 8 * kForceUnits(Enum_LengthUnits.cm) / kLengthUnits(Enum_LengthUnits.cm) ^ 2, Single)
+            .G = CType(GSHEAR * kForceUnits(Enum_LengthUnits.cm) / kLengthUnits(Enum_LengthUnits.cm) ^ 2, Single)
         End With
         Dim i As Integer
         With myLTB.BARRES
@@ -46,15 +46,15 @@ Module Mod_LTBeamN
             For i = 1 To .NBELEM
                 ' For example, sections at 0, 2.5 and 6 give elements of length 2.5 and 3.5,
                 ' before scaling to cm.
-                .LONGPROJ(i) = CType((MyLoadCase.xSections.Item(i) - MyLoadCase.xSections.Item(i - 1)) * kLengthUnits(Enum_kUnits.cm), Single)
+                .LONGPROJ(i) = CType((MyLoadCase.xSections.Item(i) - MyLoadCase.xSections.Item(i - 1)) * kLengthUnits(Enum_LengthUnits.cm), Single)
                 ' Every element gets the same section properties, so the member is treated as
                 ' prismatic.
-                .RYZ(i) = CType(MySection.ryz * kLengthUnits(Enum_kUnits.cm), Single)
-                .IT(i) = CType(MySection.It * kLengthUnits(Enum_kUnits.cm) ^ 4, Single)
-                .IZ(i) = CType(MySection.Izz * kLengthUnits(Enum_kUnits.cm) ^ 4, Single)
-                .IW(i) = CType(MySection.Iw * kLengthUnits(Enum_kUnits.cm) ^ 6, Single)
-                .BETAZ(i) = CType(MySection.betaz * kLengthUnits(Enum_kUnits.cm), Single)
-                .ZCG(i) = CType(MySection.zS * kLengthUnits(Enum_kUnits.cm), Single)
+                .RYZ(i) = CType(MySection.ryz * kLengthUnits(Enum_LengthUnits.cm), Single)
+                .IT(i) = CType(MySection.It * kLengthUnits(Enum_LengthUnits.cm) ^ 4, Single)
+                .IZ(i) = CType(MySection.Izz * kLengthUnits(Enum_LengthUnits.cm) ^ 4, Single)
+                .IW(i) = CType(MySection.Iw * kLengthUnits(Enum_LengthUnits.cm) ^ 6, Single)
+                .BETAZ(i) = CType(MySection.betaz * kLengthUnits(Enum_LengthUnits.cm), Single)
+                .ZCG(i) = CType(MySection.zS * kLengthUnits(Enum_LengthUnits.cm), Single)
                 ' -1 means continuous in the solver's convention, as the element header in the
                 ' data file states. All element ends are continuous for torsion, lateral rotation
                 ' and warping.
@@ -104,7 +104,7 @@ Module Mod_LTBeamN
                                         'Tous les éléments sont libres
                                     Else
                                         .RV(i) = SECTIONCONTINUE
-                                        .ZRC(i) = CType(MySection.Htotal() / 2 * kLengthUnits(Enum_kUnits.cm), Single)
+                                        .ZRC(i) = CType(MySection.Htotal() / 2 * kLengthUnits(Enum_LengthUnits.cm), Single)
                                     End If
                                 Case enu_RestrainedFlanges.Inferior
                                     If MyMember.Fire.lCalculation Then
@@ -113,7 +113,7 @@ Module Mod_LTBeamN
                                         .RV(i) = SECTIONCONTINUE
                                         ' The lower flange gets the same height with a negative
                                         ' sign.
-                                        .ZRC(i) = CType(-MySection.Htotal() / 2 * kLengthUnits(Enum_kUnits.cm), Single)
+                                        .ZRC(i) = CType(-MySection.Htotal() / 2 * kLengthUnits(Enum_LengthUnits.cm), Single)
                                     End If
                             End Select
                             ' Only the first matching restraint is applied to a node.
@@ -140,10 +140,10 @@ Module Mod_LTBeamN
                 If Math.Abs(h) > 0.00001 Then
                     .NFZ = CType(.NFZ + 1, Short)
                     ReDim Preserve .XLFZ(.NFZ), .FZ(.NFZ), .ZFZC(.NFZ)
-                    .XLFZ(.NFZ) = CType(MyLoadCase.ConcentratedLoads.Item(i).x * kLengthUnits(Enum_kUnits.cm), Single)
+                    .XLFZ(.NFZ) = CType(MyLoadCase.ConcentratedLoads.Item(i).x * kLengthUnits(Enum_LengthUnits.cm), Single)
                     ' SigneN flips the sign to match the solver's positive direction.
-                    .FZ(.NFZ) = CType(SigneN * MyLoadCase.ConcentratedLoads.Item(i).F * kForceUnits(Enum_kUnits.cm), Single)
-                    .ZFZC(.NFZ) = CType(h * kLengthUnits(Enum_kUnits.cm), Single)
+                    .FZ(.NFZ) = CType(SigneN * MyLoadCase.ConcentratedLoads.Item(i).F * kForceUnits(Enum_LengthUnits.cm), Single)
+                    .ZFZC(.NFZ) = CType(h * kLengthUnits(Enum_LengthUnits.cm), Single)
                 End If
             Next i
 
@@ -173,11 +173,11 @@ Module Mod_LTBeamN
                         ' Segment j runs between the points (j - 1)/seg and j/seg of the load. Its
                         ' intensities are interpolated linearly at those points. For example, with
                         ' seg = 10, q1 = 0 and q2 = 10, the first segment carries 0 to 1.
-                        .XLQZ1(.NQZ) = CType((MyLoadCase.DistributedLoads.Item(i).x1 + (MyLoadCase.DistributedLoads.Item(i).x2 - MyLoadCase.DistributedLoads.Item(i).x1) * (j - 1) / seg) * kLengthUnits(Enum_kUnits.cm), Single)
-                        .QZ1(.NQZ) = CType(SigneN * (MyLoadCase.DistributedLoads.Item(i).q1 + (MyLoadCase.DistributedLoads.Item(i).q2 - MyLoadCase.DistributedLoads.Item(i).q1) * (j - 1) / seg) * kForceUnits(Enum_kUnits.cm) / kLengthUnits(Enum_kUnits.cm), Single)
-                        .XLQZ2(.NQZ) = CType((MyLoadCase.DistributedLoads.Item(i).x1 + (MyLoadCase.DistributedLoads.Item(i).x2 - MyLoadCase.DistributedLoads.Item(i).x1) * j / seg) * kLengthUnits(Enum_kUnits.cm), Single)
-                        .QZ2(.NQZ) = CType(SigneN * (MyLoadCase.DistributedLoads.Item(i).q1 + (MyLoadCase.DistributedLoads.Item(i).q2 - MyLoadCase.DistributedLoads.Item(i).q1) * j / seg) * kForceUnits(Enum_kUnits.cm) / kLengthUnits(Enum_kUnits.cm), Single)
-                        .ZQZC(.NQZ) = CType(h * kLengthUnits(Enum_kUnits.cm), Single)
+                        .XLQZ1(.NQZ) = CType((MyLoadCase.DistributedLoads.Item(i).x1 + (MyLoadCase.DistributedLoads.Item(i).x2 - MyLoadCase.DistributedLoads.Item(i).x1) * (j - 1) / seg) * kLengthUnits(Enum_LengthUnits.cm), Single)
+                        .QZ1(.NQZ) = CType(SigneN * (MyLoadCase.DistributedLoads.Item(i).q1 + (MyLoadCase.DistributedLoads.Item(i).q2 - MyLoadCase.DistributedLoads.Item(i).q1) * (j - 1) / seg) * kForceUnits(Enum_LengthUnits.cm) / kLengthUnits(Enum_LengthUnits.cm), Single)
+                        .XLQZ2(.NQZ) = CType((MyLoadCase.DistributedLoads.Item(i).x1 + (MyLoadCase.DistributedLoads.Item(i).x2 - MyLoadCase.DistributedLoads.Item(i).x1) * j / seg) * kLengthUnits(Enum_LengthUnits.cm), Single)
+                        .QZ2(.NQZ) = CType(SigneN * (MyLoadCase.DistributedLoads.Item(i).q1 + (MyLoadCase.DistributedLoads.Item(i).q2 - MyLoadCase.DistributedLoads.Item(i).q1) * j / seg) * kForceUnits(Enum_LengthUnits.cm) / kLengthUnits(Enum_LengthUnits.cm), Single)
+                        .ZQZC(.NQZ) = CType(h * kLengthUnits(Enum_LengthUnits.cm), Single)
                     Next j
                 End If
             Next i
@@ -187,12 +187,12 @@ Module Mod_LTBeamN
             For i = 1 To myLTB.BARRES.NBELEM
                 ' MY1 and MY2 are the moments at the left and right ends of element i. MEd must
                 ' therefore hold at least NBELEM + 1 values, one per section.
-                .MY1(i) = CType(MyLoadCase.MEd(i - 1) * kForceUnits(Enum_kUnits.cm) * kLengthUnits(Enum_kUnits.cm), Single)
-                .MY2(i) = CType(MyLoadCase.MEd(i) * kForceUnits(Enum_kUnits.cm) * kLengthUnits(Enum_kUnits.cm), Single)
+                .MY1(i) = CType(MyLoadCase.MEd(i - 1) * kForceUnits(Enum_LengthUnits.cm) * kLengthUnits(Enum_LengthUnits.cm), Single)
+                .MY2(i) = CType(MyLoadCase.MEd(i) * kForceUnits(Enum_LengthUnits.cm) * kLengthUnits(Enum_LengthUnits.cm), Single)
                 ' Axial force is passed only when it is not suppressed and is positive. Otherwise
                 ' FN stays 0. When passed, it has the same value on every element.
                 If Not lNoAxialForce AndAlso MyLoadCase.AxialForce > 0 Then
-                    .FN(i) = CType(SigneN * MyLoadCase.AxialForce * kForceUnits(Enum_kUnits.cm), Single)
+                    .FN(i) = CType(SigneN * MyLoadCase.AxialForce * kForceUnits(Enum_LengthUnits.cm), Single)
                 End If
             Next i
             .FNBLOCKED = False
@@ -215,7 +215,7 @@ Module Mod_LTBeamN
             MuiCr = .RESULTATS.VALP(1)
             ' Mcr is the solver's maximum moment scaled by the first eigenvalue, converted back
             ' from cm units and taken as positive. MuiCr keeps the raw multiplier.
-            Mcr = Math.Abs(.RESULTATS.MOMMAXDANCM * .RESULTATS.VALP(1) / kForceUnits(Enum_kUnits.cm) / kLengthUnits(Enum_kUnits.cm))
+            Mcr = Math.Abs(.RESULTATS.MOMMAXDANCM * .RESULTATS.VALP(1) / kForceUnits(Enum_LengthUnits.cm) / kLengthUnits(Enum_LengthUnits.cm))
         End With
         solver = Nothing
 
@@ -425,6 +425,11 @@ Module Mod_LTBeamN
         ' -1 and the path collapses to just "ltbx".
         WriteToTextFile(FileName.Substring(0, FileName.LastIndexOf(".") + 1) & "ltbx", Lignes)
     End Sub
+
+    ' Les valeurs du modele sont deja en daN et cm : ecrites sans conversion ni unite.
+    Private Function GetStringInUnit(ByVal Valeur As Double) As String
+        Return Mod_Tools.GetStringInUnit(Valeur, Enum_TypeOfVariable.None, False)
+    End Function
 
     Public Function RealFormat(ByVal txt As String) As String
         ' Any comma from a comma-decimal culture is turned into a dot, so numbers are written with

@@ -111,6 +111,33 @@ Module Mod_StartUp
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mode Table : Frm_TableScreen lit FileMEMBER.INITable et traite chaque membre de la liste.
+    ''' </summary>
+    Private Sub PiloteCalculModeTable()
+        Frm_TableScreen.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Mode Table : synthese (.a3cr) d'un fichier membre, comme le mode /SYNTHESIS.
+    ''' </summary>
+    Public Sub TraitePoutreInTable(ByVal FileIn As String, ByVal FileOut As String)
+        Dim MyMember As New cls_Member
+        Dim MemberErrorCode As enu_ErrorCode
+
+        MyMember.FileName = FileIn
+        MyMember.OpenMemberFile(FileIn, False, False, MemberErrorCode)
+        If MemberErrorCode <> enu_ErrorCode.NoError Then Exit Sub
+
+        MyNote = New cls_CalculationSheet("Arial", 1.5, 3, 3)
+        Dim NiveauNDC As Enum_NiveauDetailNDC = InformationMEMBER.NiveauNDC
+        InformationMEMBER.NiveauNDC = Enum_NiveauDetailNDC.Synthese
+        CreateCalculationSheet(MyMember, True)
+        WriteToTextFile(FileOut, LinesA3CR)
+        InformationMEMBER.NiveauNDC = NiveauNDC
+        MyNote.Dispose()
+    End Sub
+
 #Region "Version ELNEVIK ou PriroNor"
 
     Private Sub VersionGarledorOuELNEVIK()
@@ -138,7 +165,7 @@ Module Mod_StartUp
 
 #End Region
 
-    Private Sub Prepare_Environnement()
+    Friend Sub Prepare_Environnement()
         ' Define the differents Directories and fill the differents files
         Dim strDirAppData As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & DirectoryMEMBER.DirectoryName
         DirectoryMEMBER.Config = strDirAppData & "\Config " & GetVersion()

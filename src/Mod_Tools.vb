@@ -355,7 +355,7 @@ Module Mod_Tools
     ''' or combined by division or product for line loads, surface loads and moments. The unit text
     ''' starts with a space and is appended only when booShowUnit is True.
     ''' </summary>
-    Public Function GetStringInUnit(ByVal Valeur As Double, ByVal Type As Enum_TypeOfVariable, ByVal booShowUnit As Boolean) As String
+    Public Function GetStringInUnit(ByVal Valeur As Double, Optional ByVal Type As Enum_TypeOfVariable = Enum_TypeOfVariable.None, Optional ByVal booShowUnit As Boolean = True) As String
         Dim lOk As Boolean = True
         Dim kUnit As Double
         Dim Unite As String

@@ -1226,6 +1226,38 @@ Public Class cls_LoadCase
 #Region "Public Functions"
 
     ''' <summary>
+    ''' Draws the axis once, then the moments and shears about the axis chosen by lMainBendingAxis.
+    ''' dCarac is the plotted height of the largest absolute value.
+    ''' </summary>
+    Public Sub DrawDiagrams(ByRef MyGr As Graphics, ByVal MyParAff As strucAffichage, ByVal yRef As Double, ByVal dCarac As Double, ByVal lShowShearForce As Boolean, ByVal lShowMoment As Boolean, ByVal lMainBendingAxis As Boolean)
+
+        ' Horizontal Axis
+        If lShowShearForce Or lShowMoment Then
+
+            Dim MyPen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
+
+            MyPen.DashStyle = Drawing2D.DashStyle.DashDot
+
+            Mod_GraphicalTools.AddLigne(MyGr, MyPen, xSections.Item(0), yRef, xSections.Item(xSections.Count - 1), yRef, MyParAff)
+
+            MyPen.Dispose()
+
+        End If
+
+        ' MOMENT RELATIVE TO yw axis
+        If lMainBendingAxis = True Then
+            ShowDiagramMoment(MyGr, MyParAff, yRef, dCarac, lShowMoment)
+
+            ShowDiagramShear(MyGr, MyParAff, yRef, dCarac, lShowShearForce)
+        Else
+            ShowDiagramMoment_zz(MyGr, MyParAff, yRef, dCarac, lShowMoment)
+
+            ShowDiagramShear_zz(MyGr, MyParAff, yRef, dCarac, lShowShearForce)
+        End If
+
+    End Sub
+
+    ''' <summary>
     ''' Reads Wmax and Wmin from the last Deflections call. An all-zero deflection returns Positive
     ''' because the first test passes. Example: Wmax 3 and Wmin -1 return All.
     ''' </summary>

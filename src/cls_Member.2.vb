@@ -32,16 +32,20 @@ Partial Public Class cls_Member
                 ByVal indCotationActived As Integer, _
                 ByVal yReference As Double, _
                  ByVal Window As Enum_Windows, _
-                 ByVal indConcentratedEnCours As Integer, _
-                 ByVal indDistributedEnCours As Integer, _
-                 ByVal lShowShearForce As Boolean, _
-                 ByVal lShowMoment As Boolean, _
-                 ByVal lLeftMomentSelected As Boolean, _
-                 ByVal lRightMomentSelected As Boolean, _
-                 ByVal lAxialForceSelected As Boolean, _
-                 ByVal lSurfaceLoadSelected As Boolean, _
-                 ByVal str_Top As String, _
-                 ByVal str_Bottom As String, ByVal lMainBendingAxis As Boolean)
+                 Optional ByVal indConcentratedEnCours As Integer = -1, _
+                 Optional ByVal indDistributedEnCours As Integer = -1, _
+                 Optional ByVal lShowShearForce As Boolean = False, _
+                 Optional ByVal lShowMoment As Boolean = False, _
+                 Optional ByVal lLeftMomentSelected As Boolean = False, _
+                 Optional ByVal lRightMomentSelected As Boolean = False, _
+                 Optional ByVal lAxialForceSelected As Boolean = False, _
+                 Optional ByVal lSurfaceLoadSelected As Boolean = False, _
+                 Optional ByVal str_Top As String = "", _
+                 Optional ByVal str_Bottom As String = "", Optional ByVal ViewAxis As Enum_BendingAxis = Enum_BendingAxis.yy)
+
+        ' Vue demandée suivant yy (axe principal), ou suivant zz. Une barre acier fléchie suivant zz
+        ' garde ses charges dans les listes principales.
+        Dim lMainBendingAxis As Boolean = (ViewAxis <> Enum_BendingAxis.zz) OrElse (ElementType = Enum_ElementTypes.Steel AndAlso BendingAxis = Enum_BendingAxis.zz)
 
         Dim htSection, th, tmp, ft, CoeffCotationHauteurCharge, yref, yRefLoads, x, y As Double
         Dim xMin, xMax, yMin, yMax As Single
@@ -157,7 +161,7 @@ Partial Public Class cls_Member
         ' Steel members are always drawn from their own bending axis. For other members, when the
         ' minor axis is shown the yy and zz views are swapped.
         If ElementType = Enum_ElementTypes.Steel Then
-            If Me.BendingAxis = Enum_BendingAxis.yy Then
+            If Me.BendingAxis <> Enum_BendingAxis.zz Then
                 DrawMemberWithoutFlanges(MyGr, MyBrushContour, MyParAff, yReference)
                 DrawFlanges(MyGr, MyBrushContour, MyParAff, yReference)
             Else
@@ -165,14 +169,14 @@ Partial Public Class cls_Member
             End If
         Else
             If lMainBendingAxis Then
-                If Me.BendingAxis = Enum_BendingAxis.yy Then
+                If Me.BendingAxis <> Enum_BendingAxis.zz Then
                     DrawMemberWithoutFlanges(MyGr, MyBrushContour, MyParAff, yReference)
                     DrawFlanges(MyGr, MyBrushContour, MyParAff, yReference)
                 Else
                     DrawMemberZZ(MyGr, MyBrushContour, MyParAff, yReference)
                 End If
             Else
-                If Me.BendingAxis = Enum_BendingAxis.yy Then
+                If Me.BendingAxis <> Enum_BendingAxis.zz Then
                     DrawMemberZZ(MyGr, MyBrushContour, MyParAff, yReference)
                 Else
                     DrawMemberWithoutFlanges(MyGr, MyBrushContour, MyParAff, yReference)
@@ -205,7 +209,7 @@ Partial Public Class cls_Member
                 ' A continuous restraint is shown as red flanges for yy members, or as a red bar
                 ' of flange thickness across mid-height otherwise.
                 If .IsContinue Then
-                    If Me.BendingAxis = Enum_BendingAxis.yy Then
+                    If Me.BendingAxis <> Enum_BendingAxis.zz Then
                         DrawFlanges(MyGr, restraintBrush, MyParAff, yReference)
                     Else
                         AddRectanglePlein(MyGr, restraintBrush, New Pen(Color.Black), 0, yReference + Section.Ht / 2 + Section.Tf / 2, Length, yReference + Section.Ht / 2 - Section.Tf / 2, MyParAff, True, True)
@@ -214,13 +218,13 @@ Partial Public Class cls_Member
                 Else
                     y = yReference + Section.Ht / 2
                     For idxSect As Integer = 0 To .nbRestraints - 1
-                        If Me.BendingAxis = Enum_BendingAxis.yy Then
+                        If Me.BendingAxis <> Enum_BendingAxis.zz Then
                             ' Discrete restraints are circles of flange-thickness diameter: on
                             ' both flanges for yy, at mid-height otherwise.
-                            AddCerclePlein(MyGr, restraintBrush, .xSections(idxSect), yReference + Section.Tf / 2, Section.Tf, MyParAff, True)
-                            AddCerclePlein(MyGr, restraintBrush, .xSections(idxSect), yReference + Section.Ht - Section.Tf / 2, Section.Tf, MyParAff, True)
+                            AddCerclePlein(MyGr, restraintBrush, .xSections(idxSect).x, yReference + Section.Tf / 2, Section.Tf, MyParAff, True)
+                            AddCerclePlein(MyGr, restraintBrush, .xSections(idxSect).x, yReference + Section.Ht - Section.Tf / 2, Section.Tf, MyParAff, True)
                         Else
-                            AddCerclePlein(MyGr, restraintBrush, .xSections(idxSect), yReference + Section.Ht / 2, Section.Tf, MyParAff, True)
+                            AddCerclePlein(MyGr, restraintBrush, .xSections(idxSect).x, yReference + Section.Ht / 2, Section.Tf, MyParAff, True)
                         End If
 
                         ' The first and last restraints get no marker, number or dimension here.
@@ -228,7 +232,7 @@ Partial Public Class cls_Member
                         ' span is added after the loop.
                         If idxSect > 0 AndAlso idxSect < .nbRestraints - 1 Then
                             If Window = Enum_Windows.Restraints Then
-                                x = .xSections(idxSect)
+                                x = .xSections(idxSect).x
                                 AddLigne(MyGr, MyPenContour, x, yReference + Section.Tf, x, yReference + Section.Ht - Section.Tf, MyParAff)
 
 
@@ -247,9 +251,9 @@ Partial Public Class cls_Member
                                 ' A dimension that is found but not activated uses the active pen.
                                 ' The others keep the inactive pen.
                                 If indCotationFound = idxSect AndAlso indCotationActived <> idxSect Then
-                                    AddCotation(MyGr, MyPenActiveDimension, MyPenBrushActiveDimension, MyParAff, .xSections(idxSect - 1), .xSections(idxSect), yref, yref, -1.5 * d / MyParAff.CRed, False, enu_DirectionCotation.Horizontal)
+                                    AddCotation(MyGr, MyPenActiveDimension, MyPenBrushActiveDimension, MyParAff, .xSections(idxSect - 1).x, .xSections(idxSect).x, yref, yref, -1.5 * d / MyParAff.CRed, False, enu_DirectionCotation.Horizontal)
                                 ElseIf .nbRestraints > 2 Then
-                                    AddCotation(MyGr, MyPenInactiveDimension, MyPenBrushInactiveDimension, MyParAff, .xSections(idxSect - 1), .xSections(idxSect), yref, yref, -1.5 * d / MyParAff.CRed, False, enu_DirectionCotation.Horizontal)
+                                    AddCotation(MyGr, MyPenInactiveDimension, MyPenBrushInactiveDimension, MyParAff, .xSections(idxSect - 1).x, .xSections(idxSect).x, yref, yref, -1.5 * d / MyParAff.CRed, False, enu_DirectionCotation.Horizontal)
                                 End If
                             End If
                         End If
@@ -260,7 +264,7 @@ Partial Public Class cls_Member
                             ' This adds the span between the last two restraints, which the loop
                             ' never reaches. For example, with 4 restraints the loop draws 0–1 and
                             ' 1–2, and this draws 2–3.
-                            AddCotation(MyGr, MyPenInactiveDimension, MyPenBrushInactiveDimension, MyParAff, .xSections(.nbRestraints - 2), .xSections(.nbRestraints - 1), yref, yref, -1.5 * d / MyParAff.CRed, False, enu_DirectionCotation.Horizontal)
+                            AddCotation(MyGr, MyPenInactiveDimension, MyPenBrushInactiveDimension, MyParAff, .xSections(.nbRestraints - 2).x, .xSections(.nbRestraints - 1).x, yref, yref, -1.5 * d / MyParAff.CRed, False, enu_DirectionCotation.Horizontal)
                         End If
                     End If
 
@@ -270,9 +274,9 @@ Partial Public Class cls_Member
                                 ' The active restraint is dimensioned from the member start, just
                                 ' above its top. indRestraintActived indexes xSections directly,
                                 ' so it must be below nbRestraints.
-                                AddCotation(MyGr, MyPenActiveDimension, MyPenBrushActiveDimension, MyParAff, 0, .xSections(indRestraintActived), yReference + Section.Ht, yReference + Section.Ht, +d / MyParAff.CRed, False, enu_DirectionCotation.Horizontal)
+                                AddCotation(MyGr, MyPenActiveDimension, MyPenBrushActiveDimension, MyParAff, 0, .xSections(indRestraintActived).x, yReference + Section.Ht, yReference + Section.Ht, +d / MyParAff.CRed, False, enu_DirectionCotation.Horizontal)
                             Else
-                                AddCotation(MyGr, MyPenInactiveDimension, MyPenBrushInactiveDimension, MyParAff, 0, .xSections(indRestraintActived), yReference + Section.Ht, yReference + Section.Ht, +d / MyParAff.CRed, False, enu_DirectionCotation.Horizontal)
+                                AddCotation(MyGr, MyPenInactiveDimension, MyPenBrushInactiveDimension, MyParAff, 0, .xSections(indRestraintActived).x, yReference + Section.Ht, yReference + Section.Ht, +d / MyParAff.CRed, False, enu_DirectionCotation.Horizontal)
                             End If
                         End If
                     End If

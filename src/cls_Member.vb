@@ -8,8 +8,11 @@ Partial Public Class cls_Member
     ''' later blocks. Members already assigned before a failure (Title, UserName, Length, load cases
     ''' and so on) keep their new values, so a rejected file can leave the object partly updated.
     ''' </summary>
-    Public Sub OpenMemberFile(ByVal FileName As String, ByRef lDataIsValid As Boolean)
+    Public Sub OpenMemberFile(ByVal FileName As String, ByVal lShowMessages As Boolean, ByVal lTable As Boolean, ByRef ErrorCode As enu_ErrorCode)
 
+        ' lShowMessages : messages à l'écran (False en mode batch). lTable : False chez tous les
+        ' appelants. Le résultat est rendu dans ErrorCode.
+        Dim lDataIsValid As Boolean
         Dim I As Integer
         Dim J As Integer
         Dim aDoubleDictionary As New Dictionary(Of String, String)
@@ -82,7 +85,7 @@ Partial Public Class cls_Member
             ' steel members.
             If Version >= VERSIONS(6) Then
                 Try
-                    lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("ELEMENTTYPE"), True, True, 0, True, True, 2, True, ElementType) = 0)
+                    lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("ELEMENTTYPE"), True, True, 0, True, True, 4, True, ElementType) = 0)
                 Catch ex As Exception
                     lDataIsValid = False
                 End Try
@@ -113,14 +116,24 @@ Partial Public Class cls_Member
             If ElementType = Enum_ElementTypes.Steel Then
                 Try
                     lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("TYPEOFSUPPORT"), True, True, 0, True, True, 1, True, TypeOfSupport) = 0 AndAlso _
-                                    ValideSaisieTextBox(aDoubleDictionary("BENDINGAXE"), True, True, 0, True, True, 1, True, BendingAxis) = 0)
+                                    ValideSaisieTextBox(aDoubleDictionary("BENDINGAXE"), True, True, 0, True, True, 2, True, BendingAxis) = 0)
                 Catch ex As Exception
                     lDataIsValid = False
                 End Try
             Else
                 TypeOfSupport = Enum_TypeOfSupport.SimplySupported
-                BendingAxis = Enum_BendingAxis.yy
+                BendingAxis = Enum_BendingAxis.BiAxial
             End If
+        End If
+
+        ' Famille de la section (I, CHS, SHS, RHS) et longueur de flambement, absentes des fichiers
+        ' plus anciens : la barre garde alors ses valeurs.
+        If lDataIsValid AndAlso aDoubleDictionary.ContainsKey("PROFILETYPE") Then
+            lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("PROFILETYPE"), True, True, 0, True, True, 8, True, valInteger) = 0)
+            If lDataIsValid Then Section.TypeOfProfile = valInteger
+        End If
+        If lDataIsValid AndAlso aDoubleDictionary.ContainsKey("BUCKLINGLENGTH") Then
+            lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("BUCKLINGLENGTH"), True, True, 0, False, False, 0, False, BucklingLength) = 0)
         End If
 
         '#EUROCODES ----------------------------------------------------------------------------------------
@@ -162,6 +175,12 @@ Partial Public Class cls_Member
                     End If
                 End If
 
+                If lDataIsValid AndAlso aDoubleDictionary.ContainsKey("MAX2VARIABLES") Then
+                    lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("MAX2VARIABLES"), True, True, 0, True, True, 1, True, valInteger) = 0 AndAlso _
+                                    ValideSaisieTextBox(aDoubleDictionary("LTBANALYSIS"), True, True, 0, True, True, 1, True, ECFactors.LTBAnslysis) = 0)
+                    If lDataIsValid Then ECFactors.lMax2Variables = (valInteger = 1)
+                End If
+
             Catch ex As Exception
                 lDataIsValid = False
             End Try
@@ -176,7 +195,7 @@ Partial Public Class cls_Member
                     ' rejected file. The same holds for every block below.
                     lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("NBPRS"), True, True, 0, False, False, -1, True, NBPRS) = 0)
 
-                    SPRS = New cls_Section
+                    SPRS = New cls_Section(enu_TypeOfProfile.Welded_Dimensions)
 
                     If lDataIsValid Then
                         ' The catalogue is cleared only after NBPRS has passed. If an entry fails,
@@ -221,7 +240,7 @@ Partial Public Class cls_Member
                         CompositeSection.Section.Gamme = aDoubleDictionary("PROFILE GAMME")
                         CompositeSection.Section.Etiquette = aDoubleDictionary("PROFILE LABEL")
 
-                        lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("PROFILE TYPE"), True, True, 0, True, True, 2, True, CompositeSection.Section.TypeOfProfile) = 0)
+                        lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("PROFILE TYPE"), True, True, 0, True, True, 8, True, CompositeSection.Section.TypeOfProfile) = 0)
 
                         lProfileNotFound = False
 
@@ -245,6 +264,7 @@ Partial Public Class cls_Member
                                 End If
                             ElseIf Catalogue.ContainsKey(CompositeSection.Section.Gamme) AndAlso Catalogue(CompositeSection.Section.Gamme).ContainsKey(CompositeSection.Section.Etiquette) Then
                                 CompositeSection.Section.TransfertFromCatalogue()
+                            ElseIf FindProfile(aDoubleDictionary, "PROFILE", CompositeSection.Section) Then
                             Else
                                 lProfileNotFound = True
                             End If
@@ -279,11 +299,8 @@ Partial Public Class cls_Member
                             ' is used instead.
                             If Not lProfileNotFound Then
                                 If lDataIsValid Then
-                                    lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("PROFILE GRADE"), True, True, 0, True, True, 3, True, CompositeSection.Section.indNuance) = 0 AndAlso _
-                                                    ValideSaisieTextBox(aDoubleDictionary("PROFILE HISTAR"), True, True, 0, True, True, 1, True, valDouble) = 0)
+                                    lDataIsValid = ReadSteel(aDoubleDictionary, "PROFILE", CompositeSection.Section)
                                 End If
-                                ' valDouble still holds the HISTAR value validated just above.
-                                If lDataIsValid Then CompositeSection.Section.IsHiStar = (CInt(valDouble) = 1)
 
                                 ' LONGDIAMETER is bounded by the first and last of
                                 ' LongDiameters(0..9).
@@ -368,7 +385,30 @@ Partial Public Class cls_Member
                                 ' The lower bound for csy comes from Cnom indexed by structural
                                 ' class, exposure class and longitudinal bar index. All three must
                                 ' therefore be read before this line.
-                                If lDataIsValid Then lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("CSY"), True, True, Cnom(CompositeSection.StructuralClass, CompositeSection.ExposureClass, CompositeSection.ind_dLongBars), False, False, -1, False, CompositeSection.csy) = 0)
+                                ' Poteaux circulaires et profils creux remplis : diamètre, enrobage et
+                                ' barres du béton circulaire, et le profil creux extérieur.
+                                Dim lEncased As Boolean = (ElementType = Enum_ElementTypes.FullyEncased OrElse ElementType = Enum_ElementTypes.PartiallyEncased)
+                                If lDataIsValid AndAlso Not lEncased Then
+                                    lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("CSC"), True, True, 0, False, False, -1, False, CompositeSection.csc) = 0 AndAlso _
+                                                    ValideSaisieTextBox(aDoubleDictionary("NBBARSCIRC"), True, True, 0, False, False, -1, True, CompositeSection.nbBarsCirculaire) = 0 AndAlso _
+                                                    ValideSaisieTextBox(aDoubleDictionary("BARSONAXIS"), True, True, 0, True, True, 1, True, valInteger) = 0)
+                                    If lDataIsValid Then CompositeSection.lBarsOnAxis = (valInteger = 1)
+                                    If lDataIsValid Then lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("CONFINEMENT"), True, True, 0, True, True, 1, True, valInteger) = 0)
+                                    If lDataIsValid Then CompositeSection.lConfinementCHS = (valInteger = 1)
+                                    If lDataIsValid AndAlso ElementType = Enum_ElementTypes.Circular_I Then
+                                        lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("DEXTCIRC"), True, False, 0, False, False, -1, False, CompositeSection.DextPoteauCirculaire) = 0)
+                                    End If
+                                    If lDataIsValid AndAlso ElementType = Enum_ElementTypes.CHS_I Then
+                                        CompositeSection.CHS_Exterior.Gamme = aDoubleDictionary("CHS GAMME")
+                                        CompositeSection.CHS_Exterior.Etiquette = aDoubleDictionary("CHS LABEL")
+                                        lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("CHS TYPE"), True, True, 3, True, True, 4, True, CompositeSection.CHS_Exterior.TypeOfProfile) = 0)
+                                        lDataIsValid = lDataIsValid AndAlso FindProfile(aDoubleDictionary, "CHS", CompositeSection.CHS_Exterior) AndAlso _
+                                                       ReadSteel(aDoubleDictionary, "CHS", CompositeSection.CHS_Exterior)
+                                    End If
+                                    If lDataIsValid Then CompositeSection.MAJ_PositionBarresCirculaire()
+                                End If
+
+                                If lDataIsValid AndAlso lEncased Then lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("CSY"), True, True, Cnom(CompositeSection.StructuralClass, CompositeSection.ExposureClass, CompositeSection.ind_dLongBars), False, False, -1, False, CompositeSection.csy) = 0)
 
                                 If lDataIsValid AndAlso ElementType = Enum_ElementTypes.FullyEncased Then
                                     ' Lower bound for csz: max(Cnom + transverse diameter +
@@ -425,7 +465,7 @@ Partial Public Class cls_Member
                                     CompositeSection.bc = CompositeSection.Section.Bf
                                 End If
 
-                                If lDataIsValid Then
+                                If lDataIsValid AndAlso lEncased Then
                                     ' Both counts have a lower bound of 2. The upper bounds come
                                     ' from nbLayersMax() and nbBarsMax(), which are called only
                                     ' after covers, hc and bc have been set.
@@ -439,7 +479,7 @@ Partial Public Class cls_Member
                                     End If
                                 End If
 
-                                If lDataIsValid Then
+                                If lDataIsValid AndAlso lEncased Then
                                     CompositeSection.z0.Clear()
                                     CompositeSection.z0.Add(CompositeSection.z1)
 
@@ -461,7 +501,7 @@ Partial Public Class cls_Member
                                     lDataIsValid = (lDataIsValid AndAlso CompositeSection.CheckLayersPosition AndAlso CompositeSection.CheckLayersSymmetry)
                                 End If
 
-                                If lDataIsValid Then
+                                If lDataIsValid AndAlso lEncased Then
                                     CompositeSection.y0.Clear()
                                     CompositeSection.y0.Add(CompositeSection.y1)
 
@@ -523,7 +563,7 @@ Partial Public Class cls_Member
                                 End Try
 
                                 aMsg3 = aMsg3 & " : " & CompositeSection.Section.Etiquette & "." & vbCrLf & aMsg4
-                                MsgBox(aMsg3, MsgBoxStyle.Information, InformationMEMBER.SoftwareName)
+                                If lShowMessages Then MsgBox(aMsg3, MsgBoxStyle.Information, InformationMEMBER.SoftwareName)
 
                                 ' The section is replaced by a new cls_CompositeSection for the
                                 ' current ElementType, discarding the gamme, label and type read
@@ -548,22 +588,28 @@ Partial Public Class cls_Member
 
                     ' Discrete restraints need between 2 and 10 positions, each within 0 to
                     ' Length.
-                    If lDataIsValid AndAlso Not LateralRestraints.IsContinue Then
-                        lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("NBRESTRAINTS"), True, True, 2, True, True, 10, True, LateralRestraints.nbRestraints) = 0)
+                    ' The positions are kept with a continuous restraint as well, when the file has them.
+                    If lDataIsValid AndAlso (Not LateralRestraints.IsContinue OrElse aDoubleDictionary.ContainsKey("NBRESTRAINTS")) Then
+                        lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("NBRESTRAINTS"), True, True, 2, True, True, 11, True, LateralRestraints.nbRestraints) = 0)
 
-                        If lDataIsValid AndAlso Not LateralRestraints.IsContinue Then
+                        If lDataIsValid Then
                             LateralRestraints.xSections.Clear()
                             For I = 0 To LateralRestraints.nbRestraints - 1
                                 lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("RESTRAINT " & I + 1), True, True, 0, True, True, Length, False, valDouble) = 0)
+                                ' Restrained flanges, Both when the file has none.
+                                valInteger = enu_RestrainedFlanges.Both
+                                If lDataIsValid AndAlso aDoubleDictionary.ContainsKey("RESTRAINT " & I + 1 & " FLANGES") Then
+                                    lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("RESTRAINT " & I + 1 & " FLANGES"), True, True, 0, True, True, 3, True, valInteger) = 0)
+                                End If
                                 If lDataIsValid Then
-                                    LateralRestraints.xSections.Add(valDouble)
+                                    LateralRestraints.xSections.Add(New cls_PunctualRestraint(valDouble, valInteger))
                                     ' AndAlso binds tighter than Or, so this reads (I > 0 AndAlso
                                     ' x(I) < x(I-1)) Or x(I) < 0 Or x(I) > Length. At I = 0 the
                                     ' previous-position lookup is never evaluated. Equal
                                     ' neighbouring positions are accepted; only a decreasing
                                     ' sequence is rejected.
-                                    If I > 0 AndAlso LateralRestraints.xSections(I) < LateralRestraints.xSections(I - 1) Or _
-                                       LateralRestraints.xSections(I) < 0 Or LateralRestraints.xSections(I) > Length Then
+                                    If I > 0 AndAlso LateralRestraints.xSections(I).x < LateralRestraints.xSections(I - 1).x Or _
+                                       LateralRestraints.xSections(I).x < 0 Or LateralRestraints.xSections(I).x > Length Then
                                         lDataIsValid = False
                                     End If
                                 End If
@@ -580,8 +626,9 @@ Partial Public Class cls_Member
                 ' Composite members get exactly two restraint positions, at 0 and at Length.
                 LateralRestraints.IsContinue = False
                 LateralRestraints.xSections.Clear()
-                LateralRestraints.xSections.Add(0)
-                LateralRestraints.xSections.Add(Length)
+                LateralRestraints.xSections.Add(New cls_PunctualRestraint(0, enu_RestrainedFlanges.Both))
+                LateralRestraints.xSections.Add(New cls_PunctualRestraint(Length, enu_RestrainedFlanges.Both))
+                LateralRestraints.nbRestraints = 2
             End If
         End If
 
@@ -624,6 +671,8 @@ Partial Public Class cls_Member
                                     ' X.
                                     aLoadCase.ConcentratedLoads.Add(New cls_ConcentratedLoads(RealNumberFormat(aDoubleDictionary("LC " & I + 1 & " CONCENTRATED " & J + 1 & " F")), _
                                                                                               RealNumberFormat(aDoubleDictionary("LC " & I + 1 & " CONCENTRATED " & J + 1 & " X"))))
+                                    ' Point d'application de la charge, semelle supérieure quand le fichier n'en a pas.
+                                    If aDoubleDictionary.ContainsKey("LC " & I + 1 & " CONCENTRATED " & J + 1 & " POINT") AndAlso IsNumeric(aDoubleDictionary("LC " & I + 1 & " CONCENTRATED " & J + 1 & " POINT")) Then aLoadCase.ConcentratedLoads(J).LoadApplicationPoint = CInt(aDoubleDictionary("LC " & I + 1 & " CONCENTRATED " & J + 1 & " POINT"))
                                 Next
                             End If
                         End If
@@ -647,6 +696,8 @@ Partial Public Class cls_Member
                                                                                             RealNumberFormat(aDoubleDictionary("LC " & I + 1 & " DISTRIBUTED " & J + 1 & " Q1")), _
                                                                                             RealNumberFormat(aDoubleDictionary("LC " & I + 1 & " DISTRIBUTED " & J + 1 & " X2")), _
                                                                                             RealNumberFormat(aDoubleDictionary("LC " & I + 1 & " DISTRIBUTED " & J + 1 & " Q2"))))
+                                    ' Point d'application de la charge, semelle supérieure quand le fichier n'en a pas.
+                                    If aDoubleDictionary.ContainsKey("LC " & I + 1 & " DISTRIBUTED " & J + 1 & " POINT") AndAlso IsNumeric(aDoubleDictionary("LC " & I + 1 & " DISTRIBUTED " & J + 1 & " POINT")) Then aLoadCase.DistributedLoads(J).LoadApplicationPoint = CInt(aDoubleDictionary("LC " & I + 1 & " DISTRIBUTED " & J + 1 & " POINT"))
                                 Next
                             End If
 
@@ -666,7 +717,7 @@ Partial Public Class cls_Member
                         End If
                         ' Load components about zz exist only for composite members in files from
                         ' VERSIONS(6) onward.
-                        If lDataIsValid AndAlso ElementType <> Enum_ElementTypes.Steel AndAlso Version >= VERSIONS(6) Then
+                        If lDataIsValid AndAlso (ElementType <> Enum_ElementTypes.Steel OrElse BendingAxis = Enum_BendingAxis.BiAxial) AndAlso Version >= VERSIONS(6) Then
                             aLoadCase.ConcentratedLoads_zz.Clear()
                             lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("LC " & I + 1 & " NBCONCENTRATED_ZZ"), True, True, 0, False, False, 0, True, valDouble) = 0)
 
@@ -678,12 +729,14 @@ Partial Public Class cls_Member
                                     If Not lDataIsValid Then Exit For
                                     aLoadCase.ConcentratedLoads_zz.Add(New cls_ConcentratedLoads(RealNumberFormat(aDoubleDictionary("LC " & I + 1 & " CONCENTRATED_ZZ " & J + 1 & " F")), _
                                                                                                  RealNumberFormat(aDoubleDictionary("LC " & I + 1 & " CONCENTRATED_ZZ " & J + 1 & " X"))))
+                                    ' Point d'application de la charge, semelle supérieure quand le fichier n'en a pas.
+                                    If aDoubleDictionary.ContainsKey("LC " & I + 1 & " CONCENTRATED_ZZ " & J + 1 & " POINT") AndAlso IsNumeric(aDoubleDictionary("LC " & I + 1 & " CONCENTRATED_ZZ " & J + 1 & " POINT")) Then aLoadCase.ConcentratedLoads_zz(J).LoadApplicationPoint = CInt(aDoubleDictionary("LC " & I + 1 & " CONCENTRATED_ZZ " & J + 1 & " POINT"))
                                 Next
                             End If
                         End If
 
                         'Distributed loads
-                        If lDataIsValid AndAlso ElementType <> Enum_ElementTypes.Steel AndAlso Version >= VERSIONS(6) Then
+                        If lDataIsValid AndAlso (ElementType <> Enum_ElementTypes.Steel OrElse BendingAxis = Enum_BendingAxis.BiAxial) AndAlso Version >= VERSIONS(6) Then
                             aLoadCase.DistributedLoads_zz.Clear()
                             lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("LC " & I + 1 & " NBDISTRIBUTED_ZZ"), True, True, 0, False, False, 0, True, valDouble) = 0)
 
@@ -699,11 +752,13 @@ Partial Public Class cls_Member
                                                                                                RealNumberFormat(aDoubleDictionary("LC " & I + 1 & " DISTRIBUTED_ZZ " & J + 1 & " Q1")), _
                                                                                                RealNumberFormat(aDoubleDictionary("LC " & I + 1 & " DISTRIBUTED_ZZ " & J + 1 & " X2")), _
                                                                                                RealNumberFormat(aDoubleDictionary("LC " & I + 1 & " DISTRIBUTED_ZZ " & J + 1 & " Q2"))))
+                                    ' Point d'application de la charge, semelle supérieure quand le fichier n'en a pas.
+                                    If aDoubleDictionary.ContainsKey("LC " & I + 1 & " DISTRIBUTED_ZZ " & J + 1 & " POINT") AndAlso IsNumeric(aDoubleDictionary("LC " & I + 1 & " DISTRIBUTED_ZZ " & J + 1 & " POINT")) Then aLoadCase.DistributedLoads_zz(J).LoadApplicationPoint = CInt(aDoubleDictionary("LC " & I + 1 & " DISTRIBUTED_ZZ " & J + 1 & " POINT"))
                                 Next
                             End If
                         End If
 
-                        If lDataIsValid AndAlso ElementType <> Enum_ElementTypes.Steel AndAlso Version >= VERSIONS(6) Then
+                        If lDataIsValid AndAlso (ElementType <> Enum_ElementTypes.Steel OrElse BendingAxis = Enum_BendingAxis.BiAxial) AndAlso Version >= VERSIONS(6) Then
                             If TypeOfSupport = Enum_TypeOfSupport.SimplySupported Then
                                 lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("LC " & I + 1 & " LEFTMOMENT_ZZ"), False, False, 0, False, False, 0, False, aLoadCase.EndMoments_zz(0)) = 0)
                             End If
@@ -809,6 +864,18 @@ Partial Public Class cls_Member
                                 End If
                             End If
                         End If
+                        ' Produit générique ou commercial, et profilé galvanisé, absents des fichiers
+                        ' plus anciens.
+                        If lDataIsValid AndAlso aDoubleDictionary.ContainsKey("PRODUCTTYPE") Then
+                            lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("PRODUCTTYPE"), True, True, 0, True, True, 1, True, .TypeFireProduct) = 0 AndAlso _
+                                            ValideSaisieTextBox(aDoubleDictionary("GALVANIZED"), True, True, 0, True, True, 1, True, valInteger) = 0)
+                            If lDataIsValid Then .lGalvanizedSteelProfile = (valInteger = 1)
+                            If lDataIsValid AndAlso .TypeFireProduct = Enum_TypeFireProduct.Commercial Then
+                                .CommercialProduct.Name = aDoubleDictionary("COMMERCIAL NAME")
+                                .CommercialProduct.Company = aDoubleDictionary("COMMERCIAL COMPANY")
+                                .CommercialProduct.CompanyWebsite = aDoubleDictionary("COMMERCIAL WEBSITE")
+                            End If
+                        End If
                     End With
                 Catch ex As Exception
                     lDataIsValid = False
@@ -817,7 +884,7 @@ Partial Public Class cls_Member
         End If
 
         If lDataIsValid AndAlso Version >= VERSIONS(6) AndAlso Fire.lCalculation AndAlso _
-                ElementType = Enum_ElementTypes.Steel Then
+                ElementType = Enum_ElementTypes.Steel AndAlso Fire.TypeFireProduct = Enum_TypeFireProduct.Generic Then
 
             ' A broken protection-material block does not reject the file. It only switches the
             ' fire calculation off, which also stops the material from being registered at the
@@ -828,9 +895,9 @@ Partial Public Class cls_Member
             aDoubleLine.CreationBloc(aDoubleDictionary)
 
             Try
-                Fire.Material = New cls_ProtectionMaterial
+                Fire.GenericMaterial = New cls_GenericMaterial
 
-                With Fire.Material
+                With Fire.GenericMaterial
                     .Name = aDoubleDictionary("NAME")
 
                     lProtectionMaterial = (ValideSaisieTextBox(aDoubleDictionary("EMIN"), True, False, 0, False, False, 0, False, .ThicknessMin) = 0 AndAlso _
@@ -941,6 +1008,7 @@ Partial Public Class cls_Member
                         If lDataIsValid Then
                             aComb.IsChecked = (CInt(aDoubleDictionary("ULS " & I + 1 & " CHECKED")) = 1)
                             aComb.IsAutoGenerated = (CInt(aDoubleDictionary("ULS " & I + 1 & " AUTO")) = 1)
+                            If aDoubleDictionary.ContainsKey("ULS " & I + 1 & " SELECTED") Then aComb.IsSelected = (aDoubleDictionary("ULS " & I + 1 & " SELECTED") = "1")
                             ReDim aComb.Coefficients(nbLoadCases - 1)
                             For J = 0 To nbLoadCases - 1
                                 lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("ULS " & I + 1 & " COEF " & J + 1), True, True, 0, True, True, 2, False, aComb.Coefficients(J)) = 0)
@@ -970,6 +1038,7 @@ Partial Public Class cls_Member
                         If lDataIsValid Then
                             aComb.IsChecked = (CInt(aDoubleDictionary("SLS " & I + 1 & " CHECKED")) = 1)
                             aComb.IsAutoGenerated = (CInt(aDoubleDictionary("SLS " & I + 1 & " AUTO")) = 1)
+                            If aDoubleDictionary.ContainsKey("SLS " & I + 1 & " SELECTED") Then aComb.IsSelected = (aDoubleDictionary("SLS " & I + 1 & " SELECTED") = "1")
                             ReDim aComb.Coefficients(nbLoadCases - 1)
                             For J = 0 To nbLoadCases - 1
                                 lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("SLS " & I + 1 & " COEF " & J + 1), True, True, 0, True, True, 2, False, aComb.Coefficients(J)) = 0)
@@ -999,6 +1068,7 @@ Partial Public Class cls_Member
                                 If lDataIsValid Then
                                     aComb.IsChecked = (CInt(aDoubleDictionary("FIRE " & I + 1 & " CHECKED")) = 1)
                                     aComb.IsAutoGenerated = (CInt(aDoubleDictionary("FIRE " & I + 1 & " AUTO")) = 1)
+                            If aDoubleDictionary.ContainsKey("FIRE " & I + 1 & " SELECTED") Then aComb.IsSelected = (aDoubleDictionary("FIRE " & I + 1 & " SELECTED") = "1")
                                     ReDim aComb.Coefficients(nbLoadCases - 1)
                                     For J = 0 To nbLoadCases - 1
                                         lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("FIRE " & I + 1 & " COEF " & J + 1), True, True, 0, True, True, 2, False, aComb.Coefficients(J)) = 0)
@@ -1025,7 +1095,7 @@ Partial Public Class cls_Member
                 aDoubleLine = New cls_LinesOfFile(FileName, "#CALCULATION")
                 aDoubleLine.CreationBloc(aDoubleDictionary)
                 Try
-                    Dim aSection As New cls_Section
+                    Dim aSection As New cls_Section(enu_TypeOfProfile.Rolled_Catalogue)
 
                     ' NBPRS must be an integer written as such: "2.5" parses as 2.5 while CInt
                     ' gives 2, so the comparison fails and the file is rejected. A missing NBPRS
@@ -1096,7 +1166,7 @@ Partial Public Class cls_Member
                             aSection.Etiquette = aDoubleDictionary("SELECTED " & I + 1 & " LABEL")
                             ' TYPE must be a whole number from 0 to 2. Text such as "1.5" or "3"
                             ' rejects the file.
-                            If IsNumeric(aDoubleDictionary("SELECTED " & I + 1 & " TYPE")) AndAlso CInt(aDoubleDictionary("SELECTED " & I + 1 & " TYPE")) = RealNumberFormat(aDoubleDictionary("SELECTED " & I + 1 & " TYPE")) AndAlso CInt(aDoubleDictionary("SELECTED " & I + 1 & " TYPE")) >= 0 AndAlso CInt(aDoubleDictionary("SELECTED " & I + 1 & " TYPE")) <= 2 Then
+                            If IsNumeric(aDoubleDictionary("SELECTED " & I + 1 & " TYPE")) AndAlso CInt(aDoubleDictionary("SELECTED " & I + 1 & " TYPE")) = RealNumberFormat(aDoubleDictionary("SELECTED " & I + 1 & " TYPE")) AndAlso CInt(aDoubleDictionary("SELECTED " & I + 1 & " TYPE")) >= 0 AndAlso CInt(aDoubleDictionary("SELECTED " & I + 1 & " TYPE")) <= 8 Then
                                 aSection.TypeOfProfile = CInt(aDoubleDictionary("SELECTED " & I + 1 & " TYPE"))
                             Else
                                 lDataIsValid = False
@@ -1121,7 +1191,7 @@ Partial Public Class cls_Member
                                 Else
                                     If Catalogue.ContainsKey(aSection.Gamme) AndAlso Catalogue(aSection.Gamme).ContainsKey(aSection.Etiquette) Then
                                         aSection.TransfertFromCatalogue()
-                                    Else
+                                    ElseIf Not FindProfile(aDoubleDictionary, "SELECTED " & I + 1, aSection) Then
                                         lProfilesInCatalogue = True
                                     End If
                                 End If
@@ -1147,10 +1217,8 @@ Partial Public Class cls_Member
                             End If
 
                             If lDataIsValid Then
-                                lDataIsValid = (ValideSaisieTextBox(aDoubleDictionary("SELECTED " & I + 1 & " GRADE"), True, True, 0, True, True, 3, True, aSection.indNuance) = 0 AndAlso _
-                                                ValideSaisieTextBox(aDoubleDictionary("SELECTED " & I + 1 & " HISTAR"), True, True, 0, True, True, 1, True, valDouble) = 0 AndAlso _
+                                lDataIsValid = (ReadSteel(aDoubleDictionary, "SELECTED " & I + 1, aSection) AndAlso _
                                                 ValideSaisieTextBox(aDoubleDictionary("SELECTED " & I + 1 & " VERIFIED"), True, True, 0, True, True, 2, True, aSection.VerifiedState) = 0)
-                                If lDataIsValid Then aSection.IsHiStar = (CInt(aDoubleDictionary("SELECTED " & I + 1 & " HISTAR")) = 1)
                             End If
                             If Not lDataIsValid Then Exit For
                             If Not lProfilesInCatalogue Then
@@ -1185,11 +1253,17 @@ Partial Public Class cls_Member
 
         aDoubleDictionary.Clear()
 
+        If lDataIsValid Then
+            ErrorCode = enu_ErrorCode.NoError
+        Else
+            ErrorCode = enu_ErrorCode.OtherErrors
+        End If
+
         ' On failure, one critical message is shown and the Sub returns. The unknown-profile
         ' report and the protection-material registration below are then skipped. If the language
         ' block lacks the message key, the exception is swallowed and the Sub returns silently.
         If Not lDataIsValid Then
-
+            If Not lShowMessages Then Exit Sub
 
             '#MESSAGEERREURS'
             aDoubleDictionary = New Dictionary(Of String, String)
@@ -1238,16 +1312,16 @@ Partial Public Class cls_Member
             For I = 0 To aDoubleProfiles.Count - 1
                 aMsg1 += " " & aDoubleProfiles(I) & vbCrLf
             Next
-            MsgBox(aMsg1, MsgBoxStyle.Information, InformationMEMBER.SoftwareName)
+            If lShowMessages Then MsgBox(aMsg1, MsgBoxStyle.Information, InformationMEMBER.SoftwareName)
 
         End If
         ' Fire.lCalculation has already been cleared if the material block failed, so only a fully
         ' read material can reach the database. ProtectionMaterials is indexed by the protection
         ' value read from the file.
-        If Fire.lCalculation AndAlso ElementType = Enum_ElementTypes.Steel AndAlso Version >= VERSIONS(6) Then
+        If Fire.lCalculation AndAlso ElementType = Enum_ElementTypes.Steel AndAlso Version >= VERSIONS(6) AndAlso Fire.TypeFireProduct = Enum_TypeFireProduct.Generic Then
             Dim lBool As Boolean = False
-            For Each M As cls_ProtectionMaterial In ProtectionMaterials(Fire.Protection)
-                If M.IsTheSame(Fire.Material) Then
+            For Each M As cls_GenericMaterial In ProtectionMaterials(Fire.Protection)
+                If M.IsTheSame(Fire.GenericMaterial) Then
                     lBool = True
                     Exit For
                 End If
@@ -1257,7 +1331,7 @@ Partial Public Class cls_Member
             ' matches it through IsTheSame. SaveProtectionMaterials then persists the database, so
             ' each new material is added once.
             If Not lBool Then
-                ProtectionMaterials(Fire.Protection).Add(New cls_ProtectionMaterial(Fire.Material))
+                ProtectionMaterials(Fire.Protection).Add(New cls_GenericMaterial(Fire.GenericMaterial))
 
                 aDoubleLine = New cls_LinesOfFile(FileMEMBER.Langue, "#FRMPROTECTIONMATERIALS")
                 aDoubleLine.CreationBloc(aDoubleDictionary)
@@ -1271,7 +1345,7 @@ Partial Public Class cls_Member
                     aDoubleDictionary.Clear()
                 End Try
 
-                MsgBox(aMsg, MsgBoxStyle.Information, InformationMEMBER.SoftwareName)
+                If lShowMessages Then MsgBox(aMsg, MsgBoxStyle.Information, InformationMEMBER.SoftwareName)
 
                 SaveProtectionMaterials()
             End If

@@ -174,7 +174,7 @@ Partial Public Class frm_Calculation
                 tabMembers(indMemberEnCours).LoadCases(0).DistributedLoads.Add(New cls_DistributedLoads(0.0#, LoadG, tabMembers(indMemberEnCours).Length, LoadG))
             End If
             'Calcul de la Vérif de la section :
-            LoadsCombinationELs(tabMembers(indMemberEnCours))
+            LoadsCombinationEL(tabMembers(indMemberEnCours))
             ULSChecking_Steel(tabMembers(indMemberEnCours), MySection, IsSatisfied, Enum_NiveauDetailNDC.None)
             ' SLS is checked only if ULS passed, and FLS only if both passed. IsSatisfied carries
             ' the running result from one check to the next.
@@ -183,7 +183,7 @@ Partial Public Class frm_Calculation
             'Le paramètre tabMembers(indMemberEnCours).Fire.lCalculation est fixé dans l'UI de définition des options FLS
             If IsSatisfied AndAlso _
                tabMembers(indMemberEnCours).Fire.lCalculation AndAlso _
-               tabMembers(indMemberEnCours).CombinaisonsELF.Count > 0 Then FLS_options(tabMembers(indMemberEnCours), MySection, tabMembers(indMemberEnCours).Fire, tabMembers(indMemberEnCours).Fire.Material, IsSatisfied, Enum_NiveauDetailNDC.All, 0)
+               tabMembers(indMemberEnCours).CombinaisonsELF.Count > 0 Then FLS_options(tabMembers(indMemberEnCours), MySection, False, tabMembers(indMemberEnCours).Fire, IsSatisfied, False, Enum_NiveauDetailNDC.None, 0)
 
             ' iRow indexes both the grid and MySelectedProfiles because the new row and the new
             ' list entry were both appended last. This holds only while the row count equals
@@ -240,7 +240,7 @@ Partial Public Class frm_Calculation
             'Si la réponse est Yes :
             myreturn = frm_MsgBoxYesNo.ShowDialog
             ' AutoGenerate fills the ULS, SLS and fire combination lists of the current member.
-            If myreturn = DialogResult.Yes Then AutoGenerate(tabMembers(indMemberEnCours).CombinaisonsELU, tabMembers(indMemberEnCours).CombinaisonsELS, tabMembers(indMemberEnCours).CombinaisonsELF)
+            If myreturn = DialogResult.Yes Then AutoGenerateEL(tabMembers(indMemberEnCours).CombinaisonsELU, tabMembers(indMemberEnCours).CombinaisonsELS, tabMembers(indMemberEnCours).CombinaisonsELF)
         End If
 
         Return (myreturn = DialogResult.Yes)

@@ -276,7 +276,7 @@ Public Class frm_CalculationComposite
 
             'Max ULS ratio determination
             ULSChecking_CompositeSection(tabMembers(indMemberEnCours), _
-                                         Enum_NiveauDetailNDC.Max, _
+                                         Enum_NiveauDetailNDC.None, _
                                          False, _
                                          GammaULS, _
                                          indCombULS, _
@@ -591,7 +591,7 @@ Public Class frm_CalculationComposite
 
         'Max ULS ratio determination
         ULSChecking_CompositeSection(tabMembers(indMemberEnCours), _
-                                                 Enum_NiveauDetailNDC.Max, _
+                                                 Enum_NiveauDetailNDC.None, _
                                                  False, _
                                                  GammaULS, _
                                                  indCombULS, _

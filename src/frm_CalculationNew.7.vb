@@ -59,7 +59,7 @@ Partial Public Class frm_CalculationNew
                 'FLS checking
                 If IsSatisfied AndAlso tabMembers(indMemberEnCours).Fire.lCalculation AndAlso tabMembers(indMemberEnCours).CombinaisonsELF.Count > 0 Then
                     FLS_options(tabMembers(indMemberEnCours), MySelectedProfiles(i), _
-                                  False, tabMembers(indMemberEnCours).Fire, IsSatisfied, lFireOutOfRange, Enum_NiveauDetailNDC.Node, 0)
+                                  False, tabMembers(indMemberEnCours).Fire, IsSatisfied, lFireOutOfRange, Enum_NiveauDetailNDC.None, 0)
                 End If
 
                 'Printing results
@@ -339,20 +339,20 @@ Partial Public Class frm_CalculationNew
         Select Case sender.Name
             Case txt_CHSDimensions_Dext.Name
                 If ValideSaisieTextBox(sender.Text, True, False, 0.0, _
-                                    True, True, Limits.MAXD_CHS * kLengthUnits(Enum_LengthUnits.Millimeter), False, MyValue) Then
+                                    True, True, Limits.MAXD_CHS * kLengthUnits(Enum_LengthUnits.mm), False, MyValue) Then
 
                     sender.ForeColor = ColorError
-                    GestionErreurTextBox(sender, err_Calculation, 0.0F, True, False, Limits.MAXD_CHS, True, True, kLengthUnits(Enum_LengthUnits.Millimeter), lCheck, _
+                    GestionErreurTextBox(sender, err_Calculation, 0.0F, True, False, Limits.MAXD_CHS, True, True, kLengthUnits(Enum_LengthUnits.mm), lCheck, _
                                    "Dext", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
 
                 End If
 
             Case txt_CHSDimensions_t.Name
                 If ValideSaisieTextBox(sender.Text, True, False, 0.0, _
-                                    True, True, Limits.MAXT * kLengthUnits(Enum_LengthUnits.Millimeter), False, MyValue) Then
+                                    True, True, Limits.MAXT * kLengthUnits(Enum_LengthUnits.mm), False, MyValue) Then
                     sender.ForeColor = ColorError
 
-                    GestionErreurTextBox(sender, err_Calculation, 0.0F, True, False, Limits.MAXT, True, True, kLengthUnits(Enum_LengthUnits.Millimeter), lCheck, _
+                    GestionErreurTextBox(sender, err_Calculation, 0.0F, True, False, Limits.MAXT, True, True, kLengthUnits(Enum_LengthUnits.mm), lCheck, _
                                    "t", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
                 End If
 
@@ -373,10 +373,10 @@ Partial Public Class frm_CalculationNew
                     ' The value is stored divided by the millimetre factor, and the label
                     ' multiplies by 1000. Example: entering 219.1 and 6.3 gives Dext 0.2191, t
                     ' 0.0063 and the label "219.1x6.3".
-                    MySection.Dext = MyValue / kLengthUnits(Enum_LengthUnits.Millimeter)
+                    MySection.Dext = MyValue / kLengthUnits(Enum_LengthUnits.mm)
 
                 Case txt_CHSDimensions_t.Name
-                    MySection.t = MyValue / kLengthUnits(Enum_LengthUnits.Millimeter)
+                    MySection.t = MyValue / kLengthUnits(Enum_LengthUnits.mm)
 
             End Select
 
@@ -400,7 +400,7 @@ Partial Public Class frm_CalculationNew
         ' back. Setting Text raises TextChanged, so the handler above runs again on the
         ' one-decimal text.
         Dim tmpDimensionUnit As Enum_LengthUnits = indDimensionUnit
-        indDimensionUnit = Enum_LengthUnits.Millimeter
+        indDimensionUnit = Enum_LengthUnits.mm
         txt_CHSDimensions_Dext.Text = Format(MySection.Dext * 1000.0, "0.0")
         txt_CHSDimensions_t.Text = Format(MySection.t * 1000.0, "0.0")
         indDimensionUnit = tmpDimensionUnit

@@ -208,7 +208,7 @@ Partial Public Class frm_CalculationNew
         ' text and writes it back into MySection. The unit is held at millimetre for that span
         ' because these texts are written in mm, and it is restored afterwards.
         lindDimensionUnit = CType(indDimensionUnit, Enum_LengthUnits)
-        indDimensionUnit = Enum_LengthUnits.millimeter
+        indDimensionUnit = Enum_LengthUnits.mm
 
         ' The "0.0" format rounds: B=0.20347 shows as "203.5", and the TextChanged round trip then
         ' stores the rounded value.

@@ -65,7 +65,7 @@ Partial Public Class frm_CalculationNew
         ' indDimensionUnit is restored on exit so the global unit is unchanged after the call.
         Dim OldUnite As Enum_LengthUnits = indDimensionUnit
 
-        indDimensionUnit = Enum_LengthUnits.millimeters
+        indDimensionUnit = Enum_LengthUnits.mm
 
         txt_RHSDimensions_b.Text = Format(MySection.B * 1000.0#, "0.0")
         txt_RHSDimensions_h.Text = Format(MySection.H * 1000.0#, "0.0")
@@ -89,31 +89,31 @@ Partial Public Class frm_CalculationNew
 
                 ' The limit is scaled by the same factor that later divides lNewValue, so the
                 ' check and the stored value use one unit.
-                Select Case ValideSaisieTextBox(sender.Text, True, False, 0.0#, True, True, Limits.MAXB_RHS * kLengthUnits(Enum_LengthUnits.millimeters), False, lNewValue)
+                Select Case ValideSaisieTextBox(sender.Text, True, False, 0.0#, True, True, Limits.MAXB_RHS * kLengthUnits(Enum_LengthUnits.mm), False, lNewValue)
 
                     Case Is <> 0
                         sender.ForeColor = ColorError
-                        GestionErreurTextBox(sender, err_Calculation, 0.0#, True, False, Limits.MAXB_RHS, True, True, kLengthUnits(Enum_LengthUnits.millimeters), lIsOK, "b", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
+                        GestionErreurTextBox(sender, err_Calculation, 0.0#, True, False, Limits.MAXB_RHS, True, True, kLengthUnits(Enum_LengthUnits.mm), lIsOK, "b", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
 
                 End Select
 
             Case txt_RHSDimensions_h.Name
 
-                Select Case ValideSaisieTextBox(sender.Text, True, False, 0.0#, True, True, Limits.MAXH_RHS * kLengthUnits(Enum_LengthUnits.millimeters), False, lNewValue)
+                Select Case ValideSaisieTextBox(sender.Text, True, False, 0.0#, True, True, Limits.MAXH_RHS * kLengthUnits(Enum_LengthUnits.mm), False, lNewValue)
 
                     Case Is <> 0
                         sender.ForeColor = ColorError
-                        GestionErreurTextBox(sender, err_Calculation, 0.0#, True, False, Limits.MAXH_RHS, True, True, kLengthUnits(Enum_LengthUnits.millimeters), lIsOK, "h", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
+                        GestionErreurTextBox(sender, err_Calculation, 0.0#, True, False, Limits.MAXH_RHS, True, True, kLengthUnits(Enum_LengthUnits.mm), lIsOK, "h", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
 
                 End Select
 
             Case txt_RHSDimensions_t.Name
 
-                Select Case ValideSaisieTextBox(sender.Text, True, False, 0.0#, True, True, Limits.MAXT * kLengthUnits(Enum_LengthUnits.millimeters), False, lNewValue)
+                Select Case ValideSaisieTextBox(sender.Text, True, False, 0.0#, True, True, Limits.MAXT * kLengthUnits(Enum_LengthUnits.mm), False, lNewValue)
 
                     Case Is <> 0
                         sender.ForeColor = ColorError
-                        GestionErreurTextBox(sender, err_Calculation, 0.0#, True, False, Limits.MAXT, True, True, kLengthUnits(Enum_LengthUnits.millimeters), lIsOK, "t", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
+                        GestionErreurTextBox(sender, err_Calculation, 0.0#, True, False, Limits.MAXT, True, True, kLengthUnits(Enum_LengthUnits.mm), lIsOK, "t", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
 
                 End Select
 
@@ -121,21 +121,21 @@ Partial Public Class frm_CalculationNew
 
                 ' The radii pass True for the third flag where b, h and t pass False. This call
                 ' and the GestionErreurTextBox call below must keep the same flags.
-                Select Case ValideSaisieTextBox(sender.Text, True, True, 0.0#, True, True, Limits.MAXR * kLengthUnits(Enum_LengthUnits.millimeters), False, lNewValue)
+                Select Case ValideSaisieTextBox(sender.Text, True, True, 0.0#, True, True, Limits.MAXR * kLengthUnits(Enum_LengthUnits.mm), False, lNewValue)
 
                     Case Is <> 0
                         sender.ForeColor = ColorError
-                        GestionErreurTextBox(sender, err_Calculation, 0.0#, True, True, Limits.MAXR, True, True, kLengthUnits(Enum_LengthUnits.millimeters), lIsOK, "Rint", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
+                        GestionErreurTextBox(sender, err_Calculation, 0.0#, True, True, Limits.MAXR, True, True, kLengthUnits(Enum_LengthUnits.mm), lIsOK, "Rint", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
 
                 End Select
 
             Case txt_RHSDimensions_Rext.Name
 
-                Select Case ValideSaisieTextBox(sender.Text, True, True, 0.0#, True, True, Limits.MAXR * kLengthUnits(Enum_LengthUnits.millimeters), False, lNewValue)
+                Select Case ValideSaisieTextBox(sender.Text, True, True, 0.0#, True, True, Limits.MAXR * kLengthUnits(Enum_LengthUnits.mm), False, lNewValue)
 
                     Case Is <> 0
                         sender.ForeColor = ColorError
-                        GestionErreurTextBox(sender, err_Calculation, 0.0#, True, True, Limits.MAXR, True, True, kLengthUnits(Enum_LengthUnits.millimeters), lIsOK, "Rext", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
+                        GestionErreurTextBox(sender, err_Calculation, 0.0#, True, True, Limits.MAXR, True, True, kLengthUnits(Enum_LengthUnits.mm), lIsOK, "Rext", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
 
                 End Select
 
@@ -152,11 +152,11 @@ Partial Public Class frm_CalculationNew
 
             Select Case sender.Name
 
-                Case txt_RHSDimensions_b.Name : MySection.B = lNewValue / kLengthUnits(Enum_LengthUnits.millimeters)
-                Case txt_RHSDimensions_h.Name : MySection.H = lNewValue / kLengthUnits(Enum_LengthUnits.millimeters)
-                Case txt_RHSDimensions_t.Name : MySection.t = lNewValue / kLengthUnits(Enum_LengthUnits.millimeters)
-                Case txt_RHSDimensions_Rint.Name : MySection.Rint = lNewValue / kLengthUnits(Enum_LengthUnits.millimeters)
-                Case txt_RHSDimensions_Rext.Name : MySection.Rext = lNewValue / kLengthUnits(Enum_LengthUnits.millimeters)
+                Case txt_RHSDimensions_b.Name : MySection.B = lNewValue / kLengthUnits(Enum_LengthUnits.mm)
+                Case txt_RHSDimensions_h.Name : MySection.H = lNewValue / kLengthUnits(Enum_LengthUnits.mm)
+                Case txt_RHSDimensions_t.Name : MySection.t = lNewValue / kLengthUnits(Enum_LengthUnits.mm)
+                Case txt_RHSDimensions_Rint.Name : MySection.Rint = lNewValue / kLengthUnits(Enum_LengthUnits.mm)
+                Case txt_RHSDimensions_Rext.Name : MySection.Rext = lNewValue / kLengthUnits(Enum_LengthUnits.mm)
 
             End Select
 

@@ -82,12 +82,12 @@ Public Class frm_Combinaisons
         If tabMembers(indMemberEnCours).Fire.lCalculation Then              'Calcul pour le feu
 
             If tabMembers(indMemberEnCours).CombinaisonsELU.Count + tabMembers(indMemberEnCours).CombinaisonsELS.Count + tabMembers(indMemberEnCours).CombinaisonsELF.Count = 0 Then
-                AutoGenerate(tabMembers(indMemberEnCours).CombinaisonsELU, tabMembers(indMemberEnCours).CombinaisonsELS, tabMembers(indMemberEnCours).CombinaisonsELF)
+                AutoGenerateEL(tabMembers(indMemberEnCours).CombinaisonsELU, tabMembers(indMemberEnCours).CombinaisonsELS, tabMembers(indMemberEnCours).CombinaisonsELF)
             End If
         Else
 
             If tabMembers(indMemberEnCours).CombinaisonsELU.Count + tabMembers(indMemberEnCours).CombinaisonsELS.Count = 0 Then
-                AutoGenerate(tabMembers(indMemberEnCours).CombinaisonsELU, tabMembers(indMemberEnCours).CombinaisonsELS, tabMembers(indMemberEnCours).CombinaisonsELF)
+                AutoGenerateEL(tabMembers(indMemberEnCours).CombinaisonsELU, tabMembers(indMemberEnCours).CombinaisonsELS, tabMembers(indMemberEnCours).CombinaisonsELF)
             End If
         End If
 
@@ -1012,7 +1012,7 @@ Public Class frm_Combinaisons
         If Result Then
 
             sender.ForeColor = ColorError
-            GestionErreurTextBox(sender, err_Combinaisons, 0.0, True, True, 2.0, True, True, 1.0, FlagError, "Psi", BlocError.Item("ERRVALEUR"), BlocError.Item("ERRVALNUM"), BlocError.Item("ERRVALHLIM"))
+            GestionErreurTextBox(sender, err_Combinaisons, 0.0, True, True, 2.0, True, True, 1.0, FlagError, "Psi", BlocError.Item("ERRVALEUR"), BlocError.Item("ERRVALNUM"), BlocError.Item("ERRVALHLIM"), String.Empty)
             sender.Tag = "ERROR"
             btn_OK.Enabled = False
 
@@ -1401,9 +1401,9 @@ Public Class frm_Combinaisons
                 ' followed by "03 (User)", and counter 12 gives the prefix followed by "12
                 ' (User)".
                 If nbULSCombinations >= 10 Then
-                    ComBloc = New cls_Combinaison(Bloc.Item("COMBULS") & nbULSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, True, Coefficients, False, Enum_FirePsi.None)
+                    ComBloc = New cls_Combinaison(Bloc.Item("COMBULS") & nbULSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, Coefficients, False, Enum_FirePsi.None)
                 Else
-                    ComBloc = New cls_Combinaison(Bloc.Item("COMBULS") & "0" & nbULSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, True, Coefficients, False, Enum_FirePsi.None)
+                    ComBloc = New cls_Combinaison(Bloc.Item("COMBULS") & "0" & nbULSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, Coefficients, False, Enum_FirePsi.None)
                 End If
 
                 MyCombinaisonsELU.Add(ComBloc)
@@ -1418,9 +1418,9 @@ Public Class frm_Combinaisons
                     nbFLSCombinations += 1
                     Dim ComBloc As cls_Combinaison
                     If nbFLSCombinations >= 10 Then
-                        ComBloc = New cls_Combinaison(Bloc.Item("COMBFLS") & nbFLSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, True, Coefficients, False, Enum_FirePsi.Psi11)
+                        ComBloc = New cls_Combinaison(Bloc.Item("COMBFLS") & nbFLSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, Coefficients, False, Enum_FirePsi.Psi11)
                     Else
-                        ComBloc = New cls_Combinaison(Bloc.Item("COMBFLS") & "0" & nbFLSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, True, Coefficients, False, Enum_FirePsi.Psi11)
+                        ComBloc = New cls_Combinaison(Bloc.Item("COMBFLS") & "0" & nbFLSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, Coefficients, False, Enum_FirePsi.Psi11)
                     End If
 
                     MyCombinaisonsELF.Add(ComBloc)
@@ -1433,9 +1433,9 @@ Public Class frm_Combinaisons
                     nbSLSCombinations += 1       'Incrémentation du nombre de combinaisons SLS
                     Dim ComBloc As cls_Combinaison
                     If nbSLSCombinations >= 10 Then
-                        ComBloc = New cls_Combinaison(Bloc.Item("COMBSLS") & nbSLSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, True, Coefficients, False, Enum_FirePsi.None)
+                        ComBloc = New cls_Combinaison(Bloc.Item("COMBSLS") & nbSLSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, Coefficients, False, Enum_FirePsi.None)
                     Else
-                        ComBloc = New cls_Combinaison(Bloc.Item("COMBSLS") & "0" & nbSLSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, True, Coefficients, False, Enum_FirePsi.None)
+                        ComBloc = New cls_Combinaison(Bloc.Item("COMBSLS") & "0" & nbSLSCombinations & " (User)", String.Empty, Enum_TypeOfG.G, 1, Coefficients, False, Enum_FirePsi.None)
                     End If
 
                     MyCombinaisonsELS.Add(ComBloc)
@@ -1512,7 +1512,7 @@ Public Class frm_Combinaisons
             Next
 
             ' Generates into the working lists only; the member changes only through OK.
-            AutoGenerate(MyCombinaisonsELU, MyCombinaisonsELS, MyCombinaisonsELF)
+            AutoGenerateEL(MyCombinaisonsELU, MyCombinaisonsELS, MyCombinaisonsELF)
 
             'Remplissage du tableau des combinaisons
             indCombinaisonEnCours = -1

@@ -9,9 +9,6 @@ Partial Class frm_Composite_CHS
     Friend WithEvents lbl_fy_Unit As System.Windows.Forms.Label
     Friend WithEvents txt_fy As System.Windows.Forms.TextBox
     Friend WithEvents chk_FyImposed As System.Windows.Forms.CheckBox
-    Friend WithEvents lbl_galbevex1 As System.Windows.Forms.Label
-    Friend WithEvents lnk_galbevex As System.Windows.Forms.LinkLabel
-    Friend WithEvents lbl_galbevex2 As System.Windows.Forms.Label
     Friend WithEvents lbl_VersionSteels As System.Windows.Forms.Label
     Friend WithEvents lbl_VersionProfiles As System.Windows.Forms.Label
     Friend WithEvents grp_CHS As System.Windows.Forms.GroupBox

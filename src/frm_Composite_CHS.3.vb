@@ -160,7 +160,7 @@ Partial Public Class frm_Composite_CHS
 			grid_Steel.Top = img_ReductionCurve.Top
 		End If
 
-		lnk_galbevex.Text = "technical.support@steelsections.example"
+		lnk_tecom.Text = "technical.support@steelsections.example"
 
 		' Version labels read "v ", the year, "_" and a two-digit index. For example, Indice 3 is
 		' formatted as "03".
@@ -302,8 +302,8 @@ Partial Public Class frm_Composite_CHS
 			str_NonCompatible = dic_langue("COMPATIBLE")
 			str_Remove = dic_langue("MSGREMOVE")
 			str_Finished = dic_langue("FINISHED")
-			str_Galbevex1 = dic_langue("GALBEVEX1")
-			str_Galbevex2 = dic_langue("GALBEVEX2")
+			str_Tecom1 = dic_langue("GALBEVEX1")
+			str_Tecom2 = dic_langue("GALBEVEX2")
 			str_ColdFormed = dic_langue("COLDFORMED")
 			str_HotFinished = dic_langue("HOTFINISHED")
 			str_CHSClass4 = dic_langue("CHS4")
@@ -317,8 +317,8 @@ Partial Public Class frm_Composite_CHS
 		End Try
 
 		' This runs outside the Try, so it also runs when the language block failed part-way.
-		lbl_galbevex1.Text = str_Galbevex1 & "."
-		lbl_galbevex2.Text = str_Galbevex2 & ":"
+		lbl_tecom1.Text = str_Tecom1 & "."
+		lbl_tecom2.Text = str_Tecom2 & ":"
 
 		FIC = New cls_LinesOfFile(FileMEMBER.Langue, "#MESSAGEERREURS")
 		FIC.CreationBloc(dic_langue)

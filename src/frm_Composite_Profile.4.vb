@@ -135,36 +135,36 @@ EraseProfile:
                 ' ValideSaisieTextBox returns True when the entry is rejected. The limits are
                 ' scaled by the mm factor so they compare with the typed value.
                 If ValideSaisieTextBox(sender.Text, True, False, 0, True, True,
-                    (Limits.MAXHT * kLengthUnits(Enum_LengthUnits.MMetre)), False, MyResult) Then
+                    (Limits.MAXHT * kLengthUnits(Enum_LengthUnits.mm)), False, MyResult) Then
                     sender.ForeColor = ColorError
-                    GestionErreurTextBox(sender, Me.err_Calculation, 0, True, False, Limits.MAXHT, True, True, kLengthUnits(Enum_LengthUnits.MMetre),
+                    GestionErreurTextBox(sender, Me.err_Calculation, 0, True, False, Limits.MAXHT, True, True, kLengthUnits(Enum_LengthUnits.mm),
                         bOK, "hw", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
                 End If
 
             Case Me.txt_PRSDimensions_Bf.Name
 
                 If ValideSaisieTextBox(sender.Text, True, False, 0, True, True,
-                    (Limits.MAXBF * kLengthUnits(Enum_LengthUnits.MMetre)), False, MyResult) Then
+                    (Limits.MAXBF * kLengthUnits(Enum_LengthUnits.mm)), False, MyResult) Then
                     sender.ForeColor = ColorError
-                    GestionErreurTextBox(sender, Me.err_Calculation, 0, True, False, Limits.MAXBF, True, True, kLengthUnits(Enum_LengthUnits.MMetre),
+                    GestionErreurTextBox(sender, Me.err_Calculation, 0, True, False, Limits.MAXBF, True, True, kLengthUnits(Enum_LengthUnits.mm),
                         bOK, "bf", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
                 End If
 
             Case Me.txt_PRSDimensions_Tf.Name
                 ''validation de la saisie
-                If ValideSaisieTextBox(sender.Text, True, True, (Limits.MINTF * kLengthUnits(Enum_LengthUnits.MMetre)), True, True,
-                    (Limits.MAXTF * kLengthUnits(Enum_LengthUnits.MMetre)), False, MyResult) Then
+                If ValideSaisieTextBox(sender.Text, True, True, (Limits.MINTF * kLengthUnits(Enum_LengthUnits.mm)), True, True,
+                    (Limits.MAXTF * kLengthUnits(Enum_LengthUnits.mm)), False, MyResult) Then
                     sender.ForeColor = ColorError
-                    GestionErreurTextBox(sender, Me.err_Calculation, Limits.MINTF, True, True, Limits.MAXTF, True, True, kLengthUnits(Enum_LengthUnits.MMetre),
+                    GestionErreurTextBox(sender, Me.err_Calculation, Limits.MINTF, True, True, Limits.MAXTF, True, True, kLengthUnits(Enum_LengthUnits.mm),
                         bOK, "tf", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
                 End If
 
             Case Me.txt_PRSDimensions_Tw.Name
                 ''validation de la saisie
-                If ValideSaisieTextBox(sender.Text, True, True, (Limits.MINTW * kLengthUnits(Enum_LengthUnits.MMetre)), True, True,
-                    (Limits.MAXTW * kLengthUnits(Enum_LengthUnits.MMetre)), False, MyResult) Then
+                If ValideSaisieTextBox(sender.Text, True, True, (Limits.MINTW * kLengthUnits(Enum_LengthUnits.mm)), True, True,
+                    (Limits.MAXTW * kLengthUnits(Enum_LengthUnits.mm)), False, MyResult) Then
                     sender.ForeColor = ColorError
-                    GestionErreurTextBox(sender, Me.err_Calculation, Limits.MINTW, True, True, Limits.MAXTW, True, True, kLengthUnits(Enum_LengthUnits.MMetre),
+                    GestionErreurTextBox(sender, Me.err_Calculation, Limits.MINTW, True, True, Limits.MAXTW, True, True, kLengthUnits(Enum_LengthUnits.mm),
                         bOK, "tw", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
                 End If
 
@@ -174,7 +174,7 @@ EraseProfile:
                 If ValideSaisieTextBox(sender.Text, True, True, 0, False, False,
                     0, False, MyResult) Then
                     sender.ForeColor = ColorError
-                    GestionErreurTextBox(sender, Me.err_Calculation, 0, True, True, 0, False, False, kLengthUnits(Enum_LengthUnits.MMetre),
+                    GestionErreurTextBox(sender, Me.err_Calculation, 0, True, True, 0, False, False, kLengthUnits(Enum_LengthUnits.mm),
                         bOK, "r", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
                 End If
 
@@ -193,21 +193,21 @@ EraseProfile:
                     ' rebuilt as hw + 2·tf. For example, hw 0.5 with Tf 0.02 gives Ht 0.54. The
                     ' typed value is divided by the same factor that scaled the limits above,
                     ' which returns it to the section's units.
-                    Dim tw_tf As Double = (MyResult / kLengthUnits(Enum_LengthUnits.MMetre))
+                    Dim tw_tf As Double = (MyResult / kLengthUnits(Enum_LengthUnits.mm))
                     MyCompositeSection.Section.Ht = (tw_tf) + 2 * MyCompositeSection.Section.Tf
 
                 Case Me.txt_PRSDimensions_Bf.Name
-                    MyCompositeSection.Section.Bf = (MyResult / kLengthUnits(Enum_LengthUnits.MMetre))
+                    MyCompositeSection.Section.Bf = (MyResult / kLengthUnits(Enum_LengthUnits.mm))
                 Case Me.txt_PRSDimensions_Tf.Name
                     ' Hw is read before Tf is assigned, so Ht is rebuilt around the web height as
                     ' it stood. A flange change moves Ht and leaves hw alone.
                     Dim tw_tf As Double = MyCompositeSection.Section.Hw
-                    MyCompositeSection.Section.Tf = (MyResult / kLengthUnits(Enum_LengthUnits.MMetre))
+                    MyCompositeSection.Section.Tf = (MyResult / kLengthUnits(Enum_LengthUnits.mm))
                     MyCompositeSection.Section.Ht = (tw_tf) + 2 * MyCompositeSection.Section.Tf
                 Case Me.txt_PRSDimensions_Tw.Name
-                    MyCompositeSection.Section.Tw = (MyResult / kLengthUnits(Enum_LengthUnits.MMetre))
+                    MyCompositeSection.Section.Tw = (MyResult / kLengthUnits(Enum_LengthUnits.mm))
                 Case Me.txt_PRSDimensions_Rc.Name
-                    MyCompositeSection.Section.Rc = (MyResult / kLengthUnits(Enum_LengthUnits.MMetre))
+                    MyCompositeSection.Section.Rc = (MyResult / kLengthUnits(Enum_LengthUnits.mm))
             End Select
             sender.ForeColor = ColorOK
             Me.err_Calculation.SetError(sender, String.Empty)
@@ -238,7 +238,7 @@ EraseProfile:
         Dim SaveIndUnitLength As Enum_LengthUnits = CType(indDimensionUnit, Enum_LengthUnits)
 
         'mm
-        indDimensionUnit = Enum_LengthUnits.MMetre
+        indDimensionUnit = Enum_LengthUnits.mm
         Me.txt_PRSDimensions_Hw.Text = Format((MyCompositeSection.Section.Hw * 1000), "0.0")
         Me.txt_PRSDimensions_Bf.Text = Format((MyCompositeSection.Section.Bf * 1000), "0.0")
         Me.txt_PRSDimensions_Tf.Text = Format((MyCompositeSection.Section.Tf * 1000), "0.0")

@@ -203,8 +203,8 @@ Public Class frm_Configuration
         txt_ConfigDir.Text = DirectoryMEMBER.Config
         tip_frmConfiguration.SetToolTip(txt_ConfigDir, DirectoryMEMBER.Config)
 
-        txt_SectionsDir.Text = FileMEMBER.Sections
-        tip_frmConfiguration.SetToolTip(txt_SectionsDir, FileMEMBER.Sections)
+        txt_SectionsDir.Text = FileMEMBER.SectionsNew
+        tip_frmConfiguration.SetToolTip(txt_SectionsDir, FileMEMBER.SectionsNew)
 
         chk_VersionControl.Checked = lWebVersionControl
         chk_SectionsControl.Checked = lWebSectionsControl

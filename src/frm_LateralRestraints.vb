@@ -248,12 +248,12 @@ Public Class frm_LateralRestraints
                 Case enu_TypeOfProfile.CHS_Catalogue, enu_TypeOfProfile.SHS_Catalogue, enu_TypeOfProfile.RHS_Catalogue, _
                      enu_TypeOfProfile.CHS_Dimensions, enu_TypeOfProfile.SHS_Dimensions, enu_TypeOfProfile.RHS_Dimensions
                 Case Else
-                    e.Graphics.FillEllipse(Brushes.Red, hCotation, 0.5 * hCotation + MyMember.Section.Tf * MyParAff.CRed, MyMember.Section.Tf * MyParAff.CRed, MyMember.Section.Tf * MyParAff.CRed)
-                    e.Graphics.DrawArc(Pens.Black, hCotation, 0.5 * hCotation + MyMember.Section.Tf * MyParAff.CRed, MyMember.Section.Tf * MyParAff.CRed, MyMember.Section.Tf * MyParAff.CRed, 0, 360)
+                    e.Graphics.FillEllipse(Brushes.Red, hCotation, 0.5F * hCotation + CSng(MyMember.Section.Tf * MyParAff.CRed), CSng(MyMember.Section.Tf * MyParAff.CRed), CSng(MyMember.Section.Tf * MyParAff.CRed))
+                    e.Graphics.DrawArc(Pens.Black, hCotation, 0.5F * hCotation + CSng(MyMember.Section.Tf * MyParAff.CRed), CSng(MyMember.Section.Tf * MyParAff.CRed), CSng(MyMember.Section.Tf * MyParAff.CRed), 0, 360)
                     e.Graphics.DrawString(str_Enabled, MyFontNormal, MyPenBrushInactiveDimension, 2 * hCotation, 0.5 * hCotation)
 
-                    e.Graphics.FillEllipse(Brushes.LightGreen, hCotation, 2 * hCotation + MyMember.Section.Tf * MyParAff.CRed, MyMember.Section.Tf * MyParAff.CRed, MyMember.Section.Tf * MyParAff.CRed)
-                    e.Graphics.DrawArc(Pens.Black, hCotation, 2 * hCotation + MyMember.Section.Tf * MyParAff.CRed, MyMember.Section.Tf * MyParAff.CRed, MyMember.Section.Tf * MyParAff.CRed, 0, 360)
+                    e.Graphics.FillEllipse(Brushes.LightGreen, hCotation, 2 * hCotation + CSng(MyMember.Section.Tf * MyParAff.CRed), CSng(MyMember.Section.Tf * MyParAff.CRed), CSng(MyMember.Section.Tf * MyParAff.CRed))
+                    e.Graphics.DrawArc(Pens.Black, hCotation, 2 * hCotation + CSng(MyMember.Section.Tf * MyParAff.CRed), CSng(MyMember.Section.Tf * MyParAff.CRed), CSng(MyMember.Section.Tf * MyParAff.CRed), 0, 360)
                     e.Graphics.DrawString(str_Disabled, MyFontNormal, MyPenBrushInactiveDimension, 2 * hCotation, 2 * hCotation)
             End Select
         End If

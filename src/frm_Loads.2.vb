@@ -49,7 +49,7 @@ Partial Public Class frm_Loads
             lbl_ConcentatedForces_zz_x.Text = "x (" & tabLengthUnits(indLengthUnit) & ")"
             lbl_ConcentatedForces_zz_F.Text = "F (" & tabForceUnits(indForceUnit) & ")"
             btn_ConcentatedForces_zz_Add.Text = BlocLOADS("BTNADD")
-            btn_ConcentatedForces_zz_Remove.Text = BlocLOADS("BTNREMOVE")
+            btn_ConcentratedForces_zz_Remove.Text = BlocLOADS("BTNREMOVE")
 
             grp_AxialForce.Text = BlocLOADS("GRPAXIALFORCE")
             lbl_AxialForce_Unit.Text = tabForceUnits(indForceUnit)
@@ -287,7 +287,7 @@ Partial Public Class frm_Loads
     ''' hidden axis's tables is therefore cleared so the index never points into a table that is not
     ''' shown, and then the drawing is repainted.
     ''' </summary>
-    Private Sub tab_BendingAxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tab_BendingAxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tab_BendingAxis.SelectedIndexChanged
         If tab_BendingAxis.SelectedIndex = 0 Then
             DesactiveCase(tpanel_ConcentratedLoads_zz, indConcentratedEnCours)
             DesactiveCase(tpanel_DistributedLoads_zz, indDistributedEnCours)
@@ -430,7 +430,7 @@ Partial Public Class frm_Loads
     ''' rises until no existing case uses it. With notations Q1 and Q3 among three cases, the count
     ''' becomes 4, "Q3" is taken, and "Q4" is used. Each rise rescans every case.
     ''' </summary>
-    Private Sub btn_LoadCases_Add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_LoadCases_Add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_LoadCases_Add.Click
 
         nbLoadCases += 1
         Dim indnewCase As Integer

@@ -12,7 +12,7 @@ Partial Public Class frm_Loads
     ''' Deletes the selected load case after a yes/no confirmation, then rebuilds the load-case grid
     ''' from MyMember.
     ''' </summary>
-    Private Sub btn_LoadCases_Remove_Click(sender As Object, e As EventArgs)
+    Private Sub btn_LoadCases_Remove_Click(sender As Object, e As EventArgs) Handles btn_LoadCases_Remove.Click
         Dim IndRow As Integer
         frm_MsgBoxYesNo.Text = Me.Text
         frm_MsgBoxYesNo.lbl_Msgbox_Question.Text = MessageRemoveText & " " & LoadCaseText & " " & CStr(indLoadCaseEnCours + 1) & " ?"
@@ -349,7 +349,7 @@ Partial Public Class frm_Loads
     ''' Appends a new concentrated load to the selected case, shows it in the next free row and
     ''' selects that row.
     ''' </summary>
-    Private Sub btn_ConcentratedForces_Add_Click(sender As Object, e As EventArgs)
+    Private Sub btn_ConcentratedForces_Add_Click(sender As Object, e As EventArgs) Handles btn_ConcentatedForces_Add.Click
         Dim newConcentratedLoads As New cls_ConcentratedLoads(1, MyMember.Length / 2)
         DesactiveCase(Me.tpanel_ConcentratedLoads, indConcentratedEnCours)
         MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads.Add(newConcentratedLoads)
@@ -375,7 +375,7 @@ Partial Public Class frm_Loads
     ''' Deletes the selected concentrated load after confirmation and rebuilds the grid, so the rows
     ''' below it move up one.
     ''' </summary>
-    Private Sub btn_ConcentratedForces_Remove_Click(sender As Object, e As EventArgs)
+    Private Sub btn_ConcentratedForces_Remove_Click(sender As Object, e As EventArgs) Handles btn_ConcentratedForces_Remove.Click
         Dim IndRow As Integer
         frm_MsgBoxYesNo.Text = Me.Text
         frm_MsgBoxYesNo.lbl_Msgbox_Question.Text = MessageRemoveText & " " & ConcentratedLoadsText & " " & CStr(indConcentratedEnCours + 1) & " ?"

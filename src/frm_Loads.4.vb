@@ -162,7 +162,7 @@ Partial Public Class frm_Loads
     ''' and recalculates. The load is built from 1 and half the member length, so for a length of 6
     ''' the second argument is 3.
     ''' </summary>
-    Private Sub btn_ConcentratedForces_zz_Add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_ConcentratedForces_zz_Add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ConcentatedForces_zz_Add.Click
 
         Dim NewConcentratedLoads As New cls_ConcentratedLoads(1, MyMember.Length / 2)
 
@@ -203,7 +203,7 @@ Partial Public Class frm_Loads
     ''' Asks for confirmation, then deletes the selected point load and refreshes the table from the
     ''' remaining loads.
     ''' </summary>
-    Private Sub btn_ConcentratedForces_zz_Remove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_ConcentratedForces_zz_Remove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ConcentratedForces_zz_Remove.Click
 
         frm_MsgBoxYesNo.Text = Me.Text
         With frm_MsgBoxYesNo.lbl_Msgbox_Question
@@ -643,7 +643,7 @@ Partial Public Class frm_Loads
     ''' Appends a default spread load built from 0, 1, the member length and 1, gives it a table
     ''' row, selects it and recalculates. The Add button turns off once three loads exist.
     ''' </summary>
-    Private Sub btn_DistributedForces_Add_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn_DistributedForces_Add_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_DistributedForces_Add.Click
 
         Dim NewDistributedLoads As New cls_DistributedLoads(0, 1, MyMember.Length, 1)
 
@@ -684,7 +684,7 @@ Partial Public Class frm_Loads
     ''' every row from the remaining loads. That call also resets the selection and the Remove
     ''' button.
     ''' </summary>
-    Private Sub btn_DistributedForces_Remove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_DistributedForces_Remove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_DistributedForces_Remove.Click
 
         frm_MsgBoxYesNo.Text = Me.Text
         With frm_MsgBoxYesNo.lbl_Msgbox_Question

@@ -309,7 +309,7 @@ Partial Public Class frm_Loads
     End Sub
 
     ' btn_DistributedForces_zz_Add_Click() 
-    Private Sub btn_DistributedForces_zz_Add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_DistributedForces_zz_Add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_DistributedForces_zz_Add.Click
         ' The new load is built before the previous row is deselected; only its x2 argument
         ' depends on the member.
         Dim newLoad As New cls_DistributedLoads(0, 1, MyMember.Length, 1)
@@ -336,7 +336,7 @@ Partial Public Class frm_Loads
     End Sub
 
     ' btn_DistributedForces_zz_Remove_Click() 
-    Private Sub btn_DistributedForces_zz_Remove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_DistributedForces_zz_Remove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_DistributedForces_zz_Remove.Click
         Dim i As Integer
         ' Uses the shared frm_MsgBoxYesNo form, titled like this form, and names the selected row
         ' by its one-based number.

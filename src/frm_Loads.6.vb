@@ -11,7 +11,7 @@ Partial Public Class frm_Loads
 
 #End Region
 
-    Private Sub txt_Others_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_SurfaceLoad_zz_Load.TextChanged
+    Private Sub txt_Others_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_SurfaceLoad_zz_Load.TextChanged, txt_AxialForce_Force.TextChanged, txt_EndMoments_Left.TextChanged, txt_EndMoments_Right.TextChanged, txt_EndMoments_zz_Left.TextChanged, txt_EndMoments_zz_Right.TextChanged, txt_SurfaceLoad_Load.TextChanged
         ' Returns at once while lBuild is set, so Text assignments made while the form is being
         ' built do not write back into the load case or trigger recalculation.
         If lBuild = True Then Exit Sub
@@ -115,7 +115,7 @@ Partial Public Class frm_Loads
     End Sub
 
     Private Sub txt_Others_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) _
-    Handles txt_SurfaceLoad_zz_Load.GotFocus
+    Handles txt_SurfaceLoad_zz_Load.GotFocus, txt_AxialForce_Force.GotFocus, txt_EndMoments_Left.GotFocus, txt_EndMoments_Right.GotFocus, txt_EndMoments_zz_Left.GotFocus, txt_EndMoments_zz_Right.GotFocus, txt_SurfaceLoad_Load.GotFocus
         ' Tab index 0 uses the first set of load tables and any other index uses the _zz tables.
         ' The highlighted concentrated and distributed rows are cleared before the repaint, so the
         ' drawing no longer marks a selected load once a plain value box has focus.
@@ -130,7 +130,7 @@ Partial Public Class frm_Loads
     End Sub
 
     Private Sub txt_Others_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) _
-    Handles txt_SurfaceLoad_zz_Load.LostFocus
+    Handles txt_SurfaceLoad_zz_Load.LostFocus, txt_AxialForce_Force.LostFocus, txt_EndMoments_Left.LostFocus, txt_EndMoments_Right.LostFocus, txt_EndMoments_zz_Left.LostFocus, txt_EndMoments_zz_Right.LostFocus, txt_SurfaceLoad_Load.LostFocus
 
         ' Reformats the value only when the last entry was accepted, which normalises valid text
         ' to the stored value in the current units.
@@ -138,7 +138,7 @@ Partial Public Class frm_Loads
     End Sub
 
     Private Sub txt_Others_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) _
-    Handles txt_SurfaceLoad_zz_Load.KeyPress
+    Handles txt_SurfaceLoad_zz_Load.KeyPress, txt_AxialForce_Force.KeyPress, txt_EndMoments_Left.KeyPress, txt_EndMoments_Right.KeyPress, txt_EndMoments_zz_Left.KeyPress, txt_EndMoments_zz_Right.KeyPress, txt_SurfaceLoad_Load.KeyPress
 
         ' Enter reformats even when Tag is "ERROR", so rejected text is replaced by the last
         ' stored value, and the whole text is selected for retyping.
@@ -339,7 +339,7 @@ Partial Public Class frm_Loads
         End With
     End Sub
 
-    Private Sub pic_Loads_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub pic_Loads_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pic_Loads.Paint
         ' Any paint of the drawing resets the flag set when the selection dialog opened.
         MultipleSelectionDialog = False
 
@@ -358,7 +358,7 @@ Partial Public Class frm_Loads
         hCotation = CSng(e.Graphics.MeasureString("X", MyFontCotation).Height / MyParAff.CRed)
     End Sub
 
-    Private Sub Toolbar_Loads_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Toolbar_Loads_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Toolbar_Loads.Paint
         ' Fills the whole toolbar with a horizontal gradient from white to the system ControlLight
         ' colour.
         Dim MyBrush As New Drawing2D.LinearGradientBrush(Toolbar_Loads.ClientRectangle, Color.White, SystemColors.ControlLight, Drawing2D.LinearGradientMode.Horizontal)
@@ -370,22 +370,22 @@ Partial Public Class frm_Loads
     ''' Each diagram has a pair of buttons of which exactly one is visible. Clicking swaps them, and
     ''' the visibility of the Active button is the on/off state that the paint handler reads.
     ''' </summary>
-    Private Sub btn_BendingMoment_Inactive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_BendingMoment_Inactive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_BendingMoment_Inactive.Click
         btn_BendingMoment_Inactive.Visible = False
         btn_BendingMoment_Active.Visible = True
         pic_Loads.Invalidate()
     End Sub
-    Private Sub btn_BendingMoment_Active_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_BendingMoment_Active_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_BendingMoment_Active.Click
         btn_BendingMoment_Inactive.Visible = True
         btn_BendingMoment_Active.Visible = False
         pic_Loads.Invalidate()
     End Sub
-    Private Sub btn_ShearForce_Inactive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_ShearForce_Inactive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ShearForce_Inactive.Click
         btn_ShearForce_Inactive.Visible = False
         btn_ShearForce_Active.Visible = True
         pic_Loads.Invalidate()
     End Sub
-    Private Sub btn_ShearForce_Active_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_ShearForce_Active_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ShearForce_Active.Click
         btn_ShearForce_Inactive.Visible = True
         btn_ShearForce_Active.Visible = False
         pic_Loads.Invalidate()

@@ -9,7 +9,7 @@ Partial Public Class frm_Loads
     ''' and refreshes its grid row and the diagram; otherwise only updates hover detection and the
     ''' cursor.
     ''' </summary>
-    Private Sub pic_Loads_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pic_Loads_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pic_Loads.MouseMove
 
 
         '---- La souris bouge: déplacement d'une charge
@@ -170,7 +170,7 @@ Partial Public Class frm_Loads
     ''' Starts a drag only for a left click while the hover detection has found loads under the
     ''' cursor.
     ''' </summary>
-    Private Sub pic_Loads_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub pic_Loads_MouseDown(sender As Object, e As MouseEventArgs) Handles pic_Loads.MouseDown
 
         If e.Button = Windows.Forms.MouseButtons.Left And indLoadFound.Count > 0 Then
             MouseEvens = Enum_MouseEvens.MouseDown
@@ -187,7 +187,7 @@ Partial Public Class frm_Loads
 
     End Sub
 
-    Private Sub pic_Loads_MouseUp(sender As Object, e As MouseEventArgs)
+    Private Sub pic_Loads_MouseUp(sender As Object, e As MouseEventArgs) Handles pic_Loads.MouseUp
         ' Ends the drag; later moves only run hover detection.
         MouseEvens = Enum_MouseEvens.Null
     End Sub
@@ -197,7 +197,7 @@ Partial Public Class frm_Loads
     ''' on the member only when they differ from the stored ones, resetting the section checks when
     ''' the loading itself changed.
     ''' </summary>
-    Private Sub btn_OK_Click(sender As Object, e As EventArgs)
+    Private Sub btn_OK_Click(sender As Object, e As EventArgs) Handles btn_OK.Click
 
         ' Collects the 1-based numbers of the load cases without any nonzero load.
         Dim indLoadCaseWithoutCharge As New List(Of Integer)
@@ -211,12 +211,12 @@ Partial Public Class frm_Loads
             ' examined, including the _zz ones.
             If i = 0 Then booOK = Not chk_Weight.Checked
             If booOK Then
-                ' Axial force, either end moment or a nonzero Uniform_LoadAndDeadWeight makes the
+                ' Axial force, either end moment or a nonzero UniformLoad makes the
                 ' case loaded; only otherwise are the individual loads examined.
                 If MyMember.LoadCases(i).AxialForce = 0 AndAlso _
                     MyMember.LoadCases(i).EndMoments(0) = 0 AndAlso _
                     MyMember.LoadCases(i).EndMoments(1) = 0 AndAlso _
-                    MyMember.LoadCases(i).Uniform_LoadAndDeadWeight(MyMember) = 0.0 Then
+                    MyMember.LoadCases(i).UniformLoad(MyMember) = 0.0 Then
                     ' The distributed loads are examined only when the case has no concentrated
                     ' loads at all.
                     If MyMember.LoadCases(i).ConcentratedLoads.Count > 0 Then
@@ -287,7 +287,7 @@ Partial Public Class frm_Loads
             ' open.
             With frm_MsgBoxYesNo
                 .lbl_Msgbox_Question.Text = msg + ". " + Me.msg_Continu + " ?"
-                .Text = MsgBoxTitle
+                .Text = Me.Text
                 .Icon = Me.Icon
                 dr = .ShowDialog
             End With
@@ -432,7 +432,7 @@ Partial Public Class frm_Loads
     ''' <summary>
     ''' Closes without writing anything back to tabMembers.
     ''' </summary>
-    Private Sub btn_Cancel_Click(sender As Object, e As System.EventArgs)
+    Private Sub btn_Cancel_Click(sender As Object, e As System.EventArgs) Handles btn_Cancel.Click
         Me.Close()
     End Sub
 

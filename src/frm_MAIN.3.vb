@@ -334,7 +334,7 @@ Partial Public Class frm_MAIN
     End Sub
 
 #Region "Handles & Methods - Fichiers"
-    Private Sub File_Close_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnu_File_Close.Click
+    Private Sub File_Close_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnu_File_Close.Click, TabMember_btn_Close.Click, cmnu_TabMembers_Close.Click
 
         CloseMemberFile(indMemberEnCours, sender)
 
@@ -374,7 +374,7 @@ Partial Public Class frm_MAIN
 
     End Sub
 
-    Private Sub mnu_File_CloseAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnu_File_CloseAll.Click
+    Private Sub mnu_File_CloseAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnu_File_CloseAll.Click, cmnu_TabMembers_CloseAll.Click
 
         ' Backward order for the same reason as the exit handler. A Cancel answer skips only that
         ' member, and the loop goes on with lower indices.
@@ -388,7 +388,7 @@ Partial Public Class frm_MAIN
     ''' Copies the current member into a new, unsaved member with the next generated name and makes
     ''' the copy current.
     ''' </summary>
-    Private Sub mnu_File_Duplicate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_File_Duplicate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_File_Duplicate.Click, cmnu_TabMembers_Duplicate.Click
 
         nbNewFiles = nbNewFiles + 1
 
@@ -420,7 +420,7 @@ Partial Public Class frm_MAIN
 #End Region
 
 #Region "Handles - Aide/Support"
-    Private Sub mnu_Tools_PRSCatalogue_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub mnu_Tools_PRSCatalogue_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnu_Tools_PRSCatalogue.Click
 
         frm_PRSCatalogue.ShowDialog()
         frm_PRSCatalogue.Dispose()
@@ -471,7 +471,7 @@ Partial Public Class frm_MAIN
     '******************************************
     '* Panel images resize *
     '*******************************************
-    Private Sub Split_frmMAIN_bottom_top_Panel2_Resize(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub Split_frmMAIN_bottom_top_Panel2_Resize(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles Split_frmMAIN_h2_h.Resize
 
         ' Same height rule as in frm_MAIN_Resize, without the 2-pixel margin.
         img_MAIN.Height = Split_frmMAIN_h2_h.Panel1.Height - TabPage_Member.Height
@@ -690,7 +690,7 @@ Partial Public Class frm_MAIN
     ''' Cycles the length unit 0 → 1 → 2 → 0, which assumes three entries in tabLengthUnits, then
     ''' redraws with the new unit.
     ''' </summary>
-    Private Sub StatusBar_lbl_LengthsUnit_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub StatusBar_lbl_LengthsUnit_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles StatusBar_lbl_LengthsUnit.Click
 
         If indLengthUnit = 2 Then
             indLengthUnit = 0
@@ -705,7 +705,7 @@ Partial Public Class frm_MAIN
     ''' <summary>
     ''' Same three-step cycle for dimensions, also read from tabLengthUnits.
     ''' </summary>
-    Private Sub StatusBar_lbl_DimensionsUnit_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub StatusBar_lbl_DimensionsUnit_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles StatusBar_lbl_DimensionsUnit.Click
 
         If indDimensionUnit = 2 Then
             indDimensionUnit = 0
@@ -717,7 +717,7 @@ Partial Public Class frm_MAIN
 
     End Sub
 
-    Private Sub StatusBar_lbl_ForcesUnit_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub StatusBar_lbl_ForcesUnit_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles StatusBar_lbl_ForcesUnit.Click
 
         If indForceUnit = 2 Then
             indForceUnit = 0
@@ -734,7 +734,7 @@ Partial Public Class frm_MAIN
     ''' Steps to the next interface language and reloads texts, then aligns the calculation-note
     ''' language and the help file with it.
     ''' </summary>
-    Private Sub StatusBar_lbl_Langue_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub StatusBar_lbl_Langue_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles StatusBar_lbl_Langue.Click
 
         If tabLangue.Count > 0 Then
 
@@ -791,7 +791,7 @@ Partial Public Class frm_MAIN
 
     End Sub
 
-    Private Sub StatusBar_lbl_LogoELNEVIK_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub StatusBar_lbl_LogoELNEVIK_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles StatusBar_lbl_LogoELNEVIK.Click
 
         Try
             ' Any failure to launch the site is caught and reported with the str_Internet message

@@ -13,7 +13,7 @@ Partial Public Class frm_MAIN
     ''' instance that is shown modally and disposed afterwards, and most handlers then invalidate
     ''' img_MAIN so the drawing repaints.
     ''' </summary>
-    Private Sub StatusBar_lbl_LogoPriroNor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StatusBar_lbl_LogoPriroNor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusBar_lbl_LogoPriroNor.Click
         Try
             ' Process.Start hands the address to the shell, which opens it in the default browser;
             ' any exception from that is caught and reported with the str_Internet message, so it
@@ -601,7 +601,7 @@ Partial Public Class frm_MAIN
 #End Region
 #Region "BARRE OUTILS - DONNEES MEMBRES"
     Private Sub MemberData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-                Handles mnu_Project_MemberData.Click
+                Handles mnu_Project_MemberData.Click, StandardToolbar_btn_MemberData.Click
 
         frm_MemberData.ShowDialog()
         frm_MemberData.Dispose()
@@ -656,7 +656,7 @@ Partial Public Class frm_MAIN
 
 #End Region
     Private Sub LateralRestraints_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-                Handles mnu_Project_LateralRestraints.Click
+                Handles mnu_Project_LateralRestraints.Click, StandardToolbar_btn_LateralRestraints.Click
 
         ' Opens the lateral restraints dialog modally, then disposes it.
         frm_LateralRestraints.ShowDialog()
@@ -668,7 +668,7 @@ Partial Public Class frm_MAIN
 #Region "LOADS"
 
     Private Sub StandardToolbar_btn_Loads_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-                Handles mnu_Project_Loads.Click
+                Handles mnu_Project_Loads.Click, StandardToolbar_btn_Loads.Click
 
         frm_Loads.ShowDialog()
         frm_Loads.Dispose()
@@ -706,7 +706,7 @@ Partial Public Class frm_MAIN
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub NationalCoefficients_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NationalCoefficients_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu_Project_Coefficients.Click, StandardToolbar_btn_Coefficients.Click
 
         ' Opens the Eurocodes dialog without setting indComandWindow, unlike the handler below.
         frm_Eurocodes.ShowDialog()
@@ -714,7 +714,7 @@ Partial Public Class frm_MAIN
 
     End Sub
     '//////////////////////////////////////////////////////////////////////////////////
-    Private Sub mnu_Tools_NationalFactors_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_Tools_NationalFactors_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_Tools_NationalFactors.Click
 
         ' indComandWindow is set before the dialog is shown, so it already holds
         ' CoefficientsPartielsParDefaut when the dialog starts.
@@ -738,7 +738,7 @@ Partial Public Class frm_MAIN
 #Region "COMBINAISONS"
 
     Private Sub StandardToolbar_btn_Combinaisons_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-                Handles mnu_Project_Combinaisons.Click
+                Handles mnu_Project_Combinaisons.Click, StandardToolbar_btn_Combinaisons.Click
 
         ' Opens the combinations dialog modally, then disposes it.
         frm_Combinaisons.ShowDialog()
@@ -751,7 +751,7 @@ Partial Public Class frm_MAIN
 
     ''' <summary>Ouverture de la fenêtre de Calcul adaptée à la sollicitation</summary>
     Private Sub StandardToolbar_btn_Calculation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-                Handles mnu_Project_Calculation.Click
+                Handles mnu_Project_Calculation.Click, StandardToolbar_btn_Calculation.Click
 
         ' Steel members go to frm_CalculationNew, and every other element type goes to
         ' frm_CalculationComposite.
@@ -773,7 +773,7 @@ Partial Public Class frm_MAIN
     End Sub
     '//////////////////////////////////////////////////////////////////////////////////
     Private Sub StandardToolbar_btn_CalculationSheet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-                Handles mnu_Project_CalculationSheet.Click
+                Handles mnu_Project_CalculationSheet.Click, StandardToolbar_btn_CalculationSheet.Click
 
         ' Applies the same edition and expert-mode check as the calculation, but for every element
         ' type, before the sheet is built for the current member.

@@ -171,7 +171,7 @@ Partial Public Class frm_MAIN
     ''' member out along its own x axis. The status line is then refreshed so its peak values follow
     ''' the same member and load case.
     ''' </summary>
-    Private Sub img_MAIN_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub img_MAIN_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles img_MAIN.Paint
 
         Dim sAffichage As strucAffichage = Nothing
 
@@ -221,7 +221,7 @@ Partial Public Class frm_MAIN
     ''' Makes the chosen tab the current member and brings the window title, the menu captions, the
     ''' load-case list and the section-dependent buttons into line with it.
     ''' </summary>
-    Private Sub TabPage_Member_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TabPage_Member_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabPage_Member.SelectedIndexChanged
 
         'Onglet de membre en cours
         indMemberEnCours = TabPage_Member.SelectedIndex
@@ -317,7 +317,7 @@ Partial Public Class frm_MAIN
 
     End Sub
 
-    Private Sub AboveStatusbar_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub AboveStatusbar_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles AboveStatusbar.Paint
 
         ' Fills the strip with a vertical gradient from ControlLight at the top to White at the
         ' bottom, covering its whole client area.
@@ -330,7 +330,7 @@ Partial Public Class frm_MAIN
     ''' Flips the clicked diagram toggle between shown and hidden, then updates the load-case
     ''' selector, the tooltips and the drawing.
     ''' </summary>
-    Private Sub AboveStatusbar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboveStatusbar_M.Click, AboveStatusbar_V.Click
+    Private Sub AboveStatusbar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboveStatusbar_M.Click, AboveStatusbar_V.Click, AboveStatusbar_Dimension.Click, AboveStatusbar_Loads.Click, AboveStatusbar_Reference.Click, AboveStatusbar_Restraints.Click, AboveStatusbar_Supports.Click
 
         ' sender is typed Object, so BorderStyle is looked up at run time. This works for any
         ' toggle label routed here.
@@ -352,7 +352,7 @@ Partial Public Class frm_MAIN
 
     End Sub
 
-    Private Sub AboveStatusbar_LoadCases_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AboveStatusbar_LoadCases_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmb_LoadCases.SelectedIndexChanged
 
         ' Storing the choice on the member lets AboveStatusbar_LoadCases_Changed restore it when
         ' the user returns to this member's tab.

@@ -204,40 +204,40 @@ Public Class frm_NewProfilePRS
             Case txt_H.Name
                 ' h must leave room for two flanges and their welds. For example, with tf 0.016
                 ' and rc 0.006 the minimum is 2*(0.016+0.00849) = 0.04897, about 49 mm.
-                Select Case ValideSaisieTextBox(sender.Text, True, False, 2 * (MySection.Tf + MySection.Rc * Sqrt(2)) * kLengthUnits(LengthUnits.mm), True, True, Limits.MAXHT * kLengthUnits(LengthUnits.mm), False, dValue)
+                Select Case ValideSaisieTextBox(sender.Text, True, False, 2 * (MySection.Tf + MySection.Rc * Sqrt(2)) * kLengthUnits(Enum_LengthUnits.mm), True, True, Limits.MAXHT * kLengthUnits(Enum_LengthUnits.mm), False, dValue)
                     Case Is <> 0
                         sender.ForeColor = ColorError
                         ' Each bound uses the other values already stored in MySection. Only the
                         ' edited field is rechecked, so changing tf does not revalidate h.
-                        GestionErreurTextBox(sender, Me.err_NewPRSprofile, 2 * (MySection.Tf + MySection.Rc * Sqrt(2)), True, False, Limits.MAXHT, True, True, kLengthUnits(LengthUnits.mm), lOK, "h", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
+                        GestionErreurTextBox(sender, Me.err_NewPRSprofile, 2 * (MySection.Tf + MySection.Rc * Sqrt(2)), True, False, Limits.MAXHT, True, True, kLengthUnits(Enum_LengthUnits.mm), lOK, "h", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
                 End Select
             Case txt_Bf.Name
-                Select Case ValideSaisieTextBox(sender.Text, True, False, (MySection.Tw + 2 * MySection.Rc * Sqrt(2)) * kLengthUnits(LengthUnits.mm), True, True, Limits.MAXBF * kLengthUnits(LengthUnits.mm), False, dValue)
+                Select Case ValideSaisieTextBox(sender.Text, True, False, (MySection.Tw + 2 * MySection.Rc * Sqrt(2)) * kLengthUnits(Enum_LengthUnits.mm), True, True, Limits.MAXBF * kLengthUnits(Enum_LengthUnits.mm), False, dValue)
                     Case Is <> 0
                         sender.ForeColor = ColorError
-                        GestionErreurTextBox(sender, Me.err_NewPRSprofile, (MySection.Tw + 2 * MySection.Rc * Sqrt(2)), True, False, Limits.MAXBF, True, True, kLengthUnits(LengthUnits.mm), lOK, "bf", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
+                        GestionErreurTextBox(sender, Me.err_NewPRSprofile, (MySection.Tw + 2 * MySection.Rc * Sqrt(2)), True, False, Limits.MAXBF, True, True, kLengthUnits(Enum_LengthUnits.mm), lOK, "bf", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
                 End Select
             Case txt_Tf.Name
                 ' The flanges cannot take more than half of what remains of h after the welds. For
                 ' example, with Ht 1.032 and rc 0.006 the limit is (1.032-0.01697)/2 = 0.5075,
                 ' unless MAXTF is lower.
-                Select Case ValideSaisieTextBox(sender.Text, True, True, Limits.MINTF * kLengthUnits(LengthUnits.mm), True, True, Min((MySection.Ht - 2 * MySection.Rc * Sqrt(2)) / 2, Limits.MAXTF) * kLengthUnits(LengthUnits.mm), False, dValue)
+                Select Case ValideSaisieTextBox(sender.Text, True, True, Limits.MINTF * kLengthUnits(Enum_LengthUnits.mm), True, True, Min((MySection.Ht - 2 * MySection.Rc * Sqrt(2)) / 2, Limits.MAXTF) * kLengthUnits(Enum_LengthUnits.mm), False, dValue)
                     Case Is <> 0
                         sender.ForeColor = ColorError
-                        GestionErreurTextBox(sender, Me.err_NewPRSprofile, Limits.MINTF, True, True, Min((MySection.Ht - 2 * MySection.Rc * Sqrt(2)) / 2, Limits.MAXTF), True, True, kLengthUnits(LengthUnits.mm), lOK, "tf", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
+                        GestionErreurTextBox(sender, Me.err_NewPRSprofile, Limits.MINTF, True, True, Min((MySection.Ht - 2 * MySection.Rc * Sqrt(2)) / 2, Limits.MAXTF), True, True, kLengthUnits(Enum_LengthUnits.mm), lOK, "tf", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
                 End Select
             Case txt_Tw.Name
-                Select Case ValideSaisieTextBox(sender.Text, True, True, Limits.MINTW * kLengthUnits(LengthUnits.mm), True, True, Min(MySection.Bf - 2 * MySection.Rc * Sqrt(2), Limits.MAXTW) * kLengthUnits(LengthUnits.mm), False, dValue)
+                Select Case ValideSaisieTextBox(sender.Text, True, True, Limits.MINTW * kLengthUnits(Enum_LengthUnits.mm), True, True, Min(MySection.Bf - 2 * MySection.Rc * Sqrt(2), Limits.MAXTW) * kLengthUnits(Enum_LengthUnits.mm), False, dValue)
                     Case Is <> 0
                         sender.ForeColor = ColorError
-                        GestionErreurTextBox(sender, Me.err_NewPRSprofile, Limits.MINTW, True, True, Min(MySection.Bf - 2 * MySection.Rc * Sqrt(2), Limits.MAXTW), True, True, kLengthUnits(LengthUnits.mm), lOK, "tw", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
+                        GestionErreurTextBox(sender, Me.err_NewPRSprofile, Limits.MINTW, True, True, Min(MySection.Bf - 2 * MySection.Rc * Sqrt(2), Limits.MAXTW), True, True, kLengthUnits(Enum_LengthUnits.mm), lOK, "tw", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
                 End Select
             Case txt_Rc.Name
                 ' With Bf 0.2 and Tw 0.006 the upper bound is 0.097/1.414, about 0.0686.
-                Select Case ValideSaisieTextBox(sender.Text, True, True, 0, True, False, (MySection.Bf - MySection.Tw) / 2 / Sqrt(2) * kLengthUnits(LengthUnits.mm), False, dValue)
+                Select Case ValideSaisieTextBox(sender.Text, True, True, 0, True, False, (MySection.Bf - MySection.Tw) / 2 / Sqrt(2) * kLengthUnits(Enum_LengthUnits.mm), False, dValue)
                     Case Is <> 0
                         sender.ForeColor = ColorError
-                        GestionErreurTextBox(sender, Me.err_NewPRSprofile, 0, True, True, (MySection.Bf - MySection.Tw) / 2 / Sqrt(2), True, False, kLengthUnits(LengthUnits.mm), lOK, "c", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
+                        GestionErreurTextBox(sender, Me.err_NewPRSprofile, 0, True, True, (MySection.Bf - MySection.Tw) / 2 / Sqrt(2), True, False, kLengthUnits(Enum_LengthUnits.mm), lOK, "c", str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, "mm")
                 End Select
         End Select
 
@@ -252,15 +252,15 @@ Public Class frm_NewProfilePRS
                 Case txt_H.Name
                     ' Stores the value back in section units by dividing by the same factor used
                     ' to scale the limits.
-                    MySection.Ht = dValue / kLengthUnits(LengthUnits.mm)
+                    MySection.Ht = dValue / kLengthUnits(Enum_LengthUnits.mm)
                 Case txt_Bf.Name
-                    MySection.Bf = dValue / kLengthUnits(LengthUnits.mm)
+                    MySection.Bf = dValue / kLengthUnits(Enum_LengthUnits.mm)
                 Case txt_Tf.Name
-                    MySection.Tf = dValue / kLengthUnits(LengthUnits.mm)
+                    MySection.Tf = dValue / kLengthUnits(Enum_LengthUnits.mm)
                 Case txt_Tw.Name
-                    MySection.Tw = dValue / kLengthUnits(LengthUnits.mm)
+                    MySection.Tw = dValue / kLengthUnits(Enum_LengthUnits.mm)
                 Case txt_Rc.Name
-                    MySection.Rc = dValue / kLengthUnits(LengthUnits.mm)
+                    MySection.Rc = dValue / kLengthUnits(Enum_LengthUnits.mm)
             End Select
 
             sender.ForeColor = ColorOK

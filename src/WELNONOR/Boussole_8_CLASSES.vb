@@ -26,7 +26,7 @@ Partial Public Class cls_Member
         If StretchingFactor <> 1 Then
 
             For i = 0 To Me.LateralRestraints.xSections.Count - 1
-                Me.LateralRestraints.xSections(i) = StretchingFactor * Me.LateralRestraints.xSections(i)
+                Me.LateralRestraints.xSections(i).x = StretchingFactor * Me.LateralRestraints.xSections(i).x
             Next i
 
             For j = 0 To Me.LoadCases.Count - 1

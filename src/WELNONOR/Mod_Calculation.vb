@@ -10,12 +10,13 @@ Imports Microsoft.VisualBasic.FileIO
 #Region "ULS Member Elastic Checking"
 
         Public Sub FLSsteelChecking(I As Integer, i_option As Integer, i_val As Double, maxval As Integer,
-                                    MyMember As cls_Member, MySection As cls_Section, MyFire As cls_Fire,
+                                    MyMember As cls_Member, MySection As cls_Section, MyFire As cls_Fire, dlamb As Double,
                                     Temp_crit As Double, TempF As Double, ByRef CombFireSatisfied As Boolean,
                                     NiveauNDC As Enum_NiveauDetailNDC, ByRef FireSatisfied As Boolean,
                                     ByRef GammaFLS() As Double,
                                     i_comb1 As Integer, j_comb As Integer, ByRef thick() As Double, ByRef TempA() As Double,
-                                    ByRef indcombFLS() As Integer, ByRef xsection() As Double, nbpointsth As Integer)
+                                    ByRef indcombFLS() As Integer, ByRef xsection() As Double, nbpointsth As Integer,
+                                    MaxThickness As Double, NewLine As Boolean, Thickness_CommercialProduct As Single)
 
             ' Rule and i_ThicknessLoad decide how i_val is read: a protection thickness under
             ' Rule, a duration in minutes under Thickness_Dimensions_Load. Both are false for any
@@ -61,7 +62,7 @@ Imports Microsoft.VisualBasic.FileIO
             Dim ratioBuck() As Double, ratioLT() As Double, ratioMN1() As Double, ratioMN2() As Double
             Dim N_Ed As Double, Vmax As Double, Mmax As Double, MAY As Double, MAZ As Double
             Dim n_res As Integer, n_resp As Integer, lindex As Integer, Lindex2 As Integer
-            Dim I_case As Short
+            Dim I_case As Short, ClassWebfi As Short, ClassFlangefi As Short
             Dim alphaTheta As Double, alphaY As Double, alphaZ As Double, alphaLT As Double
             Dim NplRd As Double, NplfiRd As Double
             Dim VplRd As Double
@@ -81,9 +82,8 @@ Imports Microsoft.VisualBasic.FileIO
             Dim iError As Integer
 
             gammafi = MyMember.Gamma
-            ' Yield strength at 20 °C, taken from the steel standard and the thicker of web and
-            ' flange.
-            fya20 = MySection.LimiteFy(MyMember.ECFactors.SteelStandard, Max(MySection.Tw, MySection.Tf))
+            ' Yield strength at 20 °C, the section's steel value (lower of flange and web).
+            fya20 = MySection.LimiteFy()
             ' i_RV = 0 selects recommended values and 1 national-annex values, and it is passed to
             ' every FacteurReductionTemp call. With a class 4 section, i_RV = 1 also switches to
             ' the alternative formulation below.
@@ -99,7 +99,9 @@ Imports Microsoft.VisualBasic.FileIO
             ' For example, fya20 = 235000 gives epsilon = 1, and fya20 = 355000 gives about 0.814.
             epsilon = Sqrt(235000 / fya20)
             reducedEps = 0.85 * epsilon
-            MySection.SectionEfficace(MyMember.ECFactors.SteelStandard, Aeff, WeffYCom, WeffYTen, WeffZCom, WeffZTen)
+            Aeff = MySection.AireEfficace(4, 4, epsilon)
+            MySection.ModuleEfficace_yy(4, 4, epsilon, WeffYCom, WeffYTen)
+            MySection.ModuleEfficace_zz(4, 4, epsilon, WeffZCom, WeffZTen)
             ' The smaller modulus is taken so that the more highly stressed fibre governs class 4
             ' bending.
             Dim WeffY As Double = Min(WeffYCom, WeffYTen)
@@ -455,7 +457,8 @@ Imports Microsoft.VisualBasic.FileIO
                 n_res = 0
                 ' The class depends on this combination's N_Ed and Mmax, so it is recomputed for
                 ' every combination.
-                I_case = ClassifySectionfi(MyMember, N_Ed, Mmax, MySection)
+                ClassifySectionfi(MyMember, MyMember.BendingAxis, N_Ed, Mmax, MySection, ClassWebfi, ClassFlangefi)
+                I_case = Max(ClassWebfi, ClassFlangefi)
                 kETheta = FacteurReductionTemp(2, TempF, i_RV)
                 ' Two formulations run through the rest of the routine. Classes 1 to 3, or any
                 ' class with recommended values, use alphaTheta = 0.65·epsilon on every axis and
@@ -568,7 +571,7 @@ Imports Microsoft.VisualBasic.FileIO
                                 ' Restraint abscissas must be in increasing order, or the segment
                                 ' lengths come out negative.
                                 For iSeg = 0 To MyMember.LateralRestraints.xSections.Count - 2
-                                    LfzSeg(iSeg) = MyMember.LateralRestraints.xSections(iSeg + 1) - MyMember.LateralRestraints.xSections(iSeg)
+                                    LfzSeg(iSeg) = MyMember.LateralRestraints.xSections(iSeg + 1).x - MyMember.LateralRestraints.xSections(iSeg).x
                                     lambdaZSeg(iSeg) = LfzSeg(iSeg) / MySection.iz()
                                     lambdaBarZSeg(iSeg) = lambdaZSeg(iSeg) / (Pi * Sqrt(893.6170212765958) * epsilon)
                                     lambdaBarZThetaSeg(iSeg) = lambdaBarZSeg(iSeg) * Sqrt(kyTheta / kETheta)
@@ -581,7 +584,7 @@ Imports Microsoft.VisualBasic.FileIO
                                 lambdaBarYTheta = lambdaBarY * Sqrt(kyTheta / kETheta)
                             ElseIf Not flagcont Then
                                 For iSeg = 0 To MyMember.LateralRestraints.xSections.Count - 2
-                                    LfySeg(iSeg) = MyMember.LateralRestraints.xSections(iSeg + 1) - MyMember.LateralRestraints.xSections(iSeg)
+                                    LfySeg(iSeg) = MyMember.LateralRestraints.xSections(iSeg + 1).x - MyMember.LateralRestraints.xSections(iSeg).x
                                     lambdaYSeg(iSeg) = LfySeg(iSeg) / MySection.iy()
                                     lambdaBarYSeg(iSeg) = lambdaYSeg(iSeg) / (Pi * Sqrt(893.6170212765958) * epsilon)
                                     lambdaBarYThetaSeg(iSeg) = lambdaBarYSeg(iSeg) * Sqrt(kyTheta / kETheta)
@@ -601,7 +604,7 @@ Imports Microsoft.VisualBasic.FileIO
                             lambdaBarZTheta = lambdaBarZ * Sqrt(kp02Theta / kETheta)
                         ElseIf Not flagcont Then
                             For iSeg = 0 To MyMember.LateralRestraints.xSections.Count - 2
-                                LfzSeg(iSeg) = MyMember.LateralRestraints.xSections(iSeg + 1) - MyMember.LateralRestraints.xSections(iSeg)
+                                LfzSeg(iSeg) = MyMember.LateralRestraints.xSections(iSeg + 1).x - MyMember.LateralRestraints.xSections(iSeg).x
                                 Ncrz(iSeg) = 2072616924.2287652 * MySection.Izz() / LfzSeg(iSeg) ^ 2
                                 lambdaBarZSeg(iSeg) = Sqrt(Aeff * fya20 / Ncrz(iSeg))
                                 lambdaBarZThetaSeg(iSeg) = lambdaBarZSeg(iSeg) * Sqrt(kp02Theta / kETheta)
@@ -613,7 +616,7 @@ Imports Microsoft.VisualBasic.FileIO
                             lambdaBarYTheta = lambdaBarY * Sqrt(kp02Theta / kETheta)
                         ElseIf Not flagcont Then
                             For iSeg = 0 To MyMember.LateralRestraints.xSections.Count - 2
-                                LfySeg(iSeg) = MyMember.LateralRestraints.xSections(iSeg + 1) - MyMember.LateralRestraints.xSections(iSeg)
+                                LfySeg(iSeg) = MyMember.LateralRestraints.xSections(iSeg + 1).x - MyMember.LateralRestraints.xSections(iSeg).x
                                 Ncry(iSeg) = 2072616924.2287652 * MySection.Iyy() / LfySeg(iSeg) ^ 2
                                 lambdaBarYSeg(iSeg) = Sqrt(Aeff * fya20 / Ncry(iSeg))
                                 lambdaBarYThetaSeg(iSeg) = lambdaBarYSeg(iSeg) * Sqrt(kp02Theta / kETheta)
@@ -865,7 +868,7 @@ Imports Microsoft.VisualBasic.FileIO
                     End If
 
                     If MyMember.LateralRestraints.xSections.Count - 1 > 0.000001 Then
-                        AtRestraint = Abs(LCase.xSections(j) - MyMember.LateralRestraints.xSections(n_res)) <= 0.000001
+                        AtRestraint = Abs(LCase.xSections(j) - MyMember.LateralRestraints.xSections(n_res).x) <= 0.000001
                     End If
 
                     ' When not continuously restrained (Flag or discrete restraints), this block
@@ -882,7 +885,7 @@ Imports Microsoft.VisualBasic.FileIO
                             lindex = 0
                         ElseIf Not MyMember.LateralRestraints.IsContinue Then
                             For iSec = 0 To LCase.xSections.Count - 1
-                                If Abs(MyMember.LateralRestraints.xSections(n_res) - LCase.xSections(iSec)) <= 0.000001 Then
+                                If Abs(MyMember.LateralRestraints.xSections(n_res).x - LCase.xSections(iSec)) <= 0.000001 Then
                                     lindex = iSec
                                     Exit For
                                 End If
@@ -900,7 +903,7 @@ Imports Microsoft.VisualBasic.FileIO
                             Lindex2 = 0
                         ElseIf KeyPointsRestraints Then
                             For iSec = 0 To LCase.xSections.Count - 1
-                                If Abs(MyMember.LateralRestraints.xSections(n_resp) - LCase.xSections(iSec)) <= 0.000001 Then
+                                If Abs(MyMember.LateralRestraints.xSections(n_resp).x - LCase.xSections(iSec)) <= 0.000001 Then
                                     Lindex2 = iSec
                                     Exit For
                                 End If
@@ -938,14 +941,14 @@ Imports Microsoft.VisualBasic.FileIO
                                 If MyMember.BendingAxis = Enum_BendingAxis.yy Then
                                     LfySeg(n_res) = LcMem
                                     If KeyPointsRestraints Then
-                                        LfzSeg(n_res) = MyMember.LateralRestraints.xSections(n_resp) - MyMember.LateralRestraints.xSections(n_res)
+                                        LfzSeg(n_res) = MyMember.LateralRestraints.xSections(n_resp).x - MyMember.LateralRestraints.xSections(n_res).x
                                     Else
                                         LfzSeg(n_res) = LcMem
                                     End If
                                 Else
                                     LfzSeg(n_res) = LcMem
                                     If KeyPointsRestraints Then
-                                        LfySeg(n_res) = MyMember.LateralRestraints.xSections(n_resp) - MyMember.LateralRestraints.xSections(n_res)
+                                        LfySeg(n_res) = MyMember.LateralRestraints.xSections(n_resp).x - MyMember.LateralRestraints.xSections(n_res).x
                                     Else
                                         LfySeg(n_res) = LcMem
                                     End If
@@ -1723,7 +1726,7 @@ Imports Microsoft.VisualBasic.FileIO
                             ' restraint.
                             n_res = 0
                             For j = 0 To LCase.xSections.Count - 1
-                                If (Not flagcont AndAlso Abs(LCase.xSections(j) - MyMember.LateralRestraints.xSections(n_res)) <= 0.000001 AndAlso n_res < MyMember.LateralRestraints.xSections.Count - 1) OrElse (flagcont AndAlso j = LCase.xSections.Count - 1) Then
+                                If (Not flagcont AndAlso Abs(LCase.xSections(j) - MyMember.LateralRestraints.xSections(n_res).x) <= 0.000001 AndAlso n_res < MyMember.LateralRestraints.xSections.Count - 1) OrElse (flagcont AndAlso j = LCase.xSections.Count - 1) Then
 
                                     If Not flagcont And KeyPointsRestraints Then
                                         n_resp = n_res + 1

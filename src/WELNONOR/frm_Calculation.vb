@@ -88,7 +88,7 @@ Partial Public Class frm_Calculation
             tabMembers(indMemberEnCours).LoadCases(0).DistributedLoads.Add(New cls_DistributedLoads(0, Poids, tabMembers(indMemberEnCours).Length, Poids))
             ' Combinations are rebuilt after the self-weight is added, so every combination used
             ' by the checks includes it.
-            LoadsCombinationELs(tabMembers(indMemberEnCours))
+            LoadsCombinationEL(tabMembers(indMemberEnCours))
             ULSChecking_Steel(tabMembers(indMemberEnCours), MySelectedProfiles(i), IsSatisfied, Enum_NiveauDetailNDC.None)
             ' Checks run in sequence: serviceability only if the strength check passed, and fire
             ' only if both passed, fire calculation is on and there is at least one fire
@@ -97,7 +97,7 @@ Partial Public Class frm_Calculation
             If IsSatisfied Then _
             If tabMembers(indMemberEnCours).Fire.lCalculation Then _
             If tabMembers(indMemberEnCours).CombinaisonsELF.Count > 0 Then _
-            FLS_options(tabMembers(indMemberEnCours), MySelectedProfiles(i), tabMembers(indMemberEnCours).Fire, tabMembers(indMemberEnCours).Fire.Material, IsSatisfied, Enum_NiveauDetailNDC.Intermediare, 0)
+            FLS_options(tabMembers(indMemberEnCours), MySelectedProfiles(i), False, tabMembers(indMemberEnCours).Fire, IsSatisfied, False, Enum_NiveauDetailNDC.Intermediaire, 0)
             If IsSatisfied Then
                grid_SelectedProfiles(3, i).Style.ForeColor = Color.Red
                MySelectedProfiles(i).VerifiedState = Enum_VerifiedState.Satisfied
