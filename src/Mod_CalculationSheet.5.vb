@@ -176,12 +176,12 @@ Partial Module Mod_CalculationSheet
             End If
 
             'charge uniformément répartie
-            If Math.Abs(MyMember.LoadCases(i).GetDistributedLoadValue(MyMember)) > 0.00001 Then
-                ' The test uses the equivalent line load returned by GetDistributedLoadValue, not
+            If Math.Abs(MyMember.LoadCases(i).UniformLoad(MyMember)) > 0.00001 Then
+                ' The test uses the equivalent line load returned by UniformLoad, not
                 ' SurfaceLoad itself. The first line shows the surface load p. The second shows q
                 ' computed from the member, recomputed by a second call.
                 AddLigneNDC(TABW2 & dictionary_language.Item("UNIFORMLOAD") & " :" & TAB01 & "p = " & GetStringInUnit(MyMember.LoadCases(i).SurfaceLoad, Enum_TypeOfVariable.SurfaceForce, True))
-                AddLigneNDC(TAB01 & dictionary_language.Item("EQUIVALENTLOAD") & " :\T55 q = p(D\-1\= + D\-2\=)/2 = " & GetStringInUnit(MyMember.LoadCases(i).GetDistributedLoadValue(MyMember), Enum_TypeOfVariable.LineForce, True))
+                AddLigneNDC(TAB01 & dictionary_language.Item("EQUIVALENTLOAD") & " :\T55 q = p(D\-1\= + D\-2\=)/2 = " & GetStringInUnit(MyMember.LoadCases(i).UniformLoad(MyMember), Enum_TypeOfVariable.LineForce, True))
                 SauteLigne()
             End If
 

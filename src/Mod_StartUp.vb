@@ -464,8 +464,8 @@ Module Mod_StartUp
 
         ' Languages CHM
         myFILEs = myDirInfo.GetFiles("*.chm")
+        tabLangueHelp = New List(Of String)
         If myFILEs.GetUpperBound(0) > -1 Then
-            tabLangueHelp = New List(Of String)
 
             For Each myFileInSearch As FileInfo In myFILEs
                 strExtraction = myFileInSearch.Name.LastIndexOf("_")
