@@ -831,6 +831,22 @@ Partial Module Mod_Calculation
         lambda_acier = Math.Sqrt(235000 / fy_in)
         lambdap = 0.85 * lambda_acier
 
+        ' A CHS has neither flange nor web: D/t against 50, 70 and 90 times the square of the fire
+        ' epsilon, as Classe_CHS does at normal temperature.
+        If MySection.TypeOfProfile = enu_TypeOfProfile.CHS_Catalogue OrElse MySection.TypeOfProfile = enu_TypeOfProfile.CHS_Dimensions Then
+            If MySection.Dext / MySection.t <= 50 * lambdap ^ 2 Then
+                ClassWeb = 1
+            ElseIf MySection.Dext / MySection.t <= 70 * lambdap ^ 2 Then
+                ClassWeb = 2
+            ElseIf MySection.Dext / MySection.t <= 90 * lambdap ^ 2 Then
+                ClassWeb = 3
+            Else
+                ClassWeb = 4
+            End If
+            ClassFlange = ClassWeb
+            Exit Sub
+        End If
+
         ' Stress ratio across the web from axial load alone: −1 at N = 0, 1 at full squash load.
         rank = (2 * N / (MySection.Area * fy_in)) - 1 'EN 6.11.2
 

@@ -77,7 +77,7 @@ Partial Public Class cls_Member
         ElementType = Enum_ElementTypes.Steel
         TypeOfSupport = Enum_TypeOfSupport.SimplySupported
         BendingAxis = Enum_BendingAxis.yy
-        Orientation = Enum_Orientation.Horizontal
+        Orientation = Enum_Orientation.Vertical
         WeightIsTakenIntoAccount = True
 
         Section = New cls_Section(enu_TypeOfProfile.Rolled_Catalogue)
@@ -196,7 +196,7 @@ Partial Public Class cls_Member
     ''' </summary>
     Public Function DirectoryName() As String
         If IsNewFile OrElse FileName = String.Empty Then Return DirectoryMEMBER.Working
-        Return Repertoire(FileName)
+        Return System.IO.Path.GetDirectoryName(FileName)
     End Function
 
 #End Region

@@ -1162,6 +1162,9 @@ Partial Public Class cls_Member
 
                         'SelectedProfiles:
                         For I = 0 To NBSELECTED - 1
+                            ' Each selected profile starts from an empty section, so no dimension of
+                            ' the previous one is carried over.
+                            aSection = New cls_Section(enu_TypeOfProfile.Rolled_Catalogue)
                             aSection.Gamme = aDoubleDictionary("SELECTED " & I + 1 & " GAMME")
                             aSection.Etiquette = aDoubleDictionary("SELECTED " & I + 1 & " LABEL")
                             ' TYPE must be a whole number from 0 to 2. Text such as "1.5" or "3"

@@ -13,8 +13,8 @@ Partial Public Class frm_CalculationNew
                                      ByVal lNewGrade As Boolean, ByVal lNewQualite As Boolean)
         grid_Steel.Rows.Add()
         Dim iLig As Integer = grid_Steel.RowCount
-        ' A fixed 14-pixel row height keeps the grid compact.
-        grid_Steel.Rows.Item(iLig - 1).Height = 14
+        ' A fixed 18-pixel row height keeps the grid compact (Mono draws no text in a 14-pixel row).
+        grid_Steel.Rows.Item(iLig - 1).Height = 18
         grid_Steel.Item(col_Steel_Grade.Index, iLig - 1).Value = MySteel.Nuance
         If lNewGrade = True Then
             grid_Steel.Item(col_Steel_Grade.Index, iLig - 1).Style.ForeColor = ColorGrade

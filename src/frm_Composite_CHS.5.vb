@@ -66,7 +66,7 @@ Partial Public Class frm_Composite_CHS
 		grid_Steel.Rows.Add()
 		' RowCount is read after the add, so i - 1 is the new row.
 		i = grid_Steel.RowCount
-		grid_Steel.Rows(i - 1).Height = 14
+		grid_Steel.Rows(i - 1).Height = 18
 		grid_Steel.Item(col_Steel_Grade.Index, i - 1).Value = MySteel.Nuance
 		If lNewGrade Then
 			grid_Steel.Item(col_Steel_Grade.Index, i - 1).Style.ForeColor = ColorGrade

@@ -362,7 +362,7 @@ Partial Public Class frm_Composite_Profile
         '---------------
         grid_Steel.Rows.Add()
         Dim iLigne = grid_Steel.RowCount
-        grid_Steel.Rows(iLigne - 1).Height = 14
+        grid_Steel.Rows(iLigne - 1).Height = 18
 
         'Grade
         '-----

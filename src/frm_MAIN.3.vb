@@ -457,7 +457,8 @@ Partial Public Class frm_MAIN
     End Sub
 #End Region
 
-    Private Sub frm_MAIN_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
+    Private Sub frm_MAIN_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize, Split_frmMAIN_h2_h.VisibleChanged
+        ' Also when the panel is shown again: under Mono a hidden panel is not laid out while the form resizes.
 
         ' The image split fills the upper panel below the member tab strip, with a 2-pixel margin.
         split_imgMain.Height = Split_frmMAIN_h2_h.Panel1.Height - TabPage_Member.Height - 2

@@ -822,7 +822,17 @@ Imports Microsoft.VisualBasic.FileIO
                     Else
                         rho = (2 * VEdMax / Vpl_fi_Rd - 1) ^ 2
                     End If
-                    If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                    ' Hollow sections as in the other fire check: the whole tube for CHS, the two
+                    ' walls parallel to the shear for SHS / RHS.
+                    If MySection.TypeOfProfile = enu_TypeOfProfile.CHS_Catalogue OrElse MySection.TypeOfProfile = enu_TypeOfProfile.CHS_Dimensions Then
+                        MVRd = Min(MySection.Wply() * (1 - rho) * fya20 / gammafi.GammaM0, McRd)
+                    ElseIf MySection.TypeOfProfile <> enu_TypeOfProfile.Rolled_Catalogue AndAlso MySection.TypeOfProfile <> enu_TypeOfProfile.Welded_Catalogue AndAlso MySection.TypeOfProfile <> enu_TypeOfProfile.Welded_Dimensions Then
+                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                            MVRd = Min((MySection.Wply() - 2 * rho * (MySection.H_HS() * MySection.t) ^ 2 / MySection.t / 4) * fya20 / gammafi.GammaM0, McRd)
+                        Else
+                            MVRd = Min((MySection.Wplz() - 2 * rho * (MySection.B * MySection.t) ^ 2 / MySection.t / 4) * fya20 / gammafi.GammaM0, McRd)
+                        End If
+                    ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
                         ' Capped at McRd so that shear never raises the bending resistance.
                         MVRd = Min((MySection.Wply() - rho * MySection.Avz(MyMember.ECFactors.Eta) ^ 2 / MySection.Tw / 4) * fya20 / gammafi.GammaM0, McRd)
                     Else
@@ -990,10 +1000,10 @@ Imports Microsoft.VisualBasic.FileIO
                             ratioBuck(n_res) = N_Ed / NbfiRd
                         End If
                         If Mmax > 0.000001 Then
-                            ' chiLT stays 1 under continuous restraint, where the
+                            ' chiLT stays 1 under continuous restraint and for CHS / SHS, where the
                             ' lateral-torsional check is skipped and ratioLT stays at -1.
                             chiLT(n_res) = 1.0
-                            If Not flagcont Then
+                            If Not flagcont AndAlso MySection.IsDeversement() Then
                                 CriticalMoment(LCase, MySection, lindex, Lindex2, Mcr(n_res), C1(n_res), C2(n_res), psiSeg(n_res))
                                 ' WorW always takes a y-axis modulus, and ratioLT is only set for
                                 ' yy bending. lambdaLT0 further down also reads this WorW, so this
