@@ -566,6 +566,7 @@ Partial Public Class frm_MAIN
                 ' A plain Save of an existing file writes only when the title ends with the star
                 ' that marks a changed member; otherwise it does nothing.
                 tabMembers(indMemberEnCours).SaveMemberEnCoursInFile()
+                TabPage_Member.SelectedTab.Text = tabMembers(indMemberEnCours).Title
             End If
 
         End If
