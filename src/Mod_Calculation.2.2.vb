@@ -33,13 +33,14 @@ Partial Module Mod_Calculation
             ' below needs it, so it must come before the first title.
             MyNDCFile.CreationBloc(Bloc)
 
-            ' Synthese gets a level-1 title. Any other level whose numeric value is below 3
-            ' gets a level-2 title; higher values get no title here.
-            If NiveauNDC = Enum_NiveauDetailNDC.Synthese Then
+            ' Every level but None gets the level-1 title (Perso comes here only with lULS). The
+            ' levels that print the combinations add a level-2 title; under Perso that needs
+            ' lULS_Details and a checked combination that is also selected.
+            If NiveauNDC <> Enum_NiveauDetailNDC.None Then
                 SautePage()
                 AddTitre(1, Bloc("ULTIMATE"))
-            ElseIf NiveauNDC < 3 Then
-                SautePage()
+            End If
+            If NiveauNDC = Enum_NiveauDetailNDC.Intermediaire OrElse NiveauNDC = Enum_NiveauDetailNDC.Detaillee OrElse (NiveauNDC = Enum_NiveauDetailNDC.Perso AndAlso MyMember.NDCperso.lULS_Details AndAlso MyMember.CombinaisonsELU.Exists(Function(c) c.IsChecked AndAlso c.IsSelected)) Then
                 AddTitre(2, Bloc("ULSVERIFICATIONS"))
             End If
 
@@ -457,7 +458,7 @@ Partial Module Mod_Calculation
                     ' live load comes right after G, then the others in index order. Terms
                     ' with coefficient 0 are dropped, and a coefficient whose text is "1" is
                     ' not written.
-                    If NiveauNDC = Enum_NiveauDetailNDC.Intermediaire OrElse NiveauNDC = Enum_NiveauDetailNDC.Detaillee Then
+                    If NiveauNDC = Enum_NiveauDetailNDC.Intermediaire OrElse NiveauNDC = Enum_NiveauDetailNDC.Detaillee OrElse (NiveauNDC = Enum_NiveauDetailNDC.Perso AndAlso MyMember.NDCperso.lULS_Details AndAlso MyMember.CombinaisonsELU(iCombo).IsSelected) Then
                         ComboText = MyMember.CombinaisonsELU(iCombo).Name & " = "
                         If GetStringInUnit(MyMember.CombinaisonsELU(iCombo).Coefficients(0), Enum_TypeOfVariable.None, False) <> "1" Then
                             ComboText &= GetStringInUnit(MyMember.CombinaisonsELU(iCombo).Coefficients(0), Enum_TypeOfVariable.None, False)
@@ -1313,7 +1314,7 @@ Partial Module Mod_Calculation
                     End If
 
                     '-------------------- Calculation sheet for the combination
-                    If NiveauNDC = Enum_NiveauDetailNDC.Intermediaire OrElse NiveauNDC = Enum_NiveauDetailNDC.Detaillee Then
+                    If NiveauNDC = Enum_NiveauDetailNDC.Intermediaire OrElse NiveauNDC = Enum_NiveauDetailNDC.Detaillee OrElse (NiveauNDC = Enum_NiveauDetailNDC.Perso AndAlso MyMember.NDCperso.lULS_Details AndAlso MyMember.CombinaisonsELU(iCombo).IsSelected) Then
                         AddTitre(3, Bloc("CROSSSECTIONS"))
                         AddLigneNDC(TABW2 & Bloc("CLASS") & ":\T60" & CStr([Class]))
                         If [Class] = 4 Then
@@ -1716,7 +1717,7 @@ Partial Module Mod_Calculation
                                 ElseIf MyMember.LateralRestraints.xSections.Count > 2 Then
                                     AddLigneNDC(TABW2 & Bloc("CRITERION") & " (" & Bloc("SEGMENT") & " " & CStr(CInt(PositionForGovCritCombo(10)) + 1) & "): \T60\SG\s\-LT,max\=\T68" & CriteriaInNDC(GovCritCombo(10)))
                                 End If
-                                If NiveauNDC = Enum_NiveauDetailNDC.Detaillee Then
+                                If NiveauNDC = Enum_NiveauDetailNDC.Detaillee OrElse (NiveauNDC = Enum_NiveauDetailNDC.Perso AndAlso MyMember.NDCperso.lULS_Details) Then
                                     For iLTSegment As Integer = 0 To MyMember.LateralRestraints.xSections.Count - 2
                                         SauteLigne()
                                         If MyMember.LateralRestraints.xSections.Count > 2 Then
@@ -1800,7 +1801,7 @@ Partial Module Mod_Calculation
                                 AddLigneNDC(TABW2 & Bloc("CRITERION") & " 6.62 (" & Bloc("SEGMENT") & " " & CStr(CInt(PositionForGovCritCombo(12)) + 1) & "): \T60\SG\s\-bMN2,max\=\T68" & CriteriaInNDC(GovCritCombo(12)))
                             End If
                             SauteLigne()
-                            If NiveauNDC = Enum_NiveauDetailNDC.Detaillee And MyMember.ECFactors.BucklingMN = Enum_BucklingMN.AnnexeA Then
+                            If (NiveauNDC = Enum_NiveauDetailNDC.Detaillee OrElse (NiveauNDC = Enum_NiveauDetailNDC.Perso AndAlso MyMember.NDCperso.lULS_Details)) And MyMember.ECFactors.BucklingMN = Enum_BucklingMN.AnnexeA Then
                                 If MyMember.BendingAxis = Enum_BendingAxis.yy Then
                                     AddLigneNDC(TABW2 & Bloc("LENGTH") & ":\T60L\-cr,y\= \T68 = " & GetStringInUnit(Lcr_y(0), Enum_TypeOfVariable.Length, True))
                                     AddLigneNDC(TABW2 & Bloc("NCRY") & ":")
@@ -1821,7 +1822,7 @@ Partial Module Mod_Calculation
                                     If Not MyMember.LateralRestraints.IsContinue Then
                                         AddLigneNDC("\TW2\G" & Bloc("SEGMENT") & " " & CStr(iSegment + 1) & " (" & Bloc("BETWEENRESTRAINTS") & " " & CStr(iSegment + 1) & " & " & CStr(iSegment + 2) & ")\g")
                                     End If
-                                    If NiveauNDC = Enum_NiveauDetailNDC.Detaillee Then
+                                    If NiveauNDC = Enum_NiveauDetailNDC.Detaillee OrElse (NiveauNDC = Enum_NiveauDetailNDC.Perso AndAlso MyMember.NDCperso.lULS_Details) Then
                                         If MyMember.ECFactors.BucklingMN = Enum_BucklingMN.AnnexeA Then
                                             If MyMember.BendingAxis = Enum_BendingAxis.yy Then
                                                 If Not MyMember.LateralRestraints.IsContinue Then
@@ -1890,8 +1891,8 @@ Partial Module Mod_Calculation
                 End If
             Next
 
-            '-------------------- Synthesis
-            If NiveauNDC = Enum_NiveauDetailNDC.Synthese Then
+            '-------------------- Synthesis (every level but None; under Perso only with lULS_Synthesis)
+            If NiveauNDC <> Enum_NiveauDetailNDC.None AndAlso (NiveauNDC <> Enum_NiveauDetailNDC.Perso OrElse MyMember.NDCperso.lULS_Synthesis) Then
                 AddTitre(2, Bloc("SYNTHESIS"))
                 AddTitre(3, Bloc("CROSSSECTIONS"))
                 ' Slots 0 to 2 are always set by the first checked combination, because their

@@ -1,0 +1,149 @@
+Imports System.Math
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' Vérification ELU acier (ULSChecking_Steel après LoadsCombinationEL, comme btn_Verify de
+''' frm_CalculationNew) et vérification incendie (FLS_options) d'une poutre sur deux appuis,
+''' G + Q uniformes, contre un calcul à la main (EN 1993-1-1 et EN 1993-1-2).
+''' </summary>
+Public Class SteelCalculationTests
+
+    Private Const L As Double = 6.0
+    Private Const G0 As Double = 5.0
+    Private Const FY As Double = 235000.0
+
+    Friend Shared Function IPE300() As cls_Section
+        TestEnvironment.Prepare()
+        Dim s As New cls_Section(enu_TypeOfProfile.Rolled_Catalogue, "IPE", "IPE 300", 0.3, 0.15, 0.0107, 0.0071, 0.015)
+        s.AcierNew = New Cls_SteelNew()
+        s.AcierNew.ImposeFy(235)
+        Return s
+    End Function
+
+    ''' <summary>Poutre L = 6 m, G et Q uniformes au centre de gravité, 1.35G + 1.5Q, G + 0.5Q en incendie.</summary>
+    Friend Shared Function Beam(ByVal q As Double, ByVal lContinuous As Boolean, Optional ByVal g As Double = G0) As cls_Member
+        TestEnvironment.Prepare()
+        Dim m As New cls_Member("T")
+        m.Length = L : m.BucklingLength = L : m.LeftWidth = 3 : m.RightWidth = 3
+        m.Orientation = Enum_Orientation.Horizontal
+        m.Gamma.GammaM0 = 1.0 : m.Gamma.GammaM1 = 1.0 : m.Gamma.GammaGSup = 1.35 : m.Gamma.GammaGInf = 1.0 : m.Gamma.GammaQ = 1.5
+        m.Gamma.GammaMfi_steel = 1.0
+        m.ECFactors.Eta = 1.2
+        m.ECFactors.BucklingM = Enum_BucklingM.Clause6322
+        m.ECFactors.BucklingMN = Enum_BucklingMN.AnnexeA
+        m.ECFactors.RecommendedValues = Enum_RecommendesValues.Eurocodes
+        m.ECFactors.PlasticMoment = Enum_PlasticMoment.Exact
+        m.ECFactors.CorrectionFactor = False
+        m.ECFactors.LTBAnslysis = Enum_LTBAnalysis.EN1993
+        m.LateralRestraints = New cls_LateralRestraints(L)
+        m.LateralRestraints.IsContinue = lContinuous
+        Dim lcG As New cls_LoadCase("G", "Dead") : lcG.Notation = "G"
+        lcG.DistributedLoads.Add(New cls_DistributedLoads(0.0, g, L, g, enu_LoadApplicationPoint.CentreG))
+        Dim lcQ As New cls_LoadCase("Q", "Live") : lcQ.Notation = "Q"
+        lcQ.Psi0 = 0.7 : lcQ.Psi1 = 0.5 : lcQ.Psi2 = 0.3
+        lcQ.DistributedLoads.Add(New cls_DistributedLoads(0.0, q, L, q, enu_LoadApplicationPoint.CentreG))
+        m.LoadCases.Add(lcG) : m.LoadCases.Add(lcQ) : m.nbLoadCases = 2
+        m.CombinaisonsELU.Add(New cls_Combinaison("ULS1", "1.35G+1.5Q", Enum_TypeOfG.GSup, 1, New Double() {1.35, 1.5}, False, Enum_FirePsi.Psi11))
+        m.CombinaisonsELS.Add(New cls_Combinaison("SLS1", "G+Q", Enum_TypeOfG.G, 1, New Double() {1.0, 1.0}, False, Enum_FirePsi.Psi11))
+        m.CombinaisonsELF.Add(New cls_Combinaison("FIRE1", "G+0.5Q", Enum_TypeOfG.G, 1, New Double() {1.0, 0.5}, False, Enum_FirePsi.Psi11))
+        Return m
+    End Function
+
+    Private Function ULS(ByVal s As cls_Section, ByVal q As Double, ByVal lContinuous As Boolean, Optional ByVal g As Double = G0) As Boolean
+        Dim m As cls_Member = Beam(q, lContinuous, g)
+        LoadsCombinationEL(m)
+        Dim ok As Boolean
+        ULSChecking_Steel(m, s, ok, Enum_NiveauDetailNDC.None, False)
+        Return ok
+    End Function
+
+    ''' <summary>Charge Q qui porte 1.35G + 1.5Q à la résistance M : M = (1.35 G + 1.5 Q) L² / 8.</summary>
+    Private Function LimitQ(ByVal MRd As Double, Optional ByVal g As Double = G0) As Double
+        Return (8 * MRd / L ^ 2 - 1.35 * g) / 1.5
+    End Function
+
+    <Fact>
+    Public Sub RestrainedIPE_BendingResistanceSeparatesSatisfiedFromNot()
+        ' IPE 300 : Wpl,y = 628.4 cm3 ; Mc,Rd = Wpl fy / gM0 = 147.7 kNm ; classe 1, V faible
+        Dim qLim As Double = LimitQ(628.4E-6 * FY / 1.0)
+        Assert.True(ULS(IPE300(), 0.99 * qLim, True))
+        Assert.False(ULS(IPE300(), 1.01 * qLim, True))
+    End Sub
+
+    <Fact>
+    Public Sub UnrestrainedIPE_LateralTorsionalBucklingGoverns()
+        ' Maintiens aux appuis seulement : Mcr (C1 = 1.127, charge au centre de gravité),
+        ' Iz = 603.8 cm4, It = 20.12 cm4, Iw = 125.9E3 cm6 ; courbe a (h/b <= 2, 6.3.2.2)
+        Dim E As Double = 210000000.0, Gs As Double = E / 2.6
+        Dim Iz As Double = 603.8E-8, It As Double = 20.12E-8, Iw As Double = 125900.0E-12
+        Dim Mcr As Double = 1.127 * PI ^ 2 * E * Iz / L ^ 2 * Sqrt(Iw / Iz + L ^ 2 * Gs * It / (PI ^ 2 * E * Iz))
+        Dim Mpl As Double = 628.4E-6 * FY
+        Dim lam As Double = Sqrt(Mpl / Mcr)
+        Dim phi As Double = 0.5 * (1 + 0.21 * (lam - 0.2) + lam ^ 2)
+        Dim chi As Double = 1 / (phi + Sqrt(phi ^ 2 - lam ^ 2))
+        Dim qLim As Double = LimitQ(chi * Mpl / 1.0)
+        Assert.True(ULS(IPE300(), 0.98 * qLim, False))
+        Assert.False(ULS(IPE300(), 1.02 * qLim, False))
+        ' la même charge passe avec un maintien continu
+        Assert.True(ULS(IPE300(), 1.02 * qLim, True))
+    End Sub
+
+    <Fact>
+    Public Sub CHS_PlasticBendingOfTheTube()
+        ' CHS 114.3 x 5 (classe 1) : Wpl = (D³ - (D - 2t)³) / 6
+        TestEnvironment.Prepare()
+        Dim s As New cls_Section(enu_TypeOfProfile.CHS_Catalogue, "CHS", "CHS 114.3x5", 0.1143, 0.005)
+        s.AcierNew = New Cls_SteelNew() : s.AcierNew.ImposeFy(235)
+        Dim Wpl As Double = (0.1143 ^ 3 - 0.1043 ^ 3) / 6
+        Dim qLim As Double = LimitQ(Wpl * FY, 0.5)
+        Assert.True(ULS(s, 0.99 * qLim, True, 0.5))
+        Assert.False(ULS(s, 1.01 * qLim, True, 0.5))
+    End Sub
+
+    ''' <summary>Première valeur "Symbole = nombre" de la note (texte de EcrireNote).</summary>
+    Friend Shared Function SheetValue(ByVal Lines As List(Of String), ByVal Symbol As String) As Double
+        For Each Line As String In Lines
+            Dim mt As Match = Regex.Match(Line, Regex.Escape(Symbol) & "\s*=\s*(-?[0-9.]+)")
+            If mt.Success Then Return Double.Parse(mt.Groups(1).Value, Globalization.CultureInfo.InvariantCulture)
+        Next
+        Throw New Xunit.Sdk.XunitException(Symbol & " absent de la note")
+    End Function
+
+    <Fact>
+    Public Sub Fire_CriticalTemperatureAndMomentRatioFollowKyTheta()
+        ' R30, 4 faces, maintien continu, matériau générique de la base (frm_Fire) ; G + 0.5Q
+        Dim s As cls_Section = IPE300()
+        Dim m As cls_Member = Beam(20.0, True)
+        With m.Fire
+            .lCalculation = True
+            .Options = Enum_FireDesignOptions.Resistance
+            .ind_Resistance = Enum_FireResistance.R30
+            .FireExposure = Enum_FireExposure.FourSides
+            .lIntermediateRestraints = True
+            .GenericMaterial = New cls_GenericMaterial(ProtectionMaterials(Enum_FireProtection.Contour)(0))
+        End With
+        LoadsCombinationEL(m)
+        MyNote = New cls_CalculationSheet("Arial", 1.5F, 3, 3)
+        Dim ok As Boolean = True, lOut As Boolean
+        FLS_options(m, s, False, m.Fire, ok, lOut, Enum_NiveauDetailNDC.Detaillee)
+        Dim Lines As New List(Of String)
+        MyNote.EcrireNote(Lines)
+
+        ' EN 1993-1-2 : mu0 = Mfi,Ed / Mpl (kappa1 = kappa2 = 1, gM,fi = 1) ; ky,theta du tableau 3.1
+        Dim Tky(,) As Double = {{400, 1.0}, {500, 0.78}, {600, 0.47}, {700, 0.23}, {800, 0.11}}
+        Dim mu0 As Double = (5.0 + 0.5 * 20.0) * L ^ 2 / 8 / (628.4E-6 * FY)
+        Dim ThetaCrit As Double = 0
+        For i As Integer = 0 To 3
+            If mu0 <= Tky(i, 1) AndAlso mu0 >= Tky(i + 1, 1) Then ThetaCrit = Tky(i, 0) + (Tky(i, 1) - mu0) / (Tky(i, 1) - Tky(i + 1, 1)) * 100
+        Next
+        Assert.InRange(SheetValue(Lines, "a,crit"), ThetaCrit - 1.5, ThetaCrit + 1)
+        ' température de l'acier protégé à 30 min, puis Gamma fi,M = mu0 / ky,theta(theta a)
+        Dim ThetaA As Double = SheetValue(Lines, "θa     ")
+        Dim ky As Double = If(ThetaA <= 400, 1.0, 1.0 - 0.22 * (ThetaA - 400) / 100)
+        Assert.InRange(ThetaA, 400, 500)
+        Assert.Equal(mu0 / ky, SheetValue(Lines, "Γfi,M,max"), 2)
+        Assert.True(ok)
+        Assert.False(lOut)
+    End Sub
+
+End Class
