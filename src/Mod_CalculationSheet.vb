@@ -351,7 +351,7 @@ Partial Friend Module Mod_CalculationSheet
                         If MyMember.Fire.lCalculation And MyMember.CombinaisonsELF.Count > 0 Then
                             ' Fire checks for steel need both the fire option and at least one
                             ' fire combination; the result goes into IsSatisfied and bFLS.
-                            FLS_options(MyMember, MyMember.SelectedProfiles(MyMember.indNDCProfile), False, MyMember.Fire, IsSatisfied, bFLS, InformationMEMBER.NiveauNDC, 0)
+                            FLS_options(MyMember, MyMember.SelectedProfiles(MyMember.indNDCProfile), ModeExecution = enu_ModeExecution.Table, MyMember.Fire, IsSatisfied, bFLS, InformationMEMBER.NiveauNDC, 0)
                         End If
 
                     End If
@@ -388,7 +388,7 @@ Partial Friend Module Mod_CalculationSheet
 
                         ' ULS checkings
                         If InformationMEMBER.NiveauNDC <> Enum_NiveauDetailNDC.Perso OrElse MyMember.NDCperso.lULS Then
-                            ULSChecking_CompositeSection(MyMember, InformationMEMBER.NiveauNDC, False, inccBRT, indicesBRT, bressUCBRT, maxUCBRT, FlexNegAxis, bULS, bULS_BRD, bSLS_fissu, bSLS_depl, bSLS_vibra, bVBA_Concrete, bULS_BRT, bVBA_ULS)
+                            ULSChecking_CompositeSection(MyMember, InformationMEMBER.NiveauNDC, ModeExecution = enu_ModeExecution.Table, inccBRT, indicesBRT, bressUCBRT, maxUCBRT, FlexNegAxis, bULS, bULS_BRD, bSLS_fissu, bSLS_depl, bSLS_vibra, bVBA_Concrete, bULS_BRT, bVBA_ULS)
                         End If
                     End If
 
@@ -398,7 +398,7 @@ Partial Friend Module Mod_CalculationSheet
                             ' The composite fire check runs only when bULS is still True after the
                             ' ULS calls. It is given CompositeSection.Section rather than a steel
                             ' profile.
-                            FLS_options(MyMember, MyMember.CompositeSection.Section, False, MyMember.Fire, IsSatisfied, bFLS, InformationMEMBER.NiveauNDC, 0)
+                            FLS_options(MyMember, MyMember.CompositeSection.Section, ModeExecution = enu_ModeExecution.Table, MyMember.Fire, IsSatisfied, bFLS, InformationMEMBER.NiveauNDC, 0)
                         End If
                     End If
                 End If

@@ -1,11 +1,10 @@
-Imports System.Text.RegularExpressions
-
 ''' <summary>
 ''' Modes sans fenêtre (Mod_StartUp.Main / TraiteArguments) lancés comme un utilisateur :
 ''' "mono A3C.exe /BATCH|/SYNTHESIS|/TABLE fichier" sur des barres enregistrées par
 ''' SaveMemberEnCoursInFile (une acier, une mixte) ; les résultats sont lus dans .txt / .a3cr.
 ''' </summary>
 Public Class BatchModeTests
+    Implements IDisposable
 
     Private ReadOnly Dir As String
 
@@ -13,6 +12,10 @@ Public Class BatchModeTests
         TestEnvironment.Prepare()
         Dir = Path.Combine(Path.GetTempPath(), "a3c_cli_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Dir)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Dir, True)
     End Sub
 
     ''' <summary>IPE 300 S235, L = 6 m, G = 5 + Q = 10 kN/m, sans poids propre, flèches vérifiées.</summary>
@@ -98,6 +101,9 @@ Public Class BatchModeTests
         RunA3C("/TABLE " & Table)
         Assert.InRange(Value(Path.Combine(Dir, "beam.a3cr"), "WZMAX"), WzMax - 0.1, WzMax + 0.1)
         Assert.InRange(Value(Path.Combine(Dir, "column.a3cr"), "GAMMAN"), GammaN - 0.001, GammaN + 0.001)
+        ' Le mode Table passe le drapeau du tableau A3C aux vérifications : code d'erreur et NMAX.
+        Assert.Equal(0, Value(Path.Combine(Dir, "column.a3cr"), "ERRORCODE"))
+        Assert.True(Value(Path.Combine(Dir, "column.a3cr"), "NMAX") > 0)
     End Sub
 
     <Fact>
