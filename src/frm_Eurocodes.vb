@@ -472,9 +472,9 @@ Public Class frm_Eurocodes
         Call MAJ_ANF()
         ' Tubular sections (CHS, SHS and RHS) hide eta and lock the plastic moment combo. RHS is
         ' included in this test but not in the one above.
-        If tabMembers(indMemberEnCours).Section.TypeOfProfile = enu_TypeOfProfile.CHS_Catalogue OrElse tabMembers(indMemberEnCours).Section.TypeOfProfile = enu_TypeOfProfile.CHS_Dimensions OrElse
+        If indMemberEnCours > -1 AndAlso (tabMembers(indMemberEnCours).Section.TypeOfProfile = enu_TypeOfProfile.CHS_Catalogue OrElse tabMembers(indMemberEnCours).Section.TypeOfProfile = enu_TypeOfProfile.CHS_Dimensions OrElse
        tabMembers(indMemberEnCours).Section.TypeOfProfile = enu_TypeOfProfile.SHS_Catalogue OrElse tabMembers(indMemberEnCours).Section.TypeOfProfile = enu_TypeOfProfile.SHS_Dimensions OrElse
-       tabMembers(indMemberEnCours).Section.TypeOfProfile = enu_TypeOfProfile.RHS_Catalogue OrElse tabMembers(indMemberEnCours).Section.TypeOfProfile = enu_TypeOfProfile.RHS_Dimensions Then
+       tabMembers(indMemberEnCours).Section.TypeOfProfile = enu_TypeOfProfile.RHS_Catalogue OrElse tabMembers(indMemberEnCours).Section.TypeOfProfile = enu_TypeOfProfile.RHS_Dimensions) Then
             Me.lbl_eta.Visible = False
             Me.txt_eta.Visible = False
             Me.cmb_Mpl.Enabled = False

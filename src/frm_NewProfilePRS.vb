@@ -88,7 +88,7 @@ Public Class frm_NewProfilePRS
             strSerie = strTmp
 
             ' The default section for a new profile, in metres.
-            MySection = New cls_Section("PRS", "PRS 1032x200", 1.032, 0.2, 0.016, 0.006, 0, 0, 0)
+            MySection = New cls_Section(enu_TypeOfProfile.Welded_Catalogue, "PRS", "PRS 1032x200", 1.032, 0.2, 0.016, 0.006, 0)
         Else
             strSerie = strTmp.Substring(0, strTmp.IndexOf(";"))
 

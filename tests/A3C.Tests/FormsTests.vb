@@ -1,0 +1,158 @@
+Imports System.Reflection
+Imports System.Reflection.Emit
+Imports System.Windows.Forms
+
+''' <summary>
+''' Les fenêtres de la construction et leurs textes (issue 7) : chaque fenêtre se crée avec ses
+''' ressources, et chaque bloc / clé de langue que le code lit est dans les fichiers .LNG livrés.
+''' </summary>
+Public Class FormsTests
+
+    <Fact>
+    Public Sub EveryFormOfTheBuild_IsCreatedWithItsResources()
+        TestEnvironment.Prepare()
+        Dim Failed As New List(Of String)
+        ' Aucune fenêtre écartée : toutes les classes Form de l'assemblage A3C ont un constructeur sans argument.
+        For Each t As Type In GetType(cls_Member).Assembly.GetTypes().Where(Function(x) GetType(Form).IsAssignableFrom(x) AndAlso Not x.IsAbstract)
+            Dim Shown As List(Of String) = ModalWatcher.Run(Sub()
+                                                                Try
+                                                                    CType(Activator.CreateInstance(t), Form).Dispose()
+                                                                Catch ex As Exception
+                                                                    Failed.Add(t.Name & " : " & ex.GetBaseException().Message)
+                                                                End Try
+                                                            End Sub)
+            If Shown.Count > 0 Then Failed.Add(t.Name & " shows " & String.Join(", ", Shown))
+        Next
+        Assert.Empty(Failed)
+    End Sub
+
+    ''' <summary>
+    ''' Les paires (bloc, clé) viennent du code compilé : un New cls_LinesOfFile(fichier de langue, "#BLOC")
+    ''' suivi de lectures dico("CLE") / dico.Item("CLE"). Un bloc "#NDC..." se lit dans le fichier NDC.
+    ''' Une clé absente lève KeyNotFoundException dans la routine de langue de la fenêtre (message d'erreur
+    ''' et textes restés ceux du designer).
+    ''' </summary>
+    <Fact>
+    Public Sub EachLanguageKeyTheCodeReads_IsInTheShippedLNGFiles()
+        TestEnvironment.Prepare()
+        Dim Pairs As HashSet(Of String) = KeysReadByTheCode()
+        Dim Missing As New List(Of String)
+        Dim Blocks As New Dictionary(Of String, Dictionary(Of String, String))
+        For Each Pair As String In Pairs
+            Dim Key As String = Pair.Split(" "c)(1)
+            For Each Bloc As String In Pair.Split(" "c)(0).Split("|"c).Where(Function(b) Not Blocks.ContainsKey(b))
+                Dim LNG As String = Path.Combine(InstallDir, If(Bloc.StartsWith("#NDC"), "Member_NDC_EN.LNG", "Member_EN.LNG"))
+                Blocks(Bloc) = New Dictionary(Of String, String)
+                Dim lof As New cls_LinesOfFile(LNG, Bloc)
+                lof.CreationBloc(Blocks(Bloc))
+            Next
+            If Not Pair.Split(" "c)(0).Split("|"c).Any(Function(b) Blocks(b).ContainsKey(Key) AndAlso Blocks(b)(Key) <> String.Empty) Then Missing.Add(Pair)
+        Next
+        Assert.True(Pairs.Count > 500, "only " & Pairs.Count & " keys found in the code")
+        Assert.Empty(Missing)
+    End Sub
+
+    ''' <summary>
+    ''' Parcourt l'IL de chaque méthode de A3C.exe : bloc d'un cls_LinesOfFile construit sur un fichier de
+    ''' langue, dictionnaire rempli par CreationBloc (variable locale, champ, ou argument d'une routine qui
+    ''' le reçoit), puis lectures dico("CLE"). Un champ rempli ailleurs donne "BLOC1|BLOC2 CLE".
+    ''' </summary>
+    Private Shared Function KeysReadByTheCode() As HashSet(Of String)
+        Dim Codes As Dictionary(Of Integer, OpCode) = GetType(OpCodes).GetFields(BindingFlags.Public Or BindingFlags.Static).Select(Function(f) CType(f.GetValue(Nothing), OpCode)).ToDictionary(Function(o) CInt(o.Value) And &HFFFF)
+        Dim Pairs As New HashSet(Of String)
+        ' Dictionnaire champ : blocs qu'on y charge n'importe où, pour les lectures hors de la méthode qui le remplit
+        Dim FieldBlocks As New Dictionary(Of String, HashSet(Of String)), FieldReads As New List(Of String())
+        Dim AllMembers As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.DeclaredOnly
+        For Each t As Type In GetType(cls_Member).Assembly.GetTypes()
+            For Each m As MethodBase In t.GetMethods(AllMembers).Cast(Of MethodBase).Concat(t.GetConstructors(AllMembers))
+                Dim il As Byte() = If(m.GetMethodBody() Is Nothing, Nothing, m.GetMethodBody().GetILAsByteArray())
+                If il Is Nothing Then Continue For
+                Dim i As Integer = 0, Prev As String = "", Source As String = "", SourceOfString As String = "", Str As String = "", Bloc As String = ""
+                Dim LofBlocks As New Dictionary(Of String, String), DicBlocks As New Dictionary(Of String, String), Loaded As New List(Of String)
+                While i < il.Length
+                    Dim v As Integer = il(i) : i += 1
+                    If v = &HFE Then v = &HFE00 Or il(i) : i += 1
+                    Dim op As OpCode = Codes(v)
+                    Dim n As Integer = 4
+                    Select Case op.OperandType
+                        Case OperandType.InlineNone : n = 0
+                        Case OperandType.ShortInlineBrTarget, OperandType.ShortInlineI, OperandType.ShortInlineVar : n = 1
+                        Case OperandType.InlineVar : n = 2
+                        Case OperandType.InlineI8, OperandType.InlineR : n = 8
+                        Case OperandType.InlineSwitch : n = 4 + 4 * BitConverter.ToInt32(il, i)
+                    End Select
+                    Dim Operand As Integer = If(n = 1, il(i), If(n = 2, BitConverter.ToInt16(il, i), If(n = 4, BitConverter.ToInt32(il, i), 0)))
+                    Dim Member As MemberInfo = Nothing
+                    Try
+                        If op.OperandType = OperandType.InlineMethod OrElse op.OperandType = OperandType.InlineField Then Member = m.Module.ResolveMember(Operand, If(t.IsGenericType, t.GetGenericArguments(), Nothing), If(m.IsGenericMethod, m.GetGenericArguments(), Nothing))
+                    Catch ex As Exception
+                    End Try
+                    ' Variable locale (ldloc / stloc / ldloca) ou champ (ldfld / stfld ...) désignés par l'instruction
+                    Dim Var As String = If(op.Name Like "[ls][dt]loc*", "L" & If(Char.IsDigit(op.Name.Last), op.Name.Last, CStr(Operand)), If(TypeOf Member Is FieldInfo, "F" & Member.DeclaringType.Name & "." & Member.Name, Nothing))
+                    ' Argument (dictionnaire passé par l'appelant), sauf Me
+                    If op.Name Like "ldarg*" AndAlso Not (op.Name = "ldarg.0" AndAlso Not m.IsStatic) Then Var = "A" & m.MetadataToken
+                    If op = OpCodes.Ldstr Then
+                        Str = m.Module.ResolveString(Operand) : SourceOfString = Source
+                    ElseIf op = OpCodes.Newobj AndAlso Member IsNot Nothing AndAlso Member.DeclaringType Is GetType(cls_LinesOfFile) Then
+                        ' Bloc nommé d'un fichier de langue (pas le fichier membre, passé en argument ou par FileName)
+                        Bloc = If(Prev = "ldstr" AndAlso Str.StartsWith("#") AndAlso Not SourceOfString.StartsWith("ldarg") AndAlso Not SourceOfString Like "*_FileName", Str, "")
+                    ElseIf Var IsNot Nothing AndAlso (op.Name.StartsWith("st")) AndAlso Prev = "newobj" Then
+                        LofBlocks(Var) = Bloc
+                    ElseIf Var IsNot Nothing AndAlso op.Name.StartsWith("stloc") AndAlso Prev.StartsWith("ldloc") AndAlso DicBlocks.ContainsKey(Loaded.Last) Then
+                        DicBlocks(Var) = DicBlocks(Loaded.Last)
+                    ElseIf Member IsNot Nothing AndAlso Member.Name = "CreationBloc" AndAlso Loaded.Count >= 2 Then
+                        Dim Dic As String = Loaded(Loaded.Count - 1)
+                        DicBlocks(Dic) = If(LofBlocks.ContainsKey(Loaded(Loaded.Count - 2)), LofBlocks(Loaded(Loaded.Count - 2)), "")
+                        If Dic.StartsWith("F") AndAlso DicBlocks(Dic) <> "" Then
+                            If Not FieldBlocks.ContainsKey(Dic) Then FieldBlocks(Dic) = New HashSet(Of String)
+                            FieldBlocks(Dic).Add(DicBlocks(Dic))
+                        End If
+                    ElseIf Member IsNot Nothing AndAlso Member.Name = "get_Item" AndAlso Member.DeclaringType Is GetType(Dictionary(Of String, String)) AndAlso Prev = "ldstr" AndAlso Loaded.Count > 0 Then
+                        Dim Dic As String = Loaded(Loaded.Count - 1)
+                        If DicBlocks.ContainsKey(Dic) Then
+                            If DicBlocks(Dic) <> "" Then Pairs.Add(DicBlocks(Dic) & " " & Str)
+                        ElseIf Not Dic.StartsWith("L") Then
+                            FieldReads.Add({Dic, Str})
+                        End If
+                    ElseIf TypeOf Member Is MethodBase AndAlso Member.Module Is m.Module AndAlso Loaded.Count > 0 AndAlso Prev Like "ld*" AndAlso DicBlocks.ContainsKey(Loaded.Last) Then
+                        ' Dictionnaire de langue passé à une routine du programme (pages de Frm_Options)
+                        If Not FieldBlocks.ContainsKey("A" & Member.MetadataToken) Then FieldBlocks("A" & Member.MetadataToken) = New HashSet(Of String)
+                        If DicBlocks(Loaded.Last) <> "" Then FieldBlocks("A" & Member.MetadataToken).Add(DicBlocks(Loaded.Last))
+                    End If
+                    If Var IsNot Nothing AndAlso op.Name.StartsWith("ld") Then Loaded.Add(Var)
+                    If op <> OpCodes.Ldstr Then Source = If(Member IsNot Nothing, Member.Name, op.Name)
+                    Prev = op.Name
+                    i += n
+                End While
+            Next
+        Next
+        For Each Read As String() In FieldReads.Where(Function(r) FieldBlocks.ContainsKey(r(0)))
+            Pairs.Add(String.Join("|", FieldBlocks(Read(0)).OrderBy(Function(b) b)) & " " & Read(1))
+        Next
+        Return Pairs
+    End Function
+
+End Class
+
+''' <summary>
+''' Ferme toute fenêtre modale (MsgBox, ShowDialog) ouverte pendant Action et rend leurs titres, pour
+''' qu'un message attendu ou fautif n'arrête pas les tests sous Xvfb.
+''' </summary>
+Friend Module ModalWatcher
+
+    Public Function Run(ByVal Action As Action) As List(Of String)
+        Dim Shown As New List(Of String)
+        Using Watch As New Timer With {.Interval = 200}
+            AddHandler Watch.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                           Shown.Add(f.Text)
+                                           f.Close()
+                                       Next
+                                   End Sub
+            Watch.Start()
+            Action()
+        End Using
+        Return Shown
+    End Function
+
+End Module
