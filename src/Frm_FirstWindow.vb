@@ -287,6 +287,7 @@ Public Class Frm_FirstWindow
             End If
 
             If open.ShowDialog = Windows.Forms.DialogResult.OK And open.FileName <> String.Empty Then
+                open.FileName = open.FileName.Replace("/", "\")
                 My.Forms.frm_MAIN.OpenFile(open.FileName)
                 ' The working folder follows the last opened file unless the default working
                 ' folder is to be kept.

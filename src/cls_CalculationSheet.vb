@@ -473,7 +473,7 @@ Public Class cls_CalculationSheet
                 Dim wImage As Single = Largeur * LireNombre(Parties(3)) / 100
                 Dim hImage As Single = LireNombre(Parties(4)) * hl
                 Dim Cadre As New RectangleF(x0 + (Largeur - wImage) / 2, y, wImage, hImage)
-                DessineImage(MyGr, Parties(1), If(Parties.Length > 6, Parties(6), String.Empty), Cadre)
+                DessineImage(MyGr, Parties(1), If(Parties.Length > 6, Parties(6), String.Empty), Cadre, k * 25.4F / 96)
                 If Parties(5) = "CADRE" Then MyGr.DrawRectangle(Pens.Black, Cadre.X, Cadre.Y, Cadre.Width, Cadre.Height)
                 y += hImage
             ElseIf Ligne.StartsWith("\L") Then
@@ -517,13 +517,16 @@ Public Class cls_CalculationSheet
     End Function
 
     ' Images : dessinées par les routines graphiques du programme pour la barre en cours
-    Private Sub DessineImage(ByVal MyGr As Graphics, ByVal MotCle As String, ByVal Argument As String, ByVal Cadre As RectangleF)
+    ' Echelle : rapport du zoom de la page à l'écran à 100 % (96 dpi) ; les routines graphiques y dessinent leurs cotes et textes
+    Private Sub DessineImage(ByVal MyGr As Graphics, ByVal MotCle As String, ByVal Argument As String, ByVal CadrePage As RectangleF, ByVal Echelle As Single)
         If indMemberEnCours < 0 OrElse indMemberEnCours >= tabMembers.Count Then Exit Sub
         Dim MyMember As cls_Member = tabMembers(indMemberEnCours)
         Dim Etat As Drawing2D.GraphicsState = MyGr.Save()
         Try
-            MyGr.SetClip(Cadre)
-            MyGr.TranslateTransform(Cadre.X, Cadre.Y)
+            MyGr.SetClip(CadrePage)
+            MyGr.TranslateTransform(CadrePage.X, CadrePage.Y)
+            MyGr.ScaleTransform(Echelle, Echelle)
+            Dim Cadre As New RectangleF(0, 0, CadrePage.Width / Echelle, CadrePage.Height / Echelle)
             Select Case MotCle
                 Case "SECTION"
                     DrawSectionProfile(MyMember.SelectedProfiles(MyMember.indNDCProfile), MyGr, Cadre.Width, Cadre.Height, False, True)

@@ -179,6 +179,9 @@ Partial Public Class cls_Member
         lIsModified = True
         If Title <> String.Empty AndAlso Title(Title.Length - 1) <> "*" Then Title = Title & "*"
         CompositeSection.lCalculated = False
+        ' L'onglet de la barre en cours affiche son titre, "*" compris
+        If indMemberEnCours > -1 AndAlso indMemberEnCours < tabMembers.Count AndAlso tabMembers(indMemberEnCours) Is Me _
+            AndAlso frm_MAIN.TabPage_Member.SelectedTab IsNot Nothing Then frm_MAIN.TabPage_Member.SelectedTab.Text = Title
     End Sub
 
     ''' <summary>

@@ -32,6 +32,7 @@ Partial Class frm_CalculationSheet
         Me.Btn_Print = New System.Windows.Forms.ToolStripButton()
         Me.Btn_ToPDF = New System.Windows.Forms.ToolStripButton()
         Me.Btn_Close = New System.Windows.Forms.ToolStripButton()
+        Me.Btn_Perso = New System.Windows.Forms.ToolStripButton()
         Me.Split_Sheet = New System.Windows.Forms.SplitContainer()
         Me.Lst_Titles = New System.Windows.Forms.ListBox()
         Me.Pnl_Page = New System.Windows.Forms.Panel()
@@ -49,7 +50,7 @@ Partial Class frm_CalculationSheet
         'Toolbar
         '
         Me.Toolbar.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.Toolbar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Btn_NavPane, Me.Btn_First, Me.Btn_Previous, Me.Lbl_Page, Me.Btn_Next, Me.Btn_Last, Me.Cmb_Zoom, Me.Btn_Print, Me.Btn_ToPDF, Me.Btn_Close})
+        Me.Toolbar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Btn_NavPane, Me.Btn_First, Me.Btn_Previous, Me.Lbl_Page, Me.Btn_Next, Me.Btn_Last, Me.Cmb_Zoom, Me.Btn_Print, Me.Btn_ToPDF, Me.Btn_Perso, Me.Btn_Close})
         Me.Toolbar.Location = New System.Drawing.Point(0, 0)
         Me.Toolbar.Name = "Toolbar"
         Me.Toolbar.Size = New System.Drawing.Size(884, 25)
@@ -109,6 +110,12 @@ Partial Class frm_CalculationSheet
         Me.Btn_ToPDF.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.Btn_ToPDF.Name = "Btn_ToPDF"
         Me.Btn_ToPDF.Text = "PDF"
+        '
+        'Btn_Perso
+        '
+        Me.Btn_Perso.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.Btn_Perso.Name = "Btn_Perso"
+        Me.Btn_Perso.Text = "Custom"
         '
         'Btn_Close
         '
@@ -194,6 +201,7 @@ Partial Class frm_CalculationSheet
     Friend WithEvents Btn_Print As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_ToPDF As System.Windows.Forms.ToolStripButton
     Friend WithEvents Btn_Close As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Btn_Perso As System.Windows.Forms.ToolStripButton
     Friend WithEvents Split_Sheet As System.Windows.Forms.SplitContainer
     Friend WithEvents Lst_Titles As System.Windows.Forms.ListBox
     Friend WithEvents Pnl_Page As System.Windows.Forms.Panel

@@ -31,6 +31,18 @@ Public Class frm_CalculationSheet
         Btn_NavPane.Checked = lNavPane
         Split_Sheet.Panel1Collapsed = Not lNavPane
 
+        ' Niveau Perso : le contenu se choisit dans frm_NDCperso (Btn_Perso)
+        Btn_Perso.Visible = (InformationMEMBER.NiveauNDC = Enum_NiveauDetailNDC.Perso)
+        AfficherTitres()
+        If ZoomValue <= 0 Then ZoomValue = 100
+        Dim iZoom As Integer = Cmb_Zoom.Items.IndexOf(ZoomValue.ToString & " %")
+        Cmb_Zoom.SelectedIndex = If(iZoom >= 0, iZoom, Cmb_Zoom.Items.IndexOf("100 %"))
+
+        AfficherPage(0)
+
+    End Sub
+
+    Private Sub AfficherTitres()
         ' Titres du document
         Dim Textes() As String = Nothing
         Dim Niveaux() As Integer = Nothing
@@ -41,13 +53,15 @@ Public Class frm_CalculationSheet
         For i As Integer = 0 To nbTitres - 1
             Lst_Titles.Items.Add(New String(" "c, 3 * (Niveaux(i) - 1)) & Textes(i))
         Next
+    End Sub
 
-        If ZoomValue <= 0 Then ZoomValue = 100
-        Dim iZoom As Integer = Cmb_Zoom.Items.IndexOf(ZoomValue.ToString & " %")
-        Cmb_Zoom.SelectedIndex = If(iZoom >= 0, iZoom, Cmb_Zoom.Items.IndexOf("100 %"))
-
+    ' Fiche personnalisée : les choix de frm_NDCperso (NDCperso de la barre) refont la fiche
+    Private Sub Btn_Perso_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Btn_Perso.Click
+        frm_NDCperso.ShowDialog(Me)
+        frm_NDCperso.Dispose()
+        CreateCalculationSheet(tabMembers(indMemberEnCours), True)
+        AfficherTitres()
         AfficherPage(0)
-
     End Sub
 
     Private Sub frm_CalculationSheet_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing

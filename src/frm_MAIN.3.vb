@@ -352,6 +352,8 @@ Partial Public Class frm_MAIN
             frm_MsgYesNoCancel.lbl_Msgbox_Question.Text = MsgSave & " " & tabMembers(I).Title.Substring(0, tabMembers(I).Title.Length - 1) & " ?"
             Select Case frm_MsgYesNoCancel.ShowDialog
                 Case DialogResult.Yes
+                    ' SaveMemberFile saves the current member: member I is made current first.
+                    TabPage_Member.SelectedIndex = I
                     SaveMemberFile(sender)
                 Case DialogResult.Cancel
                     close_file = False
@@ -365,6 +367,8 @@ Partial Public Class frm_MAIN
             ' IIf yields 1 for I > 0 and 0 otherwise, then multiplies by I - 1. Closing index 3
             ' selects tab 2, and closing index 0 selects 0 * -1 = 0.
             TabPage_Member.SelectedIndex = IIf(I > 0, 1, 0) * (I - 1)  'Test légèrement différent de celui initial, cf VB6
+            ' Mono raises no SelectedIndexChanged when the index stays the same (first tab closed).
+            TabPage_Member_SelectedIndexChanged(TabPage_Member, EventArgs.Empty)
 
             '* Réaffichage de la fenêtre principale s'il n'y a plus de feuille *
             '*******************************************************************

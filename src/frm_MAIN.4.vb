@@ -238,6 +238,8 @@ Partial Public Class frm_MAIN
     End Sub
 
     Public Sub OpenFile(ByVal FileName As String)
+        ' Paths are split on "\" below; under Mono the dialogs give "/" (MONO_IOMAP=all reads both).
+        FileName = FileName.Replace("/", "\")
 
         ' A missing file only produces a message; nothing is added to tabMembers or to the recent
         ' list.
@@ -351,6 +353,7 @@ Partial Public Class frm_MAIN
                 ' And does not short-circuit, so FileName is read even when the dialog is
                 ' cancelled. Any exception from the dialog or from OpenFile is caught and ignored.
                 If .ShowDialog = Windows.Forms.DialogResult.OK And .FileName <> String.Empty Then
+                    .FileName = .FileName.Replace("/", "\")
                     OpenFile(.FileName)
 
                     ' When lWorkDefault is False, the working directory follows the folder of the
@@ -491,6 +494,7 @@ Partial Public Class frm_MAIN
 
                     Try
                         If .ShowDialog = Windows.Forms.DialogResult.OK And .FileName <> "" Then
+                            .FileName = .FileName.Replace("/", "\")
 
                             ' The path is stored before SaveMemberEnCoursInFile runs, so the write
                             ' goes to the chosen file.

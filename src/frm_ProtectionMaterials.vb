@@ -377,9 +377,10 @@ Public Class frm_ProtectionMaterials
             grid_Materials.ClearSelection()
             ' Selection of the 1st cell
             If grid_Materials.RowCount > 0 Then
-                ' Selecting a cell fires SelectionChanged, which loads the first material's
-                ' curves.
+                ' Selecting a cell loads the first material's curves through SelectionChanged,
+                ' called here as Mono does not raise it for a cell selected from code.
                 grid_Materials.Item(0, 0).Selected = True
+                grid_Materials_SelectionChanged(grid_Materials, EventArgs.Empty)
             End If
         End If
     End Sub
@@ -567,9 +568,10 @@ Public Class frm_ProtectionMaterials
         grid_Materials.Item(col_Materials_Type.Index, Nb_Row).Value = col_Materials_Type.Items.Item(0)
         grid_Materials.Item(col_Materials_ThicknessMin.Index, Nb_Row).Value = Format(MyCatalogue.Item(Enum_FireProtection.Contour)(Nb_i).ThicknessMin * kLengthUnits(2), "0.00")
 
-        ' Selecting the new row fires SelectionChanged, which loads the new material into
-        ' MyMaterial and its curve grids.
+        ' Selecting the new row loads the new material into MyMaterial and its curve grids
+        ' through SelectionChanged (called, as Mono does not raise it for a selection from code).
         grid_Materials.Item(col_Materials_No.Index, Nb_Row).Selected = True
+        grid_Materials_SelectionChanged(grid_Materials, EventArgs.Empty)
 
     End Sub
 #End Region
@@ -611,6 +613,7 @@ Public Class frm_ProtectionMaterials
         Next
         ' Selection of the deleting line if it exists
         If grid_Materials.RowCount > 0 AndAlso i <= grid_Materials.RowCount - 1 Then grid_Materials.Item(col_Materials_No.Index, i).Selected = True
+        grid_Materials_SelectionChanged(grid_Materials, EventArgs.Empty)
 
     End Sub
 #End Region
