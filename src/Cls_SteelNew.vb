@@ -256,7 +256,7 @@ Public Class Cls_SteelNew
             If Plages.Count < 1 Then
                 ' An empty range list gives -1, so -1000 is returned.
                 vy = -1.0
-            ElseIf Epaisseur < Plages(0).Ep Then
+            ElseIf Epaisseur <= Plages(0).Ep Then
                 vy = Plages(0).Fy
             ElseIf Epaisseur > EpMax Then
                 vy = Plages(Plages.Count - 1).Fy

@@ -66,7 +66,7 @@ Public Class frm_About
 
         Dim lineargrad As New System.Drawing.Drawing2D.LinearGradientBrush(Me.ClientRectangle, Color.White, SystemColors.InactiveBorder, Drawing2D.LinearGradientMode.Vertical)
 
-        e.Graphics.FillRectangle(lineargrad, Me.Width, Me.Height, 0, 0)
+        e.Graphics.FillRectangle(lineargrad, 0, 0, Me.Width, Me.Height)
 
         lineargrad.Dispose()
 

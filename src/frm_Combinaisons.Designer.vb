@@ -431,7 +431,7 @@ Partial Class frm_Combinaisons
         Me.tpanel_Description.ColumnCount = 2
         Me.tpanel_Description.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 30.90278!))
         Me.tpanel_Description.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 69.09722!))
-        Me.tpanel_Description.Controls.Add(Me.txt_Description, 0, 0)
+        Me.tpanel_Description.Controls.Add(Me.txt_Description, 1, 0)
         Me.tpanel_Description.Controls.Add(Me.lbl_Description, 0, 0)
         Me.tpanel_Description.Location = New System.Drawing.Point(17, 33)
         Me.tpanel_Description.Name = "tpanel_Description"
@@ -470,7 +470,7 @@ Partial Class frm_Combinaisons
         Me.tpanel_Name.ColumnCount = 2
         Me.tpanel_Name.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 30.90278!))
         Me.tpanel_Name.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 69.09722!))
-        Me.tpanel_Name.Controls.Add(Me.txt_Name, 0, 0)
+        Me.tpanel_Name.Controls.Add(Me.txt_Name, 1, 0)
         Me.tpanel_Name.Controls.Add(Me.lbl_Name, 0, 0)
         Me.tpanel_Name.Location = New System.Drawing.Point(17, 14)
         Me.tpanel_Name.Name = "tpanel_Name"

@@ -569,7 +569,9 @@ Public Class frm_ProtectionMaterials
         grid_Materials.Item(col_Materials_ThicknessMin.Index, Nb_Row).Value = Format(MyCatalogue.Item(Enum_FireProtection.Contour)(Nb_i).ThicknessMin * kLengthUnits(2), "0.00")
 
         ' Selecting the new row loads the new material into MyMaterial and its curve grids
-        ' through SelectionChanged (called, as Mono does not raise it for a selection from code).
+        ' through SelectionChanged (called, as Mono does not raise it for a selection from code
+        ' and keeps the former cell selected).
+        grid_Materials.ClearSelection()
         grid_Materials.Item(col_Materials_No.Index, Nb_Row).Selected = True
         grid_Materials_SelectionChanged(grid_Materials, EventArgs.Empty)
 
@@ -612,6 +614,7 @@ Public Class frm_ProtectionMaterials
             grid_Materials.Item(col_Materials_No.Index, j).Value = j + 1
         Next
         ' Selection of the deleting line if it exists
+        grid_Materials.ClearSelection()
         If grid_Materials.RowCount > 0 AndAlso i <= grid_Materials.RowCount - 1 Then grid_Materials.Item(col_Materials_No.Index, i).Selected = True
         grid_Materials_SelectionChanged(grid_Materials, EventArgs.Empty)
 
