@@ -1354,6 +1354,9 @@ Partial Public Class cls_Member
             End If
         End If
 
+        ' Section de dessin de la barre, dont se sert aussi l'analyse selon z-z (modes batch compris)
+        InitialiseGraphicalSection()
+
     End Sub
 
 

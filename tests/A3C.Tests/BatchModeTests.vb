@@ -80,6 +80,25 @@ Public Class BatchModeTests
         Assert.InRange(Value(Txt, "ΓM,max"), RatioM - 0.001, RatioM + 0.001)
     End Sub
 
+    ''' <summary>
+    ''' Flexion bi-axiale avec un maintien à mi-portée : en batch aussi, l'analyse selon z-z passe par
+    ''' le calcul de poutre continue (la section de dessin doit être prête après l'ouverture).
+    ''' </summary>
+    <Fact>
+    Public Sub Batch_BiaxialMemberWithIntermediateRestraint_WritesTheSheet()
+        Dim m As cls_Member = SteelCalculationTests.Beam(10.0, False)
+        m.BendingAxis = Enum_BendingAxis.BiAxial
+        m.LateralRestraints.AddRestraints()
+        m.LoadCases(1).SurfaceLoad_zz = 1.0
+        Dim s As cls_Section = SteelCalculationTests.IPE300()
+        s.VerifiedState = Enum_VerifiedState.Satisfied
+        m.SelectedProfiles.Add(s) : m.indNDCProfile = 0
+        m.FileName = Path.Combine(Dir, "biaxial.a3c")
+        m.SaveMemberEnCoursInFile()
+        RunA3C("/BATCH " & m.FileName)
+        Assert.True(File.Exists(Path.Combine(Dir, "biaxial.txt")))
+    End Sub
+
     <Fact>
     Public Sub Synthesis_WritesTheSummaryLinesOfSteelAndComposite()
         Dim Steel As String = SaveSteel("beam")
