@@ -79,7 +79,7 @@ Imports Microsoft.VisualBasic.FileIO
             Dim McrNA As Double, lambdaLT0 As Double, lambdaLT0Lim As Double, CmLT0 As Double, CmLTseg As Double
             Dim maxLambda As Double, wDiff As Double
             Dim iSec As Integer, iCrit As Integer, iCoef As Integer, iSeg As Integer, j As Integer, jCol As Integer
-            Dim iError As Integer
+            Dim iError As Integer, iErrLTB As Integer, sErrLTB As String = String.Empty, McrRatioLTB As Double
 
             gammafi = MyMember.Gamma
             ' Yield strength at 20 °C, the section's steel value (lower of flange and web).
@@ -921,8 +921,9 @@ Imports Microsoft.VisualBasic.FileIO
                         Else
                             Lindex2 = LCase.xSections.Count - 1
                         End If
-                        ' Mmax starts from the member envelope and is only raised here, never
-                        ' lowered.
+                        ' Between discrete restraints Mmax is the segment's own peak, as in
+                        ' FLSsteelCritical; otherwise it stays the member envelope.
+                        If KeyPointsRestraints Then Mmax = 0
                         For iSec = lindex To Lindex2
                             If Abs(LCase.MEd(iSec)) > Mmax Then Mmax = Abs(LCase.MEd(iSec))
                         Next
@@ -1004,7 +1005,13 @@ Imports Microsoft.VisualBasic.FileIO
                             ' lateral-torsional check is skipped and ratioLT stays at -1.
                             chiLT(n_res) = 1.0
                             If Not flagcont AndAlso MySection.IsDeversement() Then
-                                CriticalMoment(LCase, MySection, lindex, Lindex2, Mcr(n_res), C1(n_res), C2(n_res), psiSeg(n_res))
+                                CriticalMoment(MyMember, LCase, MySection, lindex, Lindex2, IsMcrAnalytique(MyMember, LCase), Mcr(n_res), C1(n_res), C2(n_res), psiSeg(n_res))
+                                ' As in FLSsteelCritical, a load between restraints takes the LTBeamN factor,
+                                ' found once per combination and applied to the segment's peak moment.
+                                If IsMcrAnalytique(MyMember, LCase) = enu_McrAnalytique.Non Then
+                                    If j = 0 Then Mod_LTBeamN.CriticalMomentbyLTBeamN(MyMember, MySection, LCase, True, Not KeyPointsRestraints, iErrLTB, sErrLTB, McrRatioLTB, McrNA)
+                                    If iErrLTB = 0 AndAlso sErrLTB = String.Empty Then Mcr(n_res) = McrRatioLTB * Mmax
+                                End If
                                 ' WorW always takes a y-axis modulus, and ratioLT is only set for
                                 ' yy bending. lambdaLT0 further down also reads this WorW, so this
                                 ' block has to run before that one.
@@ -1346,6 +1353,8 @@ Imports Microsoft.VisualBasic.FileIO
                     End If
 
                 Next
+                ' The sheet reads the member envelope again.
+                Mmax = Max(Abs(LCase.Mmax), Abs(LCase.Mmin))
 
                 ' And binds tighter than Or. The results are merged when the combination passes,
                 ' when Rule is on the last option with a non-zero i_val, or when a thickness-load
