@@ -1,0 +1,52 @@
+Imports System.Math
+
+''' <summary>
+''' Vérification incendie acier (FLS_options) avec un produit commercial de FIREPROTMAT.DBB
+''' (choix "produit commercial" de frm_Fire), maintiens latéraux aux appuis et à mi-portée :
+''' déversement du tronçon contre EN 1993-1-2 4.2.3.3.
+''' </summary>
+Public Class FireProductTests
+
+    <Fact>
+    Public Sub CommercialProduct_LateralTorsionalBucklingOfTheSegment()
+        ' IPE 300, L = 6 m, maintiens à 0, 3 et 6 m ; G + 0.5Q = 5 + 0.5 x 10 kN/m ; R30, 4 faces
+        Dim s As cls_Section = SteelCalculationTests.IPE300()
+        Dim m As cls_Member = SteelCalculationTests.Beam(10.0, False)
+        m.LateralRestraints.AddRestraints()
+        With m.Fire
+            .lCalculation = True
+            .Options = Enum_FireDesignOptions.Resistance
+            .ind_Resistance = Enum_FireResistance.R30
+            .FireExposure = Enum_FireExposure.FourSides
+            .lIntermediateRestraints = True
+            .Protection = Enum_FireProtection.Contour
+            .TypeFireProduct = Enum_TypeFireProduct.Commercial
+            .CommercialProduct.Name = dic_InfoFireDatabase_Type1(enu_ProductType_Type1.Spray1).Keys(0)
+        End With
+        LoadsCombinationEL(m)
+        MyNote = New cls_CalculationSheet("Arial", 1.5F, 3, 3)
+        Dim ok As Boolean = True, lOut As Boolean
+        FLS_options(m, s, False, m.Fire, ok, lOut, Enum_NiveauDetailNDC.Detaillee)
+        Dim Lines As New List(Of String)
+        MyNote.EcrireNote(Lines)
+
+        ' Tronçon de 3 m, M de 0 à qL²/8 : C1 par les moments aux quarts (0.4375, 0.75, 0.9375 Mmax),
+        ' charge au centre de gravité ; Iz = 603.8 cm4, It = 20.12 cm4, Iw = 125.9E3 cm6
+        Dim E As Double = 210000000.0, Gs As Double = E / 2.6, Ls As Double = 3.0
+        Dim Iz As Double = 603.8E-8, It As Double = 20.12E-8, Iw As Double = 125900.0E-12
+        Dim C1 As Double = 12.5 / (2.5 + 3 * 0.4375 + 4 * 0.75 + 3 * 0.9375)
+        Dim Mcr As Double = C1 * PI ^ 2 * E * Iz / Ls ^ 2 * Sqrt(Iw / Iz + Ls ^ 2 * Gs * It / (PI ^ 2 * E * Iz))
+        Assert.InRange(SteelCalculationTests.SheetValue(Lines, "Mcr"), 0.98 * Mcr, 1.02 * Mcr)
+        ' ky,θ et kE,θ (tableau 3.1) à la température imprimée ; λLT,θ = λLT √(ky/kE), α = 0.65 √(235/fy)
+        Dim ThetaA As Double = SteelCalculationTests.SheetValue(Lines, "θa     ")
+        Assert.InRange(ThetaA, 500, 600)
+        Dim ky As Double = 0.78 - 0.31 * (ThetaA - 500) / 100, kE As Double = 0.6 - 0.29 * (ThetaA - 500) / 100
+        Dim Mpl As Double = 628.4E-6 * 235000.0
+        Dim lam As Double = Sqrt(Mpl / Mcr) * Sqrt(ky / kE)
+        Dim phi As Double = 0.5 * (1 + 0.65 * lam + lam ^ 2)
+        Dim chi As Double = 1 / (phi + Sqrt(phi ^ 2 - lam ^ 2))
+        Dim Gamma As Double = (5.0 + 0.5 * 10.0) * 6.0 ^ 2 / 8 / (chi * ky * Mpl)
+        Assert.InRange(SteelCalculationTests.SheetValue(Lines, "Γfi,LT"), Gamma - 0.01, Gamma + 0.01)
+    End Sub
+
+End Class
