@@ -99,8 +99,8 @@ Public Class cls_Section
     Public AcierNew As New Cls_SteelNew
 
     ''' <summary>
-    ''' Acier de l'ancienne liste des nuances, lu par les fenêtres frm_Section et frm_Calculation
-    ''' et par LimiteFy(MyNorme, Epaisseur) : série HISTAR (indHI = 1), acier HISTAR, nuance.
+    ''' Acier de l'ancienne liste des nuances, lu par les fenêtres frm_Section et frm_Calculation :
+    ''' série HISTAR (indHI = 1), acier HISTAR, nuance.
     ''' </summary>
     Public indHI As Int32
     Public IsHiStar As Boolean = False
@@ -2085,128 +2085,6 @@ Public Class cls_Section
     End Function
 
 
-    ''' <summary>
-    ''' Retourne la limite de fluidité (valeur de la norme multipliée par 1000) en fonction de l'épaisseur fournie,
-    ''' Il faut passer en param la bonne épaisseur si on sait que la section.tf >= section.tw etc...
-    ''' La classe section s'occupe juste de prendre en compte la loi concernant l'épaisseur
-    ''' </summary>
-    ''' <param name="MyNorme"></param>
-    ''' <param name="Epaisseur"></param>
-    Public Function LimiteFy(ByVal MyNorme As enu_SteelStandard, ByVal Epaisseur As Double) As Double
-        ' Dimensions are in metres (0.016 is 16 mm) and the result is in kPa (MPa × 1000). Res
-        ' stays 0 for a thickness above 0.150001, for a grade with no case and for a standard with
-        ' no case. When IsHiStar is set, MyNorme is ignored and only S355 and S460 get a value.
-        Dim Res As Double = 0
-
-        If Me.IsHiStar Then
-            Select Case Me.indNuance
-                Case enu_SteelGrade.S355
-                    Res = 355
-
-                Case enu_SteelGrade.S460
-                    ' This bound has no tolerance: 0.063 gives 460 and 0.0630001 gives 450.
-                    If Epaisseur <= 0.063 Then
-                        Res = 460
-                    Else
-                        Res = 450
-                    End If
-
-            End Select
-
-            Return Res * 1000
-        End If
-
-        Select Case MyNorme
-            Case enu_SteelStandard.EN10025_2
-
-                Select Case Me.indNuance
-                    Case enu_SteelGrade.S235
-
-                        Select Case Epaisseur
-                            ' The extra 0.000001 keeps a nominal thickness that arrives slightly
-                            ' above its bound through rounding in the thinner band.
-                            Case Is <= 0.016001 : Res = 235
-                            Case Is <= 0.040001 : Res = 225
-                            Case Is <= 0.063001 : Res = 215
-                            Case Is <= 0.080001 : Res = 215
-                            Case Is <= 0.100001 : Res = 215
-                            Case Is <= 0.150001 : Res = 195
-                        End Select
-
-                    Case enu_SteelGrade.S275
-
-                        Select Case Epaisseur
-                            Case Is <= 0.016001 : Res = 275
-                            Case Is <= 0.040001 : Res = 265
-                            Case Is <= 0.063001 : Res = 255
-                            Case Is <= 0.080001 : Res = 245
-                            Case Is <= 0.100001 : Res = 235
-                            Case Is <= 0.150001 : Res = 225
-                        End Select
-
-                    Case enu_SteelGrade.S355
-                        Select Case Epaisseur
-                            Case Is <= 0.016001 : Res = 355
-                            Case Is <= 0.040001 : Res = 345
-                            Case Is <= 0.063001 : Res = 335
-                            Case Is <= 0.080001 : Res = 325
-                            Case Is <= 0.100001 : Res = 315
-                            Case Is <= 0.150001 : Res = 295
-                        End Select
-
-                    Case enu_SteelGrade.S460
-                        Select Case Epaisseur
-                            Case Is <= 0.016001 : Res = 460
-                            Case Is <= 0.040001 : Res = 440
-                            Case Is <= 0.063001 : Res = 430
-                            Case Is <= 0.080001 : Res = 410
-                            Case Is <= 0.100001 : Res = 400
-                            Case Is <= 0.150001 : Res = 385
-                        End Select
-
-                End Select
-
-            ' This table has no 16 mm step; its first band runs to 0.040001.
-            Case enu_SteelStandard.EN1993_1_1
-                Select Case Me.indNuance
-                    Case enu_SteelGrade.S235
-                        Select Case Epaisseur
-                            Case Is <= 0.040001 : Res = 235
-                            Case Is <= 0.080001 : Res = 215
-                            Case Is <= 0.100001 : Res = 215
-                            Case Is <= 0.150001 : Res = 195
-                        End Select
-
-                    Case enu_SteelGrade.S275
-                        Select Case Epaisseur
-                            Case Is <= 0.040001 : Res = 275
-                            Case Is <= 0.080001 : Res = 255
-                            Case Is <= 0.100001 : Res = 235
-                            Case Is <= 0.150001 : Res = 225
-                        End Select
-
-                    Case enu_SteelGrade.S355
-                        Select Case Epaisseur
-                            Case Is <= 0.040001 : Res = 355
-                            Case Is <= 0.080001 : Res = 335
-                            Case Is <= 0.100001 : Res = 315
-                            Case Is <= 0.150001 : Res = 295
-                        End Select
-
-                    Case enu_SteelGrade.S460
-                        Select Case Epaisseur
-                            Case Is <= 0.040001 : Res = 460
-                            Case Is <= 0.080001 : Res = 430
-                            Case Is <= 0.100001 : Res = 400
-                            Case Is <= 0.150001 : Res = 385
-                        End Select
-
-                End Select
-
-        End Select
-
-        Return Res * 1000
-    End Function
 
 #Region "Verification"
 

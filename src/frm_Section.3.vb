@@ -244,7 +244,7 @@ Partial Public Class frm_Section
                 MyCompositeSection.ElementType = Enum_ElementTypes.FullyEncased _
                 OrElse ( _
                 MyCompositeSection.ElementType = Enum_ElementTypes.PartiallyEncased _
-                AndAlso PairRolled.Value.Bf / PairRolled.Value.Tf <= 44 * Sqrt(235000 / PairRolled.Value.LimiteFy(tabMembers(indMemberEnCours).ECFactors.SteelStandard, Max(PairRolled.Value.Tf, PairRolled.Value.Tw))) _
+                AndAlso PairRolled.Value.Bf / PairRolled.Value.Tf <= 44 * Sqrt(235000 / PairRolled.Value.LimiteFy()) _
                 ) Then
                     grid_Rolled_Profiles.Rows.Add()
                     number += 1
@@ -442,7 +442,7 @@ Partial Public Class frm_Section
                 MyCompositeSection.ElementType = Enum_ElementTypes.FullyEncased _
                 OrElse ( _
                 MyCompositeSection.ElementType = Enum_ElementTypes.PartiallyEncased _
-                AndAlso PairPRS.Value.Bf / PairPRS.Value.Tf <= 44 * Sqrt(235000 / PairPRS.Value.LimiteFy(tabMembers(indMemberEnCours).ECFactors.SteelStandard, Max(PairPRS.Value.Tf, PairPRS.Value.Tw))) _
+                AndAlso PairPRS.Value.Bf / PairPRS.Value.Tf <= 44 * Sqrt(235000 / PairPRS.Value.LimiteFy()) _
                 ) Then
                     lst_PRSCatalogue_Profile.Items.Add(PairPRS.Key)
 

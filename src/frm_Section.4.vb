@@ -180,7 +180,7 @@ Partial Public Class frm_Section
             ' message.
             If MyCompositeSection.ElementType = Enum_ElementTypes.FullyEncased OrElse _
                     (MyCompositeSection.ElementType = Enum_ElementTypes.PartiallyEncased AndAlso _
-                    MyCompositeSection.Section.Bf / MyCompositeSection.Section.Tf <= 44 * Sqrt(235000 / MyCompositeSection.Section.LimiteFy(tabMembers(indMemberEnCours).ECFactors.SteelStandard, Max(MyCompositeSection.Section.Tf, MyCompositeSection.Section.Tw)))) Then
+                    MyCompositeSection.Section.Bf / MyCompositeSection.Section.Tf <= 44 * Sqrt(235000 / MyCompositeSection.Section.LimiteFy())) Then
                 ' The catalogue gets a New cls_Section built from the current section, not the
                 ' current object itself.
                 MyCataloguePRSDimensions.Add(MyCompositeSection.Section.Etiquette, New cls_Section(MyCompositeSection.Section))
