@@ -936,7 +936,7 @@ Partial Class frm_MAIN
         Me.cmb_BendingAxis.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmb_BendingAxis.FormattingEnabled = True
         Me.cmb_BendingAxis.IntegralHeight = False
-        Me.cmb_BendingAxis.ItemHeight = 13
+        Me.cmb_BendingAxis.ItemHeight = 18
         Me.cmb_BendingAxis.Items.AddRange(New Object() {"y-y", "z-z"})
         Me.cmb_BendingAxis.Location = New System.Drawing.Point(331, 2)
         Me.cmb_BendingAxis.Name = "cmb_BendingAxis"
@@ -948,7 +948,7 @@ Partial Class frm_MAIN
         Me.cmb_LoadCases.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmb_LoadCases.FormattingEnabled = True
         Me.cmb_LoadCases.IntegralHeight = False
-        Me.cmb_LoadCases.ItemHeight = 13
+        Me.cmb_LoadCases.ItemHeight = 18
         Me.cmb_LoadCases.Location = New System.Drawing.Point(206, 2)
         Me.cmb_LoadCases.Name = "cmb_LoadCases"
         Me.cmb_LoadCases.Size = New System.Drawing.Size(119, 21)
