@@ -2334,7 +2334,7 @@ Module Mod_Tools
     ''' Opens the program registered for mailto: links with a support message whose subject includes
     ''' GetVersion(). indLangue 3 selects the French text and any other index the English one. Body
     ''' lines are separated by %0A, the URI encoding of a line feed; no other character is encoded.
-    ''' If Process.Start fails, a message in both languages tells the user the address and subject
+    ''' If StartWithSystem fails, a message in both languages tells the user the address and subject
     ''' to use by hand.
     ''' </summary>
     Public Sub PrepareMailSupport()
@@ -2374,7 +2374,7 @@ Module Mod_Tools
 
 
         Try
-            System.Diagnostics.Process.Start(String.Format("mailto:{0}?subject={1}&body={2}", MailAddress, Object_Renamed, Body))
+            StartWithSystem(String.Format("mailto:{0}?subject={1}&body={2}", MailAddress, Object_Renamed, Body))
 
         Catch ex As Exception
 

@@ -103,7 +103,7 @@ Public Class frm_About
 
         Try
             'Lancement du lien
-            Process.Start("www.prironor.example/sections")
+            StartWithSystem("www.prironor.example/sections")
         Catch ex As Exception
             ' Any failure to open the link is reported as missing internet access.
             MsgBox(str(1), MsgBoxStyle.Exclamation, Me.Text)
@@ -117,7 +117,7 @@ Public Class frm_About
 
         Try
             'Lancement du lien
-            Process.Start("www.elnevik.example")
+            StartWithSystem("www.elnevik.example")
         Catch ex As Exception
             MsgBox(str(1), MsgBoxStyle.Exclamation, Me.Text)
         End Try

@@ -149,7 +149,7 @@ Partial Public Class frm_CalculationNew
                                       ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnk_tecom.LinkClicked
         ' Any failure to start the mail handler is ignored, so the dialog stays usable.
         Try
-            Process.Start("mailto:contact@support.example")
+            StartWithSystem("mailto:contact@support.example")
         Catch ex As Exception
 
         End Try

@@ -454,7 +454,7 @@ Partial Public Class frm_Composite_CHS
     Private Sub lnk_tecom_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnk_tecom.LinkClicked
         ' If no mail handler starts, the error is dropped and the form stays usable.
         Try
-            System.Diagnostics.Process.Start("mailto:helpdesk@vendor.example")
+            StartWithSystem("mailto:helpdesk@vendor.example")
         Catch ex As Exception
 
         End Try

@@ -381,7 +381,7 @@ Partial Public Class frm_Composite_Profile
     Private Sub lnk_tecom_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnk_tecom.LinkClicked
         ' Any failure to start the default mail handler is ignored, and no message is shown.
         Try
-            System.Diagnostics.Process.Start("mailto:support@profiles-vendor.example")
+            StartWithSystem("mailto:support@profiles-vendor.example")
         Catch ex As Exception
 
         End Try

@@ -953,7 +953,7 @@ Public Class frm_Fire
     ''' </summary>
     Private Sub lnk_Fabricant_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnk_Fabricant.LinkClicked
         Try
-            System.Diagnostics.Process.Start(lst_FabricantWebsite(cmb_Material.SelectedIndex))
+            StartWithSystem(lst_FabricantWebsite(cmb_Material.SelectedIndex))
         Catch ex As Exception
             MsgBox(Mots(4), MsgBoxStyle.Exclamation, Me.Text)
         End Try

@@ -436,9 +436,9 @@ Partial Public Class frm_MAIN
     '***********************
     Private Sub mnu_Help_Help_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnu_Help_Help.Click
 
-        ' Process.Start hands the help path to the shell, which opens it with the program
+        ' StartWithSystem hands the help path to the system, which opens it with the program
         ' associated with its file type.
-        Process.Start(FileMEMBER.Help)
+        StartWithSystem(FileMEMBER.Help)
 
     End Sub
 
@@ -801,7 +801,7 @@ Partial Public Class frm_MAIN
         Try
             ' Any failure to launch the site is caught and reported with the str_Internet message
             ' instead of propagating.
-            Process.Start("www.vendor.example")
+            StartWithSystem("www.vendor.example")
         Catch ex As Exception
             MsgBox(str_Internet, MsgBoxStyle.Critical, Me.Text)
 

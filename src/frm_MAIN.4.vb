@@ -15,10 +15,10 @@ Partial Public Class frm_MAIN
     ''' </summary>
     Private Sub StatusBar_lbl_LogoPriroNor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusBar_lbl_LogoPriroNor.Click
         Try
-            ' Process.Start hands the address to the shell, which opens it in the default browser;
+            ' StartWithSystem hands the address to the system, which opens it in the default browser;
             ' any exception from that is caught and reported with the str_Internet message, so it
             ' does not leave the click handler.
-            System.Diagnostics.Process.Start("https://sections.prironor.com")
+            StartWithSystem("https://sections.prironor.com")
         Catch ex As Exception
             MsgBox(str_Internet, MsgBoxStyle.Critical, Me.Text)
         End Try

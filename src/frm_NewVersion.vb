@@ -57,7 +57,7 @@ Public Class frm_NewVersion
         ' ignored.
         If Uri.TryCreate(Me.lkl_Update.Text, UriKind.Absolute, LinkUri) AndAlso _
            (LinkUri.Scheme = Uri.UriSchemeHttp OrElse LinkUri.Scheme = Uri.UriSchemeHttps) Then
-            System.Diagnostics.Process.Start(LinkUri.AbsoluteUri)
+            StartWithSystem(LinkUri.AbsoluteUri)
         End If
     End Sub
 

@@ -135,4 +135,34 @@ Public Class ToolsTests
         Assert.False(ExisteVersionPlusRecente_FireProducts(Fire1_2, New struc_VersionFireDatabase With {.N1 = 0, .N2 = 9}))
     End Sub
 
+    ''' <summary>
+    ''' Menu Aide : Aide remet le fichier d'aide (chemin écrit avec "\") et Support le lien mailto de
+    ''' PrepareMailSupport à l'ouvreur du système ; un xdg-open de test en tête du PATH note ce qu'il reçoit.
+    ''' </summary>
+    <Fact>
+    Public Sub HelpAndSupport_AreHandedToTheSystemOpener()
+        TestEnvironment.Prepare()
+        Dim Dir As String = TempFile("opener")
+        Directory.CreateDirectory(Dir)
+        Dim Received As String = Path.Combine(Dir, "received.txt")
+        File.WriteAllText(Path.Combine(Dir, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & Received & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(Dir, "xdg-open")).WaitForExit()
+        Dim OldPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", Dir & ":" & OldPath)
+        Try
+            Dim f As frm_MAIN = Global.A3C.My.MyProject.Forms.frm_MAIN
+            GetType(frm_MAIN).GetMethod("mnu_Help_Help_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+            PrepareMailSupport()
+            Dim Deadline As Date = Now.AddSeconds(10)
+            While (Not File.Exists(Received) OrElse File.ReadAllLines(Received).Length < 2) AndAlso Now < Deadline
+                Threading.Thread.Sleep(100)
+            End While
+            Dim Lines() As String = File.ReadAllLines(Received)
+            Assert.Equal(Path.Combine(InstallDir, "Member_Help_EN.chm"), Lines(0))
+            Assert.StartsWith("mailto:support@helpdesk.example?subject=", Lines(1))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", OldPath)
+        End Try
+    End Sub
+
 End Class
