@@ -3,7 +3,8 @@
 ' http://www.update-server.example/maj/DataBases/AM_HRProfiles.bdb, AM_HRSteels.bdb.
 ' A static HTTP server (System.Net.HttpListener) serving the folder www/ on port 80 of 127.0.0.1.
 ' At start the two databases are copied from the program's data folder (src/Data) into
-' www/maj/DataBases, so git holds no second copy of them.
+' www/maj/DataBases, so git holds no second copy of them, with the versions that
+' www/maj/Update_A3C_PriroNor.txt announces (newer than the shipped ones) written in their headers.
 '
 ' The program's address is not changed: point its host name at this machine in /etc/hosts
 ' (as root), one line:
@@ -24,12 +25,20 @@ Module UpdateServer
         Dim Root As String = Path.GetFullPath(If(args.Length > 0, args(0), Path.Combine(Here, "..", "..", "..", "www")))
         Dim Data As String = Path.GetFullPath(If(args.Length > 1, args(1), Path.Combine(Here, "..", "..", "..", "..", "..", "src", "Data")))
 
-        ' Copies of the databases, made at each start
+        ' Copies of the databases, made at each start, carrying in their header (7 characters
+        ' "Year_Indice") the version that the update file announces (BASEPRO, BASESTE)
         Dim DirDataBases As String = Path.Combine(Root, "maj", "DataBases")
         Directory.CreateDirectory(DirDataBases)
-        For Each Name As String In DataBases
+        Dim Announced As New Dictionary(Of String, String)
+        For Each Line As String In File.ReadAllLines(Path.Combine(Root, "maj", "Update_A3C_PriroNor.txt"))
+            If Line.Contains("=") Then Announced(Line.Split("="c)(0).Trim) = Line.Split("="c)(1).Trim
+        Next
+        For i As Integer = 0 To DataBases.Length - 1
+            Dim Name As String = DataBases(i)
             If File.Exists(Path.Combine(Data, Name)) Then
-                File.Copy(Path.Combine(Data, Name), Path.Combine(DirDataBases, Name), True)
+                Dim Bytes() As Byte = File.ReadAllBytes(Path.Combine(Data, Name))
+                Text.Encoding.ASCII.GetBytes(Announced({"BASEPRO", "BASESTE"}(i)).PadRight(7), 0, 7, Bytes, 0)
+                File.WriteAllBytes(Path.Combine(DirDataBases, Name), Bytes)
             Else
                 Console.WriteLine("Not found: " & Path.Combine(Data, Name))
             End If
