@@ -399,11 +399,11 @@ Public Class frm_Fire
 
                     ' Materials are selected by name. For commercial products the manufacturer
                     ' label and link come from the parallel arrays at the index that this name
-                    ' selects.
+                    ' selects; a name not in the list keeps the first item.
                     If MyFire.TypeFireProduct = Enum_TypeFireProduct.Generic Then
-                        cmb_Material.SelectedItem = MyFire.GenericMaterial.Name
+                        If cmb_Material.Items.Contains(MyFire.GenericMaterial.Name) Then cmb_Material.SelectedItem = MyFire.GenericMaterial.Name
                     Else
-                        cmb_Material.SelectedItem = MyFire.CommercialProduct.Name
+                        If cmb_Material.Items.Contains(MyFire.CommercialProduct.Name) Then cmb_Material.SelectedItem = MyFire.CommercialProduct.Name
                         lbl_Fabricant.Text = lst_FabricantName(cmb_Material.SelectedIndex)
                         lnk_Fabricant.Text = ShortLink(lst_FabricantWebsite(cmb_Material.SelectedIndex))
                     End If

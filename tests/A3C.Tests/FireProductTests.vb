@@ -49,4 +49,24 @@ Public Class FireProductTests
         Assert.InRange(SteelCalculationTests.SheetValue(Lines, "Γfi,LT"), Gamma - 0.01, Gamma + 0.01)
     End Sub
 
+    ''' <summary>
+    ''' Fenêtre incendie d'une barre neuve (frm_Fire) : le nom de matériau de la barre neuve n'est pas
+    ''' dans la liste ; cocher le calcul puis OK retient le premier matériau générique de la liste.
+    ''' </summary>
+    <Fact>
+    Public Sub FireDialog_NewSteelMember_TickAndOK_TakesTheFirstGenericMaterial()
+        TestEnvironment.Prepare()
+        Dim Main As frm_MAIN = Global.A3C.My.MyProject.Forms.frm_MAIN
+        If Not Main.Visible Then Main.Show()
+        Main.NewSection(enu_TypeSection.Acier_I)
+        Using f As New frm_Fire
+            f.Show()
+            f.chk_FireCalculation.Checked = True
+            Dim First As String = CStr(f.cmb_Material.Items(0))
+            f.btn_OK.PerformClick()
+            Assert.True(tabMembers(indMemberEnCours).Fire.lCalculation)
+            Assert.Equal(First, tabMembers(indMemberEnCours).Fire.GenericMaterial.Name)
+        End Using
+    End Sub
+
 End Class
