@@ -285,7 +285,7 @@ Partial Public Class frm_Loads
     ''' <summary>
     ''' Both axes share indConcentratedEnCours and indDistributedEnCours. The selection in the
     ''' hidden axis's tables is therefore cleared so the index never points into a table that is not
-    ''' shown, and then the drawing is repainted.
+    ''' shown; then the forces of the shown axis are recomputed and the drawing is repainted.
     ''' </summary>
     Private Sub tab_BendingAxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tab_BendingAxis.SelectedIndexChanged
         If tab_BendingAxis.SelectedIndex = 0 Then
@@ -295,6 +295,7 @@ Partial Public Class frm_Loads
             DesactiveCase(tpanel_ConcentratedLoads, indConcentratedEnCours)
             DesactiveCase(tpanel_DistributedLoads, indDistributedEnCours)
         End If
+        UpdateInternalForces()
         pic_Loads.Invalidate()
     End Sub
     ''' <summary>

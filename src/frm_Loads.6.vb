@@ -295,17 +295,17 @@ Partial Public Class frm_Loads
                 End If
             End If
 
-            ' Values and positions come from the load case in internal units and are shown in the
-            ' current units.
-            txt_Mmax.Text = GetStringInUnit(.Mmax, Enum_TypeOfVariable.Moment, False)
-            txt_Mmin.Text = GetStringInUnit(.Mmin, Enum_TypeOfVariable.Moment, False)
-            txt_Mmax_position.Text = GetStringInUnit(.xMmax, Enum_TypeOfVariable.Length, False)
-            txt_Mmin_position.Text = GetStringInUnit(.xMmin, Enum_TypeOfVariable.Length, False)
+            ' Values and positions of the selected tab's axis come from the load case in internal
+            ' units and are shown in the current units.
+            txt_Mmax.Text = GetStringInUnit(If(tab_BendingAxis.SelectedIndex = 0, .Mmax, .Mmax_zz), Enum_TypeOfVariable.Moment, False)
+            txt_Mmin.Text = GetStringInUnit(If(tab_BendingAxis.SelectedIndex = 0, .Mmin, .Mmin_zz), Enum_TypeOfVariable.Moment, False)
+            txt_Mmax_position.Text = GetStringInUnit(If(tab_BendingAxis.SelectedIndex = 0, .xMmax, .xMmax_zz), Enum_TypeOfVariable.Length, False)
+            txt_Mmin_position.Text = GetStringInUnit(If(tab_BendingAxis.SelectedIndex = 0, .xMmin, .xMmin_zz), Enum_TypeOfVariable.Length, False)
 
-            txt_Vmax.Text = GetStringInUnit(.Vmax, Enum_TypeOfVariable.Force, False)
-            txt_Vmin.Text = GetStringInUnit(.Vmin, Enum_TypeOfVariable.Force, False)
-            txt_Vmax_position.Text = GetStringInUnit(.xVmax, Enum_TypeOfVariable.Length, False)
-            txt_Vmin_position.Text = GetStringInUnit(.xVmin, Enum_TypeOfVariable.Length, False)
+            txt_Vmax.Text = GetStringInUnit(If(tab_BendingAxis.SelectedIndex = 0, .Vmax, .Vmax_zz), Enum_TypeOfVariable.Force, False)
+            txt_Vmin.Text = GetStringInUnit(If(tab_BendingAxis.SelectedIndex = 0, .Vmin, .Vmin_zz), Enum_TypeOfVariable.Force, False)
+            txt_Vmax_position.Text = GetStringInUnit(If(tab_BendingAxis.SelectedIndex = 0, .xVmax, .xVmax_zz), Enum_TypeOfVariable.Length, False)
+            txt_Vmin_position.Text = GetStringInUnit(If(tab_BendingAxis.SelectedIndex = 0, .xVmin, .xVmin_zz), Enum_TypeOfVariable.Length, False)
 
             'Calcul les coordonnées utiles pour le dessin des diagrammes
             Fmax = Math.Abs(.AxialForce)

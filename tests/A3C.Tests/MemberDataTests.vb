@@ -199,4 +199,24 @@ Public Class MemberDataTests
         Assert.NotEqual(1.0, m.CompositeSection.csy)
     End Sub
 
+    ''' <summary>
+    ''' Fenêtre des charges (frm_Loads) d'une barre bi-axiale : l'onglet z-z montre les extrêmes de l'axe
+    ''' faible. q_zz = 4 kN/m sur L = 6 m, appuis simples : M max = qL²/8 = 18 kN.m, V max = qL/2 = 12 kN.
+    ''' </summary>
+    <Fact>
+    Public Sub LoadsWindow_zzTab_ShowsTheMinorAxisExtremes()
+        TestEnvironment.Prepare()
+        Dim Main As frm_MAIN = Global.A3C.My.MyProject.Forms.frm_MAIN
+        If Not Main.Visible Then Main.Show()
+        Main.NewSection(enu_TypeSection.Acier_I)
+        tabMembers(indMemberEnCours).BendingAxis = Enum_BendingAxis.BiAxial
+        tabMembers(indMemberEnCours).LoadCases(0).DistributedLoads_zz.Add(New cls_DistributedLoads(0, 4, 6, 4))
+        Using f As New frm_Loads
+            f.Show()
+            f.tab_BendingAxis.SelectedIndex = 1
+            Assert.Equal(18.0, Double.Parse(f.txt_Mmax.Text), 6)
+            Assert.Equal(12.0, Double.Parse(f.txt_Vmax.Text), 6)
+        End Using
+    End Sub
+
 End Class
