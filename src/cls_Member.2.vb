@@ -74,6 +74,8 @@ Partial Public Class cls_Member
         xMin -= htSection
         xMax += htSection
         MyParAff = GetParametresAffichage(xMin, yMin, xMax - xMin, yMax - yMin, sWi, sHi)
+        ' The diagrams drawn below the member (see DrawDiagrams) take 9 text heights: the view is raised by half of them.
+        If lShowMoment OrElse lShowShearForce Then MyParAff.vOri -= 4.5 * d
 
         'charge max
         If LoadCases.Count > 0 Then
