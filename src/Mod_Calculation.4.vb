@@ -1072,6 +1072,8 @@ Partial Module Mod_Calculation
                                     ' found. Phi*MaxBC and MaxThickness carry the product limits
                                     ' into FLSsteelChecking.
                                     FLSsteelChecking(ind_ELF, ib, CDbl(Thickness), Phi * MaxBC, MyMember, MySection, MyFire, dlamb, TempSup, TempInf, IsCriticalOK, NiveauNDC, CalculateOK, tabTemperatureCriticalSteel, ind_first_ELF, ind_last_ELF, tabTemperatureBeg, tabTemperatureEnd, ind_Combinaison, tabTemperatureCriticalSteelReference, ColMax, MaxThickness, NewLine, 0)
+                                    ' The combination's verdict lowers CalculateOK, as for the bare steel above.
+                                    CalculateOK = CalculateOK And IsCriticalOK
 
                                     ' A synthesis page is added only after the last combination,
                                     ' with a report, on a failure, and when every combination was

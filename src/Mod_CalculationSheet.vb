@@ -131,7 +131,7 @@ Partial Friend Module Mod_CalculationSheet
         ' report, so the printed values do not depend on the user's display settings.
         OldindLengthUnit = indLengthUnit
         OldindForceUnit = indForceUnit
-        OldindDimensionUnit = indDimensionUnit
+        Dim UserDimensionUnit As Int16 = indDimensionUnit
         indLengthUnit = 0
         indForceUnit = 0
         indDimensionUnit = 1
@@ -418,8 +418,9 @@ Partial Friend Module Mod_CalculationSheet
 
         ' Fin du calcul
         indLengthUnit = OldindLengthUnit
-        ' Puts back the user's unit indices saved before the sections were written.
-        indDimensionUnit = OldindDimensionUnit
+        ' Puts back the user's unit indices saved before the sections were written (the dimension
+        ' unit in a local copy: EditionCrossSection reuses OldindDimensionUnit).
+        indDimensionUnit = UserDimensionUnit
         indForceUnit = OldindForceUnit
 
         ' The table of contents is built after every chapter has been written, so the titles and

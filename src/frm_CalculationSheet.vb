@@ -158,7 +158,12 @@ Public Class frm_CalculationSheet
             PrintDoc.PrinterSettings.MaximumPage = MyNote.NombrePages
             PrintDoc.PrinterSettings.FromPage = 1
             PrintDoc.PrinterSettings.ToPage = MyNote.NombrePages
-            If MyDialog.ShowDialog(Me) = DialogResult.OK Then PrintDoc.Print()
+            ' Without a printer (InvalidPrinterException) the message is shown and the sheet stays open.
+            Try
+                If MyDialog.ShowDialog(Me) = DialogResult.OK Then PrintDoc.Print()
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, Me.Text)
+            End Try
         End Using
     End Sub
 

@@ -17,7 +17,10 @@ Public Class CalculationSheetTests
         Dim OldNiveau As Enum_NiveauDetailNDC = InformationMEMBER.NiveauNDC
         InformationMEMBER.NiveauNDC = Niveau
         MyNote = New cls_CalculationSheet("Arial", 1.5F, 3, 3)
+        indDimensionUnit = 2
         CreateCalculationSheet(m, True)
+        ' la note s'écrit en cm, puis rend à l'utilisateur son unité de dimension (mm)
+        Assert.Equal(2, CInt(indDimensionUnit))
         InformationMEMBER.NiveauNDC = OldNiveau
         tabMembers.Remove(m) : indMemberEnCours = tabMembers.Count - 1
         Dim Lines As New List(Of String)

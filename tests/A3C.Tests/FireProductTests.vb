@@ -69,4 +69,29 @@ Public Class FireProductTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Produit commercial, barre trop chargée : G + 0.5Q = 5 + 0.5 x 60 = 35 kN/m, M = 35 x 6² / 8 =
+    ''' 157.5 kN.m > Wpl fy = 628.4E-6 x 235000 = 147.7 kN.m dès 20 °C ; aucune épaisseur ne tient la
+    ''' durée, la vérification incendie n'est pas satisfaite (durée hors domaine).
+    ''' </summary>
+    <Fact>
+    Public Sub CommercialProduct_OverloadedMember_IsNotSatisfied()
+        Dim s As cls_Section = SteelCalculationTests.IPE300()
+        Dim m As cls_Member = SteelCalculationTests.Beam(60.0, True)
+        With m.Fire
+            .lCalculation = True
+            .Options = Enum_FireDesignOptions.Resistance
+            .ind_Resistance = Enum_FireResistance.R30
+            .FireExposure = Enum_FireExposure.FourSides
+            .Protection = Enum_FireProtection.Contour
+            .TypeFireProduct = Enum_TypeFireProduct.Commercial
+            .CommercialProduct.Name = dic_InfoFireDatabase_Type1(enu_ProductType_Type1.Spray1).Keys(0)
+        End With
+        LoadsCombinationEL(m)
+        MyNote = New cls_CalculationSheet("Arial", 1.5F, 3, 3)
+        Dim ok As Boolean = True, lOut As Boolean
+        FLS_options(m, s, False, m.Fire, ok, lOut, Enum_NiveauDetailNDC.Detaillee)
+        Assert.False(ok)
+    End Sub
+
 End Class
