@@ -86,7 +86,8 @@ Partial Public Class cls_Member
 
         LateralRestraints = New cls_LateralRestraints(Length)
         LoadCases = New List(Of cls_LoadCase)
-        nbLoadCases = 0
+        ' Counts the G case that ReinitialiseRestraintsAndLoads gives every new member.
+        nbLoadCases = 1
         indLoadCaseEnCours = 0
         SelectedProfiles = New List(Of cls_Section)
         indNDCProfile = -1

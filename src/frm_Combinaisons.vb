@@ -238,11 +238,11 @@ Public Class frm_Combinaisons
         rtxt_Combinaison.SelectionColor = Color.Red
 
         Select Case Me.tab_Combinaisons.SelectedIndex
-            Case 0 : rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(0), "0.00")
+            Case 0 : rtxt_Combinaison.SelectedText = Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), 0), "0.00")
             Case Else : If IsFIRECombination() Then
-                    rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(0), "0.00")
+                    rtxt_Combinaison.SelectedText = Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), 0), "0.00")
                 Else
-                    rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(0), "0.00")
+                    rtxt_Combinaison.SelectedText = Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), 0), "0.00")
                 End If
         End Select
 
@@ -266,11 +266,11 @@ Public Class frm_Combinaisons
                 rtxt_Combinaison.SelectedText = "+"
                 rtxt_Combinaison.SelectionColor = Color.Red
                 Select Case Me.tab_Combinaisons.SelectedIndex
-                    Case 0 : rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(LiveLoad0), "0.00")
+                    Case 0 : rtxt_Combinaison.SelectedText = Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), LiveLoad0), "0.00")
                     Case Else : If IsFIRECombination() Then
-                            rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(LiveLoad0), "0.00")
+                            rtxt_Combinaison.SelectedText = Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), LiveLoad0), "0.00")
                         Else
-                            rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(LiveLoad0), "0.00")
+                            rtxt_Combinaison.SelectedText = Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), LiveLoad0), "0.00")
                         End If
                 End Select
                 rtxt_Combinaison.SelectionColor = Color.Black
@@ -296,11 +296,11 @@ Public Class frm_Combinaisons
                 rtxt_Combinaison.SelectionColor = Color.Red
 
                 Select Case Me.tab_Combinaisons.SelectedIndex
-                    Case 0 : rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(LiveLoad1), "0.00")
+                    Case 0 : rtxt_Combinaison.SelectedText = Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), LiveLoad1), "0.00")
                     Case Else : If IsFIRECombination() Then
-                            rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(LiveLoad1), "0.00")
+                            rtxt_Combinaison.SelectedText = Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), LiveLoad1), "0.00")
                         Else
-                            rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(LiveLoad1), "0.00")
+                            rtxt_Combinaison.SelectedText = Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), LiveLoad1), "0.00")
                         End If
                 End Select
                 rtxt_Combinaison.SelectionColor = Color.Black
@@ -327,13 +327,13 @@ Public Class frm_Combinaisons
                 rtxt_Combinaison.SelectedText = "+"
                 rtxt_Combinaison.SelectionColor = Color.Red
                 Select Case Me.tab_Combinaisons.SelectedIndex
-                    Case 0 : rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(LiveLoad2), "0.00")
+                    Case 0 : rtxt_Combinaison.SelectedText = Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), LiveLoad2), "0.00")
                     Case 1 : If IsFIRECombination() Then
-                            rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(LiveLoad2), "0.00")
+                            rtxt_Combinaison.SelectedText = Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), LiveLoad2), "0.00")
                         Else
-                            rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(LiveLoad2), "0.00")
+                            rtxt_Combinaison.SelectedText = Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), LiveLoad2), "0.00")
                         End If
-                    Case Else : rtxt_Combinaison.SelectedText = Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(LiveLoad2), "0.00")
+                    Case Else : rtxt_Combinaison.SelectedText = Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), LiveLoad2), "0.00")
                 End Select
                 rtxt_Combinaison.SelectionColor = Color.Black
                 rtxt_Combinaison.SelectedText = " " & tabMembers(indMemberEnCours).LoadCases.Item(LiveLoad2).Notation
@@ -443,15 +443,15 @@ Public Class frm_Combinaisons
                 If MyCombinaisonsELU.Item(indCombinaisonEnCours).TypeOfG = Enum_TypeOfG.Ginf Then rtxt_G.SelectedText = ",inf"
                 txt_G.ReadOnly = MyCombinaisonsELU.Item(indCombinaisonEnCours).IsAutoGenerated
                 txt_G.BackColor = SystemColors.Window
-                txt_G.Text = Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(0), "0.00")
+                txt_G.Text = Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), 0), "0.00")
             ElseIf IsFIRECombination() Then
                 txt_G.ReadOnly = MyCombinaisonsELF.Item(indCombinaisonEnCours).IsAutoGenerated
                 txt_G.BackColor = SystemColors.Window
-                txt_G.Text = Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(0), "0.00")
+                txt_G.Text = Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), 0), "0.00")
             Else
                 txt_G.ReadOnly = MyCombinaisonsELS.Item(indCombinaisonEnCours).IsAutoGenerated
                 txt_G.BackColor = SystemColors.Window
-                txt_G.Text = Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(0), "0.00")
+                txt_G.Text = Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), 0), "0.00")
             End If
 
             'Surcharge d'exploitation 1 et surcharge quasi-permanentes
@@ -490,7 +490,7 @@ Public Class frm_Combinaisons
                         rtxt_Coefficients.SelectionFont = ARIAL9
                         txt_Q1.ReadOnly = MyCombinaisonsELU.Item(indCombinaisonEnCours).IsAutoGenerated
                         txt_Q1.BackColor = SystemColors.Window
-                        txt_Q1.Text = Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(MyCombinaisonsELU.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00")
+                        txt_Q1.Text = Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00")
                         rtxt_Coefficients.SelectionFont = ARIAL9
                         rtxt_Coefficients.SelectionCharOffset = 0
                         rtxt_Coefficients.SelectedText = tabMembers(indMemberEnCours).LoadCases.Item(MyCombinaisonsELU.Item(indCombinaisonEnCours).BasicLiveLoad).Notation
@@ -499,7 +499,7 @@ Public Class frm_Combinaisons
                             rtxt_Q1.SelectedText = tabMembers(indMemberEnCours).LoadCases.Item(MyCombinaisonsELF.Item(indCombinaisonEnCours).BasicLiveLoad).Notation & " : "
                             txt_Q1.ReadOnly = MyCombinaisonsELF.Item(indCombinaisonEnCours).IsAutoGenerated
                             txt_Q1.BackColor = SystemColors.Window
-                            txt_Q1.Text = Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(MyCombinaisonsELF.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00")
+                            txt_Q1.Text = Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00")
                             rtxt_Q1.SelectionFont = SYMBOL10
                             rtxt_Q1.SelectionCharOffset = 0
                             rtxt_Q1.SelectedText = "Y"
@@ -528,7 +528,7 @@ Public Class frm_Combinaisons
                             rtxt_Q1.SelectedText = tabMembers(indMemberEnCours).LoadCases.Item(MyCombinaisonsELS.Item(indCombinaisonEnCours).BasicLiveLoad).Notation & " : "
                             txt_Q1.ReadOnly = MyCombinaisonsELS.Item(indCombinaisonEnCours).IsAutoGenerated
                             txt_Q1.BackColor = SystemColors.Window
-                            txt_Q1.Text = Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(MyCombinaisonsELS.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00")
+                            txt_Q1.Text = Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00")
                             rtxt_Coefficients.SelectionFont = ARIAL9
                             rtxt_Coefficients.SelectionCharOffset = 0
                             rtxt_Coefficients.SelectedText = tabMembers(indMemberEnCours).LoadCases.Item(MyCombinaisonsELS.Item(indCombinaisonEnCours).BasicLiveLoad).Notation
@@ -592,7 +592,7 @@ Public Class frm_Combinaisons
 
                         txt_Q2.ReadOnly = MyCombinaisonsELU.Item(indCombinaisonEnCours).IsAutoGenerated
                         txt_Q2.BackColor = SystemColors.Window
-                        txt_Q2.Text = Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(LiveLoad1), "0.00")
+                        txt_Q2.Text = Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), LiveLoad1), "0.00")
 
                     Case Else
                         If IsFIRECombination() Then
@@ -600,14 +600,14 @@ Public Class frm_Combinaisons
                             rtxt_Q2.SelectedText = tabMembers(indMemberEnCours).LoadCases.Item(LiveLoad1).Notation & " : "
                             txt_Q2.ReadOnly = MyCombinaisonsELF.Item(indCombinaisonEnCours).IsAutoGenerated
                             txt_Q2.BackColor = SystemColors.Window
-                            txt_Q2.Text = Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(LiveLoad1), "0.00")
+                            txt_Q2.Text = Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), LiveLoad1), "0.00")
 
                         Else
 
                             rtxt_Q2.SelectedText = tabMembers(indMemberEnCours).LoadCases.Item(LiveLoad1).Notation & " : "
                             txt_Q2.ReadOnly = MyCombinaisonsELS.Item(indCombinaisonEnCours).IsAutoGenerated
                             txt_Q2.BackColor = SystemColors.Window
-                            txt_Q2.Text = Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(LiveLoad1), "0.00")
+                            txt_Q2.Text = Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), LiveLoad1), "0.00")
 
                         End If
                 End Select
@@ -684,7 +684,7 @@ Public Class frm_Combinaisons
 
                         txt_Q3.ReadOnly = MyCombinaisonsELU.Item(indCombinaisonEnCours).IsAutoGenerated
                         txt_Q3.BackColor = SystemColors.Window
-                        txt_Q3.Text = Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(LiveLoad2), "0.00")
+                        txt_Q3.Text = Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), LiveLoad2), "0.00")
 
 
                         rtxt_Coefficients.SelectionFont = SYMBOL10
@@ -700,14 +700,14 @@ Public Class frm_Combinaisons
                             rtxt_Q3.SelectedText = tabMembers(indMemberEnCours).LoadCases.Item(LiveLoad2).Notation & " : "
                             txt_Q3.ReadOnly = MyCombinaisonsELF.Item(indCombinaisonEnCours).IsAutoGenerated
                             txt_Q3.BackColor = SystemColors.Window
-                            txt_Q3.Text = Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(LiveLoad2), "0.00")
+                            txt_Q3.Text = Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), LiveLoad2), "0.00")
 
                         Else
 
                             rtxt_Q3.SelectedText = tabMembers(indMemberEnCours).LoadCases.Item(LiveLoad2).Notation & " : "
                             txt_Q3.ReadOnly = MyCombinaisonsELS.Item(indCombinaisonEnCours).IsAutoGenerated
                             txt_Q3.BackColor = SystemColors.Window
-                            txt_Q3.Text = Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(LiveLoad2), "0.00")
+                            txt_Q3.Text = Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), LiveLoad2), "0.00")
 
                         End If
 
@@ -960,25 +960,25 @@ Public Class frm_Combinaisons
         Select Case Me.tab_Combinaisons.SelectedIndex
             Case 0
                 Select Case sender.Name
-                    Case txt_G.Name : Me.txt_G.Text = CStr(Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(0), "0.00"))
-                    Case txt_Q1.Name : txt_Q1.Text = CStr(Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(MyCombinaisonsELU.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00"))
-                    Case txt_Q2.Name : txt_Q2.Text = CStr(Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(LiveLoad1), "0.00"))
-                    Case txt_Q3.Name : txt_Q3.Text = CStr(Format(MyCombinaisonsELU.Item(indCombinaisonEnCours).Coefficients(LiveLoad2), "0.00"))
+                    Case txt_G.Name : Me.txt_G.Text = CStr(Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), 0), "0.00"))
+                    Case txt_Q1.Name : txt_Q1.Text = CStr(Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00"))
+                    Case txt_Q2.Name : txt_Q2.Text = CStr(Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), LiveLoad1), "0.00"))
+                    Case txt_Q3.Name : txt_Q3.Text = CStr(Format(coefELU(tabMembers(indMemberEnCours), MyCombinaisonsELU.Item(indCombinaisonEnCours), LiveLoad2), "0.00"))
                 End Select
             Case Else
                 If IsFIRECombination() Then
                     Select Case sender.Name
-                        Case txt_G.Name : Me.txt_G.Text = CStr(Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(0), "0.00"))
-                        Case txt_Q1.Name : txt_Q1.Text = CStr(Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(MyCombinaisonsELF.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00"))
-                        Case txt_Q2.Name : txt_Q2.Text = CStr(Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(LiveLoad1), "0.00"))
-                        Case txt_Q3.Name : txt_Q3.Text = CStr(Format(MyCombinaisonsELF.Item(indCombinaisonEnCours).Coefficients(LiveLoad2), "0.00"))
+                        Case txt_G.Name : Me.txt_G.Text = CStr(Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), 0), "0.00"))
+                        Case txt_Q1.Name : txt_Q1.Text = CStr(Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00"))
+                        Case txt_Q2.Name : txt_Q2.Text = CStr(Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), LiveLoad1), "0.00"))
+                        Case txt_Q3.Name : txt_Q3.Text = CStr(Format(coefELF(tabMembers(indMemberEnCours), MyCombinaisonsELF.Item(indCombinaisonEnCours), LiveLoad2), "0.00"))
                     End Select
                 Else
                     Select Case sender.Name
-                        Case txt_G.Name : Me.txt_G.Text = CStr(Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(0), "0.00"))
-                        Case txt_Q1.Name : txt_Q1.Text = CStr(Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(MyCombinaisonsELS.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00"))
-                        Case txt_Q2.Name : txt_Q2.Text = CStr(Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(LiveLoad1), "0.00"))
-                        Case txt_Q3.Name : txt_Q3.Text = CStr(Format(MyCombinaisonsELS.Item(indCombinaisonEnCours).Coefficients(LiveLoad2), "0.00"))
+                        Case txt_G.Name : Me.txt_G.Text = CStr(Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), 0), "0.00"))
+                        Case txt_Q1.Name : txt_Q1.Text = CStr(Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours).BasicLiveLoad), "0.00"))
+                        Case txt_Q2.Name : txt_Q2.Text = CStr(Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), LiveLoad1), "0.00"))
+                        Case txt_Q3.Name : txt_Q3.Text = CStr(Format(coefELS(tabMembers(indMemberEnCours), MyCombinaisonsELS.Item(indCombinaisonEnCours), LiveLoad2), "0.00"))
                     End Select
                 End If
         End Select
@@ -1001,6 +1001,7 @@ Public Class frm_Combinaisons
 
     Private Sub txt_GQ1Q2Q3_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_G.TextChanged, txt_Q1.TextChanged, txt_Q2.TextChanged, txt_Q3.TextChanged
 
+        If sender.ReadOnly Then Exit Sub
         Dim Result As Integer
         Dim ValDouble As Double
         Dim FlagError As Boolean = False
@@ -1512,7 +1513,9 @@ Public Class frm_Combinaisons
             Next
 
             ' Generates into the working lists only; the member changes only through OK.
-            AutoGenerateEL(MyCombinaisonsELU, MyCombinaisonsELS, MyCombinaisonsELF)
+            Dim GenELU As New List(Of cls_Combinaison), GenELS As New List(Of cls_Combinaison), GenELF As New List(Of cls_Combinaison)
+            AutoGenerateEL(GenELU, GenELS, GenELF)
+            MyCombinaisonsELU.AddRange(GenELU) : MyCombinaisonsELS.AddRange(GenELS) : MyCombinaisonsELF.AddRange(GenELF)
 
             'Remplissage du tableau des combinaisons
             indCombinaisonEnCours = -1

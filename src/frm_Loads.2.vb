@@ -468,6 +468,7 @@ Partial Public Class frm_Loads
         InitialiseOthers()
         InitialiseConcentratedLoads_zz()
         InitialiseDistributedLoads_zz()
+        UpdateInternalForces()
 
         pic_Loads.Invalidate()
     End Sub
@@ -489,6 +490,7 @@ Partial Public Class frm_Loads
             InitialiseConcentratedLoads_zz()
             InitialiseDistributedLoads_zz()
             InitialiseOthers()
+            UpdateInternalForces()
         End If
         If CBool(indCell.Column > 0) Then
             ' sender is an Object, so SelectAll is late-bound; this works because every column

@@ -443,6 +443,7 @@ Partial Public Class frm_MAIN
                 Dim lHeight As Double = e.Graphics.MeasureString("A", MyFontCotation).Height
                 Dim lWidth As Double = e.Graphics.MeasureString("A", MyFontCotation).Width
                 Dim MyMember As cls_Member = tabMembers(indMemberEnCours)
+                Dim lZZ As Boolean = cmb_BendingAxis.SelectedIndex = 1 AndAlso Not (MyMember.ElementType = Enum_ElementTypes.Steel AndAlso MyMember.BendingAxis = Enum_BendingAxis.zz)
                 lFoo = "N = " & GetStringInUnit(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).AxialForce, Enum_TypeOfVariable.Force, True)
                 ' Each segment starts at the margin plus the measured width of all earlier text in
                 ' strTemp, so the coloured pieces sit end to end; e.g. if "N = 5 kN" measured 60,
@@ -468,12 +469,12 @@ Partial Public Class frm_MAIN
                     ' The larger of the two extremes by absolute value is shown with its position,
                     ' and a tie goes to the minimum; e.g. Vmax = 12 and Vmin = -15 show -15 at
                     ' xVmin.
-                    If Math.Abs(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmax) > Math.Abs(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmin) Then
-                        lFoo = " = " & GetStringInUnit(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmax, Enum_TypeOfVariable.Force, True) _
-                                   & " (x = " & GetStringInUnit(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xVmax, Enum_TypeOfVariable.Length, True) & ")"
+                    If Math.Abs(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmax_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmax)) > Math.Abs(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmin_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmin)) Then
+                        lFoo = " = " & GetStringInUnit(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmax_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmax), Enum_TypeOfVariable.Force, True) _
+                                   & " (x = " & GetStringInUnit(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xVmax_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xVmax), Enum_TypeOfVariable.Length, True) & ")"
                     Else
-                        lFoo = " = " & GetStringInUnit(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmin, Enum_TypeOfVariable.Force, True) _
-                                   & " (x = " & GetStringInUnit(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xVmin, Enum_TypeOfVariable.Length, True) & ")"
+                        lFoo = " = " & GetStringInUnit(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmin_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Vmin), Enum_TypeOfVariable.Force, True) _
+                                   & " (x = " & GetStringInUnit(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xVmin_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xVmin), Enum_TypeOfVariable.Length, True) & ")"
                     End If
                     e.Graphics.DrawString(lFoo, MyFontNormal, VBrush, lWidth + e.Graphics.MeasureString(strTemp, MyFontNormal).Width, 0.5 * lHeight)
                     strTemp += lFoo
@@ -492,12 +493,12 @@ Partial Public Class frm_MAIN
 
                     ' Moments use the same rule as shear, with Mmax or Mmin chosen by absolute
                     ' value and formatted in moment units.
-                    If Math.Abs(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmax) > Math.Abs(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmin) Then
-                        lFoo = " = " & GetStringInUnit(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmax, Enum_TypeOfVariable.Moment, True) _
-                                   & " (x = " & GetStringInUnit(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xMmax, Enum_TypeOfVariable.Length, True) & ")"
+                    If Math.Abs(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmax_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmax)) > Math.Abs(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmin_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmin)) Then
+                        lFoo = " = " & GetStringInUnit(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmax_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmax), Enum_TypeOfVariable.Moment, True) _
+                                   & " (x = " & GetStringInUnit(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xMmax_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xMmax), Enum_TypeOfVariable.Length, True) & ")"
                     Else
-                        lFoo = " = " & GetStringInUnit(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmin, Enum_TypeOfVariable.Moment, True) _
-                                   & " (x = " & GetStringInUnit(MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xMmin, Enum_TypeOfVariable.Length, True) & ")"
+                        lFoo = " = " & GetStringInUnit(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmin_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).Mmin), Enum_TypeOfVariable.Moment, True) _
+                                   & " (x = " & GetStringInUnit(If(lZZ, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xMmin_zz, MyMember.LoadCases(cmb_LoadCases.SelectedIndex).xMmin), Enum_TypeOfVariable.Length, True) & ")"
                     End If
                     e.Graphics.DrawString(lFoo, MyFontNormal, MBrush, lWidth + e.Graphics.MeasureString(strTemp, MyFontNormal).Width, 0.5 * lHeight)
                     strTemp += lFoo

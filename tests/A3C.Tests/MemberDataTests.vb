@@ -219,4 +219,22 @@ Public Class MemberDataTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Fenêtre des combinaisons (frm_Combinaisons) d'une barre neuve G + Q1 : la première combinaison
+    ''' ELU générée s'affiche avec ses facteurs, γG,sup = 1.35 sur G et γQ = 1.50 sur Q1.
+    ''' </summary>
+    <Fact>
+    Public Sub CombinationsWindow_GeneratedULS_ShowsItsFactors()
+        TestEnvironment.Prepare()
+        Dim Main As frm_MAIN = Global.A3C.My.MyProject.Forms.frm_MAIN
+        If Not Main.Visible Then Main.Show()
+        Main.NewSection(enu_TypeSection.Acier_I)
+        tabMembers(indMemberEnCours).LoadCases.Add(New cls_LoadCase("Q1", ""))
+        Using f As New frm_Combinaisons
+            f.Show()
+            Assert.Equal(1.35, Double.Parse(f.txt_G.Text), 6)
+            Assert.Equal(1.5, Double.Parse(f.txt_Q1.Text), 6)
+        End Using
+    End Sub
+
 End Class
