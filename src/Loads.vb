@@ -227,7 +227,7 @@ Public Class cls_Fire
                 End If
                 ' coef_BucklingLength is private, but it can still be read from MyFire because
                 ' both objects are of this class.
-                If ElementType = Enum_ElementTypes.Steel OrElse ElementType = Enum_ElementTypes.PartiallyEncased Then
+                If ElementType <> Enum_ElementTypes.FullyEncased Then
                     ElementPosition = .ElementPosition
                     coef_BucklingLength = .coef_BucklingLength
                     lIntermediateRestraints = .lIntermediateRestraints

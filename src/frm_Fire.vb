@@ -424,10 +424,10 @@ Public Class frm_Fire
                     chk_Galvanization.Checked = MyFire.lGalvanizedSteelProfile
                 End If
 
-                ' Position and restraints are restored only for steel and partially encased
-                ' members. ShowBucklingLength then shows the coefficient and makes it editable or
-                ' read-only.
-                If .ElementType = Enum_ElementTypes.Steel OrElse .ElementType = Enum_ElementTypes.PartiallyEncased Then
+                ' Position and restraints are restored for every member but the fully encased one,
+                ' whose window shows no position. ShowBucklingLength then shows the coefficient and
+                ' makes it editable or read-only.
+                If .ElementType <> Enum_ElementTypes.FullyEncased Then
                     rbtn_ColumnTop.Checked = (MyFire.ElementPosition = Enum_ElementPosition.ColumnTopStorey)
                     rbtn_ColumnIntermediate.Checked = (MyFire.ElementPosition = Enum_ElementPosition.ColumnIntermediateStorey)
                     rbtn_Other.Checked = (MyFire.ElementPosition = Enum_ElementPosition.Other)

@@ -67,4 +67,20 @@ Public Class CompositeCalculationTests
         Assert.Equal(4050.0 / NplRd, GammaN(m), 3)
     End Sub
 
+    ''' <summary>
+    ''' Réglages incendie d'un poteau mixte CHS (copie faite par l'OK de frm_Fire) : la position
+    ''' "Autre" et son coefficient de longueur de flambement 0.60 sont gardés (l_fi = 0.6 L).
+    ''' </summary>
+    <Fact>
+    Public Sub FireSettings_CHSComposite_KeepTheBucklingLengthOfPositionOther()
+        TestEnvironment.Prepare()
+        Dim MyFire As New cls_Fire
+        MyFire.lCalculation = True
+        MyFire.ElementPosition = Enum_ElementPosition.Other
+        MyFire.BucklingLengthCoef = 0.6
+        Dim Kept As New cls_Fire(Enum_ElementTypes.CHS_I, MyFire)
+        Assert.Equal(Enum_ElementPosition.Other, Kept.ElementPosition)
+        Assert.Equal(0.6, CDbl(Kept.BucklingLengthCoef), 9)
+    End Sub
+
 End Class
