@@ -180,9 +180,9 @@ Partial Public Class cls_Member
         lIsModified = True
         If Title <> String.Empty AndAlso Title(Title.Length - 1) <> "*" Then Title = Title & "*"
         CompositeSection.lCalculated = False
-        ' L'onglet de la barre en cours affiche son titre, "*" compris
+        ' L'onglet de la barre en cours et le titre de la fenêtre affichent son titre, "*" compris
         If indMemberEnCours > -1 AndAlso indMemberEnCours < tabMembers.Count AndAlso tabMembers(indMemberEnCours) Is Me _
-            AndAlso frm_MAIN.TabPage_Member.SelectedTab IsNot Nothing Then frm_MAIN.TabPage_Member.SelectedTab.Text = Title
+            AndAlso frm_MAIN.TabPage_Member.SelectedTab IsNot Nothing Then frm_MAIN.TabPage_Member.SelectedTab.Text = Title : frm_MAIN.Text = InformationMEMBER.SoftwareName & " - " & Title
     End Sub
 
     ''' <summary>

@@ -571,6 +571,7 @@ Partial Public Class frm_MAIN
                 ' that marks a changed member; otherwise it does nothing.
                 tabMembers(indMemberEnCours).SaveMemberEnCoursInFile()
                 TabPage_Member.SelectedTab.Text = tabMembers(indMemberEnCours).Title
+                Text = InformationMEMBER.SoftwareName & " - " & tabMembers(indMemberEnCours).Title
             End If
 
         End If

@@ -1856,6 +1856,10 @@ Imports Microsoft.VisualBasic.FileIO
                 If CombFireSatisfied Or (CombFireSatisfied AndAlso i_ThicknessLoad AndAlso i_val < 15) OrElse (Rule AndAlso i_option = maxval AndAlso i_val > 0.000001) OrElse (i_ThicknessLoad AndAlso i_val < 0.000001) Then
                     If NiveauNDC <> Enum_NiveauDetailNDC.Synthese Then SautePage()
                     AddTitre(2, Bloc("SYNTHESIS"))
+                    LinesA3CR.Add("FLS VERIFICATIONS")
+                    ' Clés de LinesA3CR selon l'axe de flexion, comme la synthèse ELU acier.
+                    Dim AxeV As String = If(MyMember.BendingAxis = Enum_BendingAxis.yy, "Z", "Y")
+                    Dim AxeM As String = If(MyMember.BendingAxis = Enum_BendingAxis.yy, "Y", "Z")
                     If FireSatisfied Or (Rule AndAlso i_option = maxval AndAlso i_val > 0.000001) OrElse (i_ThicknessLoad AndAlso i_val < 0.000001) OrElse (CombFireSatisfied AndAlso i_ThicknessLoad AndAlso i_val < 15) Then
                         AddTitre(3, Bloc("CROSSSECTIONS"))
                         Dim strunit As String = ""
@@ -1890,57 +1894,75 @@ Imports Microsoft.VisualBasic.FileIO
                             If Rule Then
                                 If i_val < 0.000001 Then
                                     AddLigneNDC(TABW2 & Bloc("THICKNESS") & "\T60\G" & Bloc("UNNECESSARYPROT") & "\g\=")
+                                    LinesA3CR.Add("  FIRE PROTECTION NOT NECESSARY")
                                 Else
                                     AddLigneNDC(TABW2 & Bloc("THICKNESS") & "\T60\Id\i\-p\=\T68=\G " & Format(thick(indcombFLS(0)), strnbcar) & strunit & "\g\=")
+                                    LinesA3CR.Add("  THICKNESS          = " & Format(thick(indcombFLS(0)), strnbcar) & If(MyFire.Protection = Enum_FireProtection.Paint, " µm", " mm"))
                                 End If
                             ElseIf thick(indcombFLS(0)) < 240 And thick(indcombFLS(0)) > 15 Then
                                 AddLigneNDC(TABW2 & Bloc("RESISTANCE") & "\T60\GR" & CStr(StandardfireClass(thick(indcombFLS(0)) + 0.000001)) & "\g\=")
+                                LinesA3CR.Add("  FIRE CLASS         = R" & CStr(StandardfireClass(thick(indcombFLS(0)) + 0.000001)))
                             End If
                         ElseIf Rule Then
                             AddLigneNDC(TABW2 & Bloc("MAXITHICKNESS") & "\T60\Id\i\-p\=\T68=\G " & Format(thick(indcombFLS(0)), strnbcar) & strunit & "\g\=")
+                            LinesA3CR.Add("  MAXIMUM THICKNESS  = " & Format(thick(indcombFLS(0)), strnbcar) & If(MyFire.Protection = Enum_FireProtection.Paint, " µm", " mm"))
                         Else
                             AddLigneNDC(TABW2 & Bloc("MINIRESISTANCE") & "\T60\GR15\g\=")
+                            LinesA3CR.Add("  MINIMUM FIRE CLASS = R15")
                             If thick(indcombFLS(0)) < 240 Then AddLigneNDC(TABW2 & Bloc("ACTUALRESISTANCE") & "\T60\G" & CStr(CInt(thick(indcombFLS(0)) + 0.000001)) & " min\g\=")
+                            If thick(indcombFLS(0)) < 240 Then LinesA3CR.Add("  FIRE RESISTANCE    = " & CStr(CInt(thick(indcombFLS(0)) + 0.000001)) & " min")
                         End If
                         SauteLigne()
                         ' Temperature of the combination that governs the axial criterion. Each
                         ' line below names its own governing combination.
                         AddLigneNDC(TABW2 & Bloc("STEELTEMP") & "\T60\I\Sq\s\i\-a\=\T68= " & Format(TempA(indcombFLS(0)), "00") & " °C\=")
+                        LinesA3CR.Add("  STEEL TEMPERATURE  = " & Format(TempA(indcombFLS(0)), "00") & " °C")
                         SauteLigne()
                         ' indcombFLS must already hold a valid combination index for every
                         ' criterion, because entries never updated here are used as they came in.
                         AddLigneNDC(TABW2 & Bloc("AXIAL") & " (Comb. " & MyMember.CombinaisonsELF(indcombFLS(0)).Name & ") \T60\SG\s\-fi,N,max\=\T68" & CriteriaInNDC(GammaFLS(0)))
+                        LinesA3CR.Add("  GAMMAFIN           = " & GetStringInUnit(GammaFLS(0), Enum_TypeOfVariable.None, False) & " (" & MyMember.CombinaisonsELF(indcombFLS(0)).Name & ")")
                         SauteLigne()
                         AddLigneNDC(TABW2 & Bloc("SHEAR") & " (" & Bloc("AT") & " x = " & GetStringInUnit(xsection(1), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELF(indcombFLS(1)).Name & ")")
                         AddLigneNDC("\T60\SG\s\-fi,V,max\=\T68" & CriteriaInNDC(GammaFLS(1)))
+                        LinesA3CR.Add("  GAMMAFIV" & AxeV & "          = " & GetStringInUnit(GammaFLS(1), Enum_TypeOfVariable.None, False) & " (x = " & GetStringInUnit(xsection(1), Enum_TypeOfVariable.None) & " m, " & MyMember.CombinaisonsELF(indcombFLS(1)).Name & ")")
                         SauteLigne()
                         AddLigneNDC(TABW2 & Bloc("MOMENT") & " (" & Bloc("AT") & " x = " & GetStringInUnit(xsection(2), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELF(indcombFLS(2)).Name & ")")
                         AddLigneNDC("\T60\SG\s\-fi,M,max\=\T68" & CriteriaInNDC(GammaFLS(2)))
+                        LinesA3CR.Add("  GAMMAFIM" & AxeM & "          = " & GetStringInUnit(GammaFLS(2), Enum_TypeOfVariable.None, False) & " (x = " & GetStringInUnit(xsection(2), Enum_TypeOfVariable.None) & " m, " & MyMember.CombinaisonsELF(indcombFLS(2)).Name & ")")
                         SauteLigne()
                         AddLigneNDC(TABW2 & Bloc("INTERACTIONMN") & " (" & Bloc("AT") & " x = " & GetStringInUnit(xsection(3), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELF(indcombFLS(3)).Name & ")")
                         AddLigneNDC("\T60\SG\s\-fi,MN,max\=\T68" & CriteriaInNDC(GammaFLS(3)))
+                        LinesA3CR.Add("  GAMMAFIM" & AxeM & "N         = " & GetStringInUnit(GammaFLS(3), Enum_TypeOfVariable.None, False) & " (x = " & GetStringInUnit(xsection(3), Enum_TypeOfVariable.None) & " m, " & MyMember.CombinaisonsELF(indcombFLS(3)).Name & ")")
                         SauteLigne()
                         AddLigneNDC(TABW2 & Bloc("INTERACTIONMV") & " (" & Bloc("AT") & " x = " & GetStringInUnit(xsection(4), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELF(indcombFLS(4)).Name & ")")
                         AddLigneNDC("\T60\SG\s\-fi,MV,max\=\T68" & CriteriaInNDC(GammaFLS(4)))
+                        LinesA3CR.Add("  GAMMAFIM" & AxeM & "V         = " & GetStringInUnit(GammaFLS(4), Enum_TypeOfVariable.None, False) & " (x = " & GetStringInUnit(xsection(4), Enum_TypeOfVariable.None) & " m, " & MyMember.CombinaisonsELF(indcombFLS(4)).Name & ")")
                         SauteLigne()
                         AddTitre(3, Bloc("MEMBERRESISTANCE"))
                         If GammaFLS(5) <= 0 Then
                             AddLigneNDC(TABW2 & Bloc("BUCKLING") & TAB01 & Bloc("NOVERIFICATION"))
+                            LinesA3CR.Add("  GAMMAFIB           = NO VERIFICATION")
                         Else
                             AddLigneNDC(TABW2 & Bloc("BUCKLING") & " (Comb. " & MyMember.CombinaisonsELF(indcombFLS(5)).Name & ")\T60\SG\s\-fi,b\=\T68" & CriteriaInNDC(GammaFLS(5)))
+                            LinesA3CR.Add("  GAMMAFIB           = " & GetStringInUnit(GammaFLS(5), Enum_TypeOfVariable.None, False) & " (" & MyMember.CombinaisonsELF(indcombFLS(5)).Name & ")")
                         End If
                         SauteLigne()
                         If MyMember.BendingAxis = Enum_BendingAxis.yy Then
                             If flagcont Then
                                 AddLigneNDC(TABW2 & Bloc("LTBUCKLING") & TAB01 & Bloc("NOVERIFICATION"))
+                                LinesA3CR.Add("  GAMMAFILT          = NO VERIFICATION")
                             ElseIf GammaFLS(6) <= 0 Then
                                 AddLigneNDC(TABW2 & Bloc("LTBUCKLING") & TAB01 & Bloc("NOVERIFICATION"))
+                                LinesA3CR.Add("  GAMMAFILT          = NO VERIFICATION")
                             ElseIf Flag Then
                                 AddLigneNDC(TABW2 & Bloc("LTBUCKLING") & " (Comb. " & MyMember.CombinaisonsELF(indcombFLS(6)).Name & ")\T60\SG\s\-fi,LT,max\=\T68" & CriteriaInNDC(GammaFLS(6)))
+                                LinesA3CR.Add("  GAMMAFILT          = " & GetStringInUnit(GammaFLS(6), Enum_TypeOfVariable.None, False) & " (" & MyMember.CombinaisonsELF(indcombFLS(6)).Name & ")")
                             Else
                                 ' xsection holds a segment index for this criterion, printed as
                                 ' index + 1.
                                 AddLigneNDC(TABW2 & Bloc("LTBUCKLING") & " (" & Bloc("SEGMENT") & " " & CStr(CInt(xsection(6)) + 1) & ", Comb. " & MyMember.CombinaisonsELF(indcombFLS(6)).Name & ")\T60\SG\s\-fi,LT,max\=\T68" & CriteriaInNDC(GammaFLS(6)))
+                                LinesA3CR.Add("  GAMMAFILT          = " & GetStringInUnit(GammaFLS(6), Enum_TypeOfVariable.None, False) & " (" & MyMember.CombinaisonsELF(indcombFLS(6)).Name & ")")
                             End If
                         End If
                         SauteLigne()
@@ -1949,8 +1971,10 @@ Imports Microsoft.VisualBasic.FileIO
                             ' governing one.
                             If NTInstable Or NyInstable Or NzInstable Then
                                 AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & TAB01 & Bloc("INSTABLE"))
+                                LinesA3CR.Add("  GAMMAFIBMN         = UNSTABLE")
                             Else
                                 AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & TAB01 & Bloc("NOVERIFICATION"))
+                                LinesA3CR.Add("  GAMMAFIBMN         = NO VERIFICATION")
                             End If
                         Else
                             Dim Etiq1 As String = ""
@@ -1968,18 +1992,24 @@ Imports Microsoft.VisualBasic.FileIO
                             If Flag Then
                                 AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & " - " & Bloc("CRITERION") & Etiq1 & " (Comb. " & MyMember.CombinaisonsELF(indcombFLS(7)).Name & ")\T60\SG\s\-fi,bMN1,max\=\T68" & CriteriaInNDC(GammaFLS(7)))
                                 AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & " - " & Bloc("CRITERION") & Etiq2 & " (Comb. " & MyMember.CombinaisonsELF(indcombFLS(8)).Name & ")\T60\SG\s\-fi,bMN2,max\=\T68" & CriteriaInNDC(GammaFLS(8)))
+                                LinesA3CR.Add("  GAMMAFIBMN1        = " & GetStringInUnit(GammaFLS(7), Enum_TypeOfVariable.None, False) & " (" & MyMember.CombinaisonsELF(indcombFLS(7)).Name & ")")
+                                LinesA3CR.Add("  GAMMAFIBMN2        = " & GetStringInUnit(GammaFLS(8), Enum_TypeOfVariable.None, False) & " (" & MyMember.CombinaisonsELF(indcombFLS(8)).Name & ")")
                             Else
                                 AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & " - " & Bloc("CRITERION") & Etiq1 & " (" & Bloc("SEGMENT") & " " & CStr(CInt(xsection(7)) + 1) & ", Comb. " & MyMember.CombinaisonsELF(indcombFLS(7)).Name & ")")
                                 AddLigneNDC("\T60\SG\s\-fi,bMN1,max\=\T68" & CriteriaInNDC(GammaFLS(7)))
                                 AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & " - " & Bloc("CRITERION") & Etiq2 & " (" & Bloc("SEGMENT") & " " & CStr(CInt(xsection(8)) + 1) & ", Comb. " & MyMember.CombinaisonsELF(indcombFLS(8)).Name & ")")
                                 AddLigneNDC("\T60\SG\s\-fi,bMN2,max\=\T68" & CriteriaInNDC(GammaFLS(8)))
+                                LinesA3CR.Add("  GAMMAFIBMN1        = " & GetStringInUnit(GammaFLS(7), Enum_TypeOfVariable.None, False) & " (" & MyMember.CombinaisonsELF(indcombFLS(7)).Name & ")")
+                                LinesA3CR.Add("  GAMMAFIBMN2        = " & GetStringInUnit(GammaFLS(8), Enum_TypeOfVariable.None, False) & " (" & MyMember.CombinaisonsELF(indcombFLS(8)).Name & ")")
                             End If
                         End If
 
                     ElseIf Rule AndAlso i_option = maxval AndAlso i_val > 0.000001 Then
                         AddLigneNDC("\TW2\G" & Bloc("NOTHICKNESS") & "\g\=")
+                        LinesA3CR.Add("  NO THICKNESS")
                     ElseIf i_ThicknessLoad AndAlso thick(indcombFLS(0)) < 15 Then
                         AddLigneNDC("\TW2\G" & Bloc("NORESISTANCE") & "\g\=")
+                        LinesA3CR.Add("  NO RESISTANCE")
                     End If
                 End If
             End If

@@ -220,6 +220,28 @@ Public Class MemberDataTests
     End Sub
 
     ''' <summary>
+    ''' Dessin (cls_Member.Draw) de la vue z-z d'une barre bi-axiale maintenue à mi-portée, diagrammes
+    ''' affichés : q_zz = 4 kN/m et 12 kN sur le maintien, poutre continue sur deux travées a = 3 m :
+    ''' M sur le maintien = -q a²/8 = -4,5 kN.m (la charge de 12 kN va au maintien), et non 36 kN.m.
+    ''' </summary>
+    <Fact>
+    Public Sub Draw_zzDiagrams_WithIntermediateRestraint_TakesTheContinuousBeam()
+        TestEnvironment.Prepare()
+        Dim Main As frm_MAIN = Global.A3C.My.MyProject.Forms.frm_MAIN
+        If Not Main.Visible Then Main.Show()
+        Main.NewSection(enu_TypeSection.Acier_I)
+        Dim m As cls_Member = tabMembers(indMemberEnCours), lc As cls_LoadCase = m.LoadCases(0)
+        m.BendingAxis = Enum_BendingAxis.BiAxial
+        m.LateralRestraints.AddRestraints()
+        lc.DistributedLoads_zz.Add(New cls_DistributedLoads(0, 4, 6, 4))
+        lc.ConcentratedLoads_zz.Add(New cls_ConcentratedLoads(12, 3))
+        Dim g As Drawing.Graphics = Drawing.Graphics.FromImage(New Drawing.Bitmap(600, 400)), Aff As New strucAffichage
+        m.Draw(g, Aff, 600, 400, 0, False, False, False, False, -1, -1, -1, -1, -1, -1, 0, Enum_Windows.Main, , , True, True, ViewAxis:=Enum_BendingAxis.zz)
+        Assert.Equal(-4 * 3.0 ^ 2 / 8, lc.Mmin_zz, 3)
+        Assert.Equal(3.0, lc.xMmin_zz, 6)
+    End Sub
+
+    ''' <summary>
     ''' Fenêtre des combinaisons (frm_Combinaisons) d'une barre neuve G + Q1 : la première combinaison
     ''' ELU générée s'affiche avec ses facteurs, γG,sup = 1.35 sur G et γQ = 1.50 sur Q1.
     ''' </summary>
