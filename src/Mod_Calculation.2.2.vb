@@ -73,6 +73,8 @@ Partial Module Mod_Calculation
             Dim NEd As Double, MEd As Double, VEd As Double, MEdMax As Double, MEdEff As Double, VEdMax As Double
             Dim [Class] As Short, ClassWeb As Short, ClassFlange As Short, Nc_Rd As Double, Vpl_Rd As Double, Mc_Rd As Double, M_f_Rd As Double, Mb_Rd As Double
             Dim MN_Rd As Double, MN_Rd_Eff As Double, MV_Rd As Double, MNV_Rd As Double
+            'Bi-axial bending: z-z part
+            Dim MEdz As Double, MEdzMax As Double, Mcz_Rd As Double, MNz_Rd As Double, Vply_Rd As Double, SupportSaved As Enum_TypeOfSupport
             Dim nPl As Double, nRatio As Double, nRatioEff As Double, aWeb As Double, aWebEff As Double, nLimV As Double, RhoV As Double, W_Mod As Double
             Dim Psi As Double, Mh As Double, Ms As Double, MaxMoment As Double, DeflectionMax As Double, DeflectionRel As Double
             'Criteria
@@ -114,16 +116,17 @@ Partial Module Mod_Calculation
             If lSectionI Then EffSection.Bf = MySection.EffectiveFlange(epsilon, 1.0)
 
             'Governing criteria for all combinations
-            Dim GovCrit As Double() = {-1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0}
+            ' Slots 13 (Mz) and 14 (Vy) are the z-z part of a bi-axial member.
+            Dim GovCrit As Double() = {-1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0, -1.0}
             'Index of the governing combination
-            Dim ComboForGovCrit(12) As Integer
-            ' For slots 0 to 7 the position is an x coordinate along the member. For slots 9
-            ' to 12 it is a segment index stored as a Double, printed as CInt(...) + 1. Slot 8
-            ' never gets a position.
-            Dim PositionForGovCrit(12) As Double
+            Dim ComboForGovCrit(14) As Integer
+            ' For slots 0 to 7, 13 and 14 the position is an x coordinate along the member. For
+            ' slots 9 to 12 it is a segment index stored as a Double, printed as CInt(...) + 1.
+            ' Slot 8 never gets a position.
+            Dim PositionForGovCrit(14) As Double
             'Governing criteria for the current combination
-            Dim GovCritCombo(12) As Double
-            Dim PositionForGovCritCombo(12) As Double
+            Dim GovCritCombo(14) As Double
+            Dim PositionForGovCritCombo(14) As Double
 
             'Shear buckling of the web
             lambdabar_w = MySection.Hw() / (86.4 * MySection.Tw * epsilon)
@@ -137,9 +140,9 @@ Partial Module Mod_Calculation
             Vbw_Rd = Min(ChiW, MyMember.ECFactors.Eta) * fy * MySection.Hw() * MySection.Tw / (Sqrt(3) * MyGamma.GammaM1)
 
             'Buckling lengths about y-y
-            If MyMember.BendingAxis = Enum_BendingAxis.yy OrElse MyMember.LateralRestraints.IsContinue AndAlso MyMember.BendingAxis = Enum_BendingAxis.zz Then
+            If MyMember.BendingAxis <> Enum_BendingAxis.zz OrElse MyMember.LateralRestraints.IsContinue AndAlso MyMember.BendingAxis = Enum_BendingAxis.zz Then
                 ReDim Lcr_y(0)
-                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                     If MyMember.TypeOfSupport = Enum_TypeOfSupport.SimplySupported Then
                         Lcr_y(0) = MyMember.Length
                     Else
@@ -156,7 +159,7 @@ Partial Module Mod_Calculation
                 ReDim lambda_y(0)
                 lambda_y(0) = Lcr_y(0) / MySection.iy()
                 ReDim lambdabar_y(0)
-                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                     ' The same slenderness denominator appears at every place lambdabar is
                     ' computed. All copies must stay identical or in-plane and out-of-plane
                     ' results diverge.
@@ -174,7 +177,7 @@ Partial Module Mod_Calculation
             End If
 
             'Buckling lengths about z-z
-            If MyMember.BendingAxis = Enum_BendingAxis.zz OrElse MyMember.LateralRestraints.IsContinue AndAlso MyMember.BendingAxis = Enum_BendingAxis.yy Then
+            If MyMember.BendingAxis = Enum_BendingAxis.zz OrElse MyMember.LateralRestraints.IsContinue AndAlso MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                 ReDim Lcr_z(0)
                 If MyMember.BendingAxis = Enum_BendingAxis.zz Then
                     If MyMember.TypeOfSupport = Enum_TypeOfSupport.SimplySupported Then
@@ -206,7 +209,7 @@ Partial Module Mod_Calculation
             ' Under continuous restraint the out-of-plane reduction factor is fixed at 1, so
             ' out-of-plane buckling never reduces the interaction terms.
             If MyMember.LateralRestraints.IsContinue Then
-                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                     ChiZ = 1.0
                 Else
                     ChiY = 1.0
@@ -280,9 +283,9 @@ Partial Module Mod_Calculation
                 ReDim mu_z(MyMember.LateralRestraints.xSections.Count - 2)
             End If
 
-            If (MyMember.BendingAxis = Enum_BendingAxis.yy) OrElse (MyMember.BendingAxis = Enum_BendingAxis.zz AndAlso MyMember.LateralRestraints.IsContinue) Then
+            If (MyMember.BendingAxis <> Enum_BendingAxis.zz) OrElse (MyMember.BendingAxis = Enum_BendingAxis.zz AndAlso MyMember.LateralRestraints.IsContinue) Then
                 ReDim N_cr_y(0)
-                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                     ' Critical load = constant × I / Lcr². Example: Iyy = 8.0E-5 and Lcr = 4
                     ' give 2.0726E+9 × 8.0E-5 / 16 ≈ 10363.
                     N_cr_y(0) = 2.0726169242287652E+9 * MySection.Iyy() / (Lcr_y(0) ^ 2)
@@ -294,7 +297,7 @@ Partial Module Mod_Calculation
                 ReDim N_cr_y(MyMember.LateralRestraints.xSections.Count - 2)
             End If
 
-            If (MyMember.BendingAxis = Enum_BendingAxis.zz) OrElse (MyMember.BendingAxis = Enum_BendingAxis.yy AndAlso MyMember.LateralRestraints.IsContinue) Then
+            If (MyMember.BendingAxis = Enum_BendingAxis.zz) OrElse (MyMember.BendingAxis <> Enum_BendingAxis.zz AndAlso MyMember.LateralRestraints.IsContinue) Then
                 ReDim N_cr_z(0)
                 If MyMember.BendingAxis = Enum_BendingAxis.zz Then
                     N_cr_z(0) = 2.0726169242287652E+9 * MySection.Izz() / (Lcr_z(0) ^ 2)
@@ -406,10 +409,24 @@ Partial Module Mod_Calculation
                     MyCombinations = New cls_LoadCase(MyMember.CombinaisonsELU(iCombo).LoadCase)
                     MyCombinations.SectionsDefinition(MyMember)
                     MyCombinations.InternalForces(MyMember)
-                    If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                    If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                         MyCombinations.Deflections(MyMember, 210000000.0 * MySection.Iyy())
                     Else
                         MyCombinations.Deflections(MyMember, 210000000.0 * MySection.Izz())
+                    End If
+                    ' A bi-axial member takes its z-z forces as the calculation sheet does: the
+                    ' continuous beam over the intermediate restraints, otherwise the member
+                    ' simply supported about z-z (its support type is restored at once).
+                    If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                        If MyMember.LateralRestraints.xSections.Count > 2 Then
+                            ElasticAnalysis2D_zz(MyMember, MySection, MyCombinations, frm_MAIN.txt_TagAnalyse2D)
+                        Else
+                            SupportSaved = MyMember.TypeOfSupport
+                            MyMember.TypeOfSupport = Enum_TypeOfSupport.SimplySupported
+                            MyCombinations.InternalForces_zz(MyMember)
+                            MyCombinations.Deflections_zz(MyMember, 210000000.0 * MySection.Izz())
+                            MyMember.TypeOfSupport = SupportSaved
+                        End If
                     End If
                     CombinationCount += 1
 
@@ -449,7 +466,7 @@ Partial Module Mod_Calculation
                     Next
                     ' Per-combination maxima restart at -1 so any evaluated ratio, even 0,
                     ' replaces them.
-                    For iCrit As Integer = 0 To 12
+                    For iCrit As Integer = 0 To 14
                         GovCritCombo(iCrit) = -1.0
                         PositionForGovCritCombo(iCrit) = 0.0
                     Next
@@ -504,11 +521,26 @@ Partial Module Mod_Calculation
                         Case enu_TypeOfProfile.CHS_Catalogue, enu_TypeOfProfile.CHS_Dimensions
                             ClassWeb = MySection.Classe_CHS() : ClassFlange = ClassWeb
                         Case enu_TypeOfProfile.SHS_Catalogue, enu_TypeOfProfile.SHS_Dimensions, enu_TypeOfProfile.RHS_Catalogue, enu_TypeOfProfile.RHS_Dimensions
-                            If MyMember.BendingAxis = Enum_BendingAxis.yy Then ClassifySectionHS(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange) Else ClassifySectionHS_zz(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange)
+                            If MyMember.BendingAxis <> Enum_BendingAxis.zz Then ClassifySectionHS(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange) Else ClassifySectionHS_zz(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange)
                         Case Else
-                            If MyMember.BendingAxis = Enum_BendingAxis.yy Then ClassifySection(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange) Else ClassifySection_zz(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange)
+                            If MyMember.BendingAxis <> Enum_BendingAxis.zz Then ClassifySection(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange) Else ClassifySection_zz(MyMember, NEd, MEdMax, MySection, ClassWeb, ClassFlange)
                     End Select
                     [Class] = Max(ClassWeb, ClassFlange)
+                    ' A bi-axial member bent about z-z also classifies its z-z part under the
+                    ' largest Mz and keeps the worse class, as the fire check does.
+                    If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                        MEdzMax = Max(Abs(MyCombinations.Mmax_zz), Abs(MyCombinations.Mmin_zz))
+                        If MEdzMax > 0.000001 Then
+                            Select Case MySection.TypeOfProfile
+                                Case enu_TypeOfProfile.CHS_Catalogue, enu_TypeOfProfile.CHS_Dimensions
+                                Case enu_TypeOfProfile.SHS_Catalogue, enu_TypeOfProfile.SHS_Dimensions, enu_TypeOfProfile.RHS_Catalogue, enu_TypeOfProfile.RHS_Dimensions
+                                    ClassifySectionHS_zz(MyMember, NEd, MEdzMax, MySection, ClassWeb, ClassFlange)
+                                Case Else
+                                    ClassifySection_zz(MyMember, NEd, MEdzMax, MySection, ClassWeb, ClassFlange)
+                            End Select
+                        End If
+                        [Class] = Max([Class], Max(ClassWeb, ClassFlange))
+                    End If
 
                     'Axial resistance
                     If NEd >= 0 Then
@@ -522,7 +554,7 @@ Partial Module Mod_Calculation
                     End If
 
                     'Shear and bending resistances
-                    If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                    If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                         ' Example: Avz = 0.0026, fy = 235000, GammaM0 = 1 give 0.0026 × 235000
                         ' / 1.732 ≈ 353.
                         Vpl_Rd = MySection.Avz(MyMember.ECFactors.Eta) * fy / Sqrt(3) / MyGamma.GammaM0
@@ -545,13 +577,25 @@ Partial Module Mod_Calculation
                                 Mc_Rd = Weff_z * fy / MyGamma.GammaM0
                         End Select
                     End If
+                    ' The z-z part of a bi-axial member: Vpl,y,Rd and Mc,z,Rd as for a z-z member.
+                    If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                        Vply_Rd = MySection.Avy() * fy / Sqrt(3) / MyGamma.GammaM0
+                        Select Case [Class]
+                            Case 1, 2
+                                Mcz_Rd = MySection.Wplz() * fy / MyGamma.GammaM0
+                            Case 3
+                                Mcz_Rd = MySection.Welz() * fy / MyGamma.GammaM0
+                            Case Else
+                                Mcz_Rd = Weff_z * fy / MyGamma.GammaM0
+                        End Select
+                    End If
 
                     'Moment resistance of the flanges
                     M_f_Rd = fy * (EffSection.Bf * MySection.Tf) * (MySection.Ht - MySection.Tf) / MyGamma.GammaM0 * (1 - Abs(NEd) / (2 * MySection.Bf * MySection.Tf * fy / MyGamma.GammaM0))
 
                     'Flexural buckling in the bending plane
                     If NEd > 0.000001 Then
-                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                             If [Class] = 4 Then
                                 ' For class 4 the slenderness is scaled by √(Aeff/A). Aeff/A =
                                 ' 0.81 lowers it by 10%.
@@ -589,7 +633,7 @@ Partial Module Mod_Calculation
                         ' When NEd exceeds the critical load, the mu and Cmy0 updates below
                         ' are skipped, because 1 - NEd/Ncr would be negative. The member
                         ' interaction is then reported as unstable.
-                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                             NcrYIsExceeded = NEd > N_cr_y(0)
                             If NcrYIsExceeded Then
                                 NcrYExceededOnce = True
@@ -605,7 +649,7 @@ Partial Module Mod_Calculation
                             ' nPl = NEd / (A·fy/GammaM1) for class 1 to 3, i.e. Nc_Rd rescaled
                             ' from GammaM0 to GammaM1.
                             nPl = NEd / (Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)
-                            If Not NcrYIsExceeded AndAlso MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                            If Not NcrYIsExceeded AndAlso MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                 ' Example: NEd/Ncr = 0.2 and ChiY = 0.6 give 0.8 / 0.88 ≈
                                 ' 0.909.
                                 mu_y(0) = (1 - NEd / N_cr_y(0)) / (1 - ChiY * NEd / N_cr_y(0))
@@ -619,7 +663,7 @@ Partial Module Mod_Calculation
                             ' Otherwise the peak deflection is used.
                             If Abs(EquivalentUniformLoad(MyCombinations, 0, MyCombinations.xSections.Count - 1)) < 0.000001 Then
                                 PsiForLinearM(0, MyCombinations.xSections.Count - 1, MyCombinations.MEd, MaxMoment, Psi)
-                                If Not NcrYIsExceeded AndAlso MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                If Not NcrYIsExceeded AndAlso MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                     Cmy0 = 0.79 + 0.21 * Psi + 0.36 * (Psi - 0.33) * NEd / N_cr_y(0)
                                 End If
                                 If Not NcrZIsExceeded AndAlso MyMember.BendingAxis = Enum_BendingAxis.zz Then
@@ -627,7 +671,7 @@ Partial Module Mod_Calculation
                                 End If
                             Else
                                 DeflectionMax = Max(Abs(MyCombinations.Wmax), Abs(MyCombinations.Wmin))
-                                If Not NcrYIsExceeded AndAlso MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                If Not NcrYIsExceeded AndAlso MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                     ' This block must run before the section loop. Here MEdMax
                                     ' still holds the whole-member maximum taken at the start
                                     ' of the combination; the segment step further down
@@ -649,12 +693,26 @@ Partial Module Mod_Calculation
                         CritN(iSect) = Abs(NEd) / Nc_Rd
                         CritV(iSect) = VEd / Vpl_Rd
                         CritM(iSect) = Abs(MEd) / Mc_Rd
+                        ' The z-z part of a bi-axial member: Mz against Mc,z,Rd (slot 13) and Vy
+                        ' against Vpl,y,Rd (slot 14), joined at once.
+                        If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                            MEdz = MyCombinations.MEd_zz(iSect)
+                            If Abs(MEdz) / Mcz_Rd > GovCritCombo(13) Then
+                                GovCritCombo(13) = Abs(MEdz) / Mcz_Rd
+                                PositionForGovCritCombo(13) = MyCombinations.xSections(iSect)
+                            End If
+                            If Max(Abs(MyCombinations.VEd_zz(iSect, 0)), Abs(MyCombinations.VEd_zz(iSect, 1))) / Vply_Rd > GovCritCombo(14) Then
+                                GovCritCombo(14) = Max(Abs(MyCombinations.VEd_zz(iSect, 0)), Abs(MyCombinations.VEd_zz(iSect, 1))) / Vply_Rd
+                                PositionForGovCritCombo(14) = MyCombinations.xSections(iSect)
+                            End If
+                            IsSatisfied = IsSatisfied And GovCritCombo(13) <= 1 And GovCritCombo(14) <= 1
+                        End If
 
                         'Bending and axial force
                         If CritN(iSect) <= 1 AndAlso CritM(iSect) <= 1 Then
                             If Not lSectionI Then
                                 MN_Rd = MplN_HS(MyMember, MySection, fy / MyGamma.GammaM0, NEd)
-                            ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                            ElseIf MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                 ' About y-y the plastic moment is not reduced while |N| is
                                 ' below both a quarter of the squash load and half the web
                                 ' yield force.
@@ -693,7 +751,7 @@ Partial Module Mod_Calculation
                             ' fy/GammaM0. Example: 100000 + 100000 over 235000 ≈ 0.85.
                             If [Class] <= 2 Then
                                 CritMN(iSect) = Abs(MEd) / MN_Rd
-                            ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                            ElseIf MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                 Select Case [Class]
                                     Case 3
                                         CritMN(iSect) = Max(Abs(NEd / MySection.Area() + MEd / MySection.Wely()), Abs(NEd / MySection.Area() - MEd / MySection.Wely())) / (fy / MyGamma.GammaM0)
@@ -707,6 +765,24 @@ Partial Module Mod_Calculation
                                     Case 4
                                         CritMN(iSect) = Max(Abs(NEd / Aeff + MEd / Weff_z), Abs(NEd / Aeff - MEd / Weff_z)) / (fy / MyGamma.GammaM0)
                                 End Select
+                            End If
+                            ' A bi-axial member adds its Mz part linearly (6.2.9.1 (6) with both
+                            ' exponents 1): over Mc,z,Rd for classes 3 and 4, else over the plastic
+                            ' moment about z-z reduced for N as in the z-z branch above.
+                            If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                                MNz_Rd = Mcz_Rd
+                                If [Class] <= 2 AndAlso Not lSectionI Then
+                                    MNz_Rd = MplN_HS(MyMember, MySection, fy / MyGamma.GammaM0, NEd, True)
+                                ElseIf [Class] <= 2 AndAlso Abs(NEd) >= MySection.Hw() * MySection.Tw * fy / MyGamma.GammaM0 Then
+                                    If MyMember.ECFactors.PlasticMoment = Enum_PlasticMoment.Simplified Then
+                                        nRatio = Abs(NEd) / (MySection.Area() * fy / MyGamma.GammaM0)
+                                        aWeb = Min((MySection.Area() - 2 * MySection.Bf * MySection.Tf) / MySection.Area(), 0.5)
+                                        MNz_Rd = Mcz_Rd * (1 - (Max(nRatio - aWeb, 0) / (1 - aWeb)) ^ 2)
+                                    Else
+                                        MNz_Rd = MySection.CalculMplz(fy / MyGamma.GammaM0, fy / MyGamma.GammaM0, NEd, MEdz)
+                                    End If
+                                End If
+                                CritMN(iSect) += Abs(MEdz) / MNz_Rd
                             End If
                         End If
 
@@ -730,13 +806,13 @@ Partial Module Mod_Calculation
                                     Case enu_TypeOfProfile.CHS_Catalogue, enu_TypeOfProfile.CHS_Dimensions
                                         MV_Rd = Min(MySection.Wply() * (1 - RhoV) * fy / MyGamma.GammaM0, Mc_Rd)
                                     Case Else
-                                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                             MV_Rd = Min((MySection.Wply() - 2 * RhoV * (MySection.H_HS() * MySection.t) ^ 2 / MySection.t / 4) * fy / MyGamma.GammaM0, Mc_Rd)
                                         Else
                                             MV_Rd = Min((MySection.Wplz() - 2 * RhoV * (MySection.B * MySection.t) ^ 2 / MySection.t / 4) * fy / MyGamma.GammaM0, Mc_Rd)
                                         End If
                                 End Select
-                            ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                            ElseIf MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                 ' The shear reduction removes RhoV × hw² × tw / 4 from Wpl.
                                 ' The result is capped at Mc_Rd so the class-based resistance
                                 ' still bounds it.
@@ -755,7 +831,7 @@ Partial Module Mod_Calculation
                             Else
                                 If Not lSectionI Then
                                     MNV_Rd = MplN_HS(MyMember, MySection, fy * (1 - RhoV) / MyGamma.GammaM0, NEd)
-                                ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                ElseIf MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                     MNV_Rd = (MySection.Wply() - RhoV * (MySection.Hw() * MySection.Tw) ^ 2 / MySection.Tw / 4) * fy / MyGamma.GammaM0 - NEd ^ 2 / ((1 - RhoV) * fy / MyGamma.GammaM0) / MySection.Tw / 4
                                     If MyMember.ECFactors.PlasticMoment = Enum_PlasticMoment.Simplified Then
                                         nRatio = Abs(NEd) / (MySection.Area() * fy / MyGamma.GammaM0)
@@ -782,6 +858,9 @@ Partial Module Mod_Calculation
                                     MNV_Rd = MySection.CalculMplz(fy * (1 - RhoV) / MyGamma.GammaM0, fy / MyGamma.GammaM0, NEd, MEd)
                                 End If
                                 CritMNV(iSect) = Abs(MEd) / MNV_Rd
+                                If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                                    CritMNV(iSect) += Abs(MEdz) / MNz_Rd
+                                End If
                                 ' MNV_Rd is a plastic value, so classes 3 and 4 also keep the
                                 ' elastic MN ratio if it is larger.
                                 If [Class] >= 3 Then
@@ -791,7 +870,7 @@ Partial Module Mod_Calculation
                         End If
 
                         'Shear buckling of the web
-                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                             eta3(iSect) = VEd / Vbw_Rd
                             If lSectionI AndAlso MySection.c_tw() > 72 * epsilon / MyMember.ECFactors.Eta Then
                                 CritVb(iSect) = eta3(iSect)
@@ -822,7 +901,7 @@ Partial Module Mod_Calculation
                         ' every section point gets the same in-plane buckling ratio. It is
                         ' skipped at lambdabar ≤ 0.2.
                         If NEd > 0.000001 Then
-                            If MyMember.BendingAxis = Enum_BendingAxis.yy AndAlso lambdabar_y(0) > 0.2 Then
+                            If MyMember.BendingAxis <> Enum_BendingAxis.zz AndAlso lambdabar_y(0) > 0.2 Then
                                 CritBy(iSect) = NEd / Nb_y_Rd(0)
                             End If
                             If MyMember.BendingAxis = Enum_BendingAxis.zz AndAlso lambdabar_z(0) > 0.2 Then
@@ -869,7 +948,7 @@ Partial Module Mod_Calculation
                         End If
                         ' Slot 8 holds in-plane buckling, whose value is the same at every
                         ' point, so no position is recorded.
-                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                             If CritBy(iSect) > GovCritCombo(8) Then
                                 GovCritCombo(8) = CritBy(iSect)
                             End If
@@ -886,21 +965,25 @@ Partial Module Mod_Calculation
                             ' the report sections for lateral-torsional buckling and bending
                             ' with compression test that value against 1e-6.
                             MEdMax = 0.0
+                            MEdzMax = 0.0
                             For iKey As Integer = KeyPointStart To KeyPointEnd
                                 If Abs(MyCombinations.MEd(iKey)) > MEdMax Then
                                     MEdMax = Abs(MyCombinations.MEd(iKey))
+                                End If
+                                If MyMember.BendingAxis = Enum_BendingAxis.BiAxial AndAlso Abs(MyCombinations.MEd_zz(iKey)) > MEdzMax Then
+                                    MEdzMax = Abs(MyCombinations.MEd_zz(iKey))
                                 End If
                             Next
 
                             'Effective moment with tension
                             If NEd < -0.000001 AndAlso MEdMax > 0 Then
                                 If [Class] <= 3 Then
-                                    If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                    If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                         W_Mod = MySection.Wely()
                                     Else
                                         W_Mod = MySection.Welz()
                                     End If
-                                ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                ElseIf MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                     W_Mod = Weff_y
                                 Else
                                     W_Mod = Weff_z
@@ -912,12 +995,12 @@ Partial Module Mod_Calculation
                             ' continuous restraint the whole length is stored, but the
                             ' out-of-plane checks below are skipped.
                             If MyMember.LateralRestraints.IsContinue Then
-                                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                     Lcr_z(iSegment) = MyMember.Length
                                 Else
                                     Lcr_y(iSegment) = MyMember.Length
                                 End If
-                            ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                            ElseIf MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                 Lcr_z(iSegment) = MyMember.LateralRestraints.xSections(iSegment + 1).x - MyMember.LateralRestraints.xSections(iSegment).x
                             Else
                                 Lcr_y(iSegment) = MyMember.LateralRestraints.xSections(iSegment + 1).x - MyMember.LateralRestraints.xSections(iSegment).x
@@ -925,7 +1008,7 @@ Partial Module Mod_Calculation
 
                             'Flexural buckling out of the bending plane
                             If Not MyMember.LateralRestraints.IsContinue Then
-                                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                     lambda_z(iSegment) = Lcr_z(iSegment) / MySection.iz()
                                     lambdabar_z(iSegment) = lambda_z(iSegment) / (PI * Sqrt(893.6170212765958) * epsilon)
                                     If [Class] = 4 Then
@@ -1021,7 +1104,7 @@ Partial Module Mod_Calculation
                                         Mb_Rd = ChiLT(iSegment) * W_Mod * fy / MyGamma.GammaM1
                                         ' CritLT is set only for bending about y-y. Under
                                         ' tension it uses the effective moment.
-                                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                             CritLT(iSegment) = MEdMax / Mb_Rd
                                             If NEd < -0.000001 Then
                                                 CritLT(iSegment) = MEdEff / Mb_Rd
@@ -1040,7 +1123,7 @@ Partial Module Mod_Calculation
                                         epsilon_y = MEdMax * Aeff / NEd / Weff_y
                                     End If
                                     If Not MyMember.LateralRestraints.IsContinue Then
-                                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                             ' Uses this segment's out-of-plane length for the
                                             ' warping term.
                                             Ncr_T = MySection.Area() * (GSHEAR * MySection.It() + 2.0726169242287652E+9 * MySection.Iw() / Lcr_z(iSegment) ^ 2) / (MySection.Iyy() + MySection.Izz())
@@ -1052,7 +1135,7 @@ Partial Module Mod_Calculation
                                             NcrTExceededOnce = True
                                         End If
                                         N_cr_TF(iSegment) = Ncr_T
-                                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                             N_cr_z(iSegment) = 2.0726169242287652E+9 * MySection.Izz() / Lcr_z(iSegment) ^ 2
                                             NcrZIsExceeded = NEd > N_cr_z(iSegment)
                                             If NcrZIsExceeded Then
@@ -1072,7 +1155,7 @@ Partial Module Mod_Calculation
                                     If Not NcrTIsExceeded And Not NcrYIsExceeded And Not NcrZIsExceeded Then
                                         Cmz(iSegment) = Cmz0
                                         If MyMember.ECFactors.BucklingMN = Enum_BucklingMN.AnnexeA Then
-                                            If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                            If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                                 ' The larger of the whole-member in-plane
                                                 ' slenderness and this segment's out-of-plane
                                                 ' slenderness.
@@ -1124,11 +1207,35 @@ Partial Module Mod_Calculation
                                                     ' CmLT never drops below 1.
                                                     CmLT(iSegment) = Max(CmLT0 ^ 2 * beta_Mw3 / Sqrt((1 - NEd / N_cr_z(iSegment)) * (1 - NEd / N_cr_TF(iSegment))), 1)
                                                 End If
-                                                ' Only one moment acts, so the cross terms bLT, cLT,
-                                                ' dLT and eLT are 0.
+                                                ' With one moment the cross terms bLT, cLT, dLT and eLT
+                                                ' are 0. A bi-axial member takes Cmz,0 from its z-z
+                                                ' moments over the segment (Table A.2, as Cmy,0) and the
+                                                ' cross terms of Table A.1 (aLT = beta_Mw3; no
+                                                ' lambdabar_0 under continuous restraint).
                                                 bLT = 0.0
-                                                Cyy(iSegment) = Max(1 + (alpha_pl_y - 1) * ((2 - 1.6 * Cmy(iSegment) ^ 2 * lambdabar_max / alpha_pl_y - 1.6 * Cmy(iSegment) ^ 2 * lambdabar_max ^ 2 / alpha_pl_y) * nPl - bLT), MySection.Wely() / MySection.Wply())
+                                                cLT = 0.0
                                                 dLT = 0.0
+                                                eLT = 0.0
+                                                If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                                                    If Abs(EquivalentUniformLoad_zz(MyCombinations, KeyPointStart, KeyPointEnd)) < 0.000001 Then
+                                                        PsiForLinearM(KeyPointStart, KeyPointEnd, MyCombinations.MEd_zz, MaxMoment, Psi)
+                                                        Cmz(iSegment) = 0.79 + 0.21 * Psi + 0.36 * (Psi - 0.33) * NEd / N_cr_z(iSegment)
+                                                    Else
+                                                        DeflectionMax = 0.0
+                                                        For iPoint As Integer = KeyPointStart To KeyPointEnd
+                                                            DeflectionRel = (MyCombinations.w_zz(KeyPointEnd) - MyCombinations.w_zz(KeyPointStart)) / (MyCombinations.xSections(KeyPointEnd) - MyCombinations.xSections(KeyPointStart)) * (MyCombinations.xSections(iPoint) - MyCombinations.xSections(KeyPointStart)) + MyCombinations.w_zz(KeyPointStart) - MyCombinations.w_zz(iPoint)
+                                                            DeflectionMax = Max(DeflectionMax, Abs(DeflectionRel))
+                                                        Next
+                                                        Cmz(iSegment) = 1 + (2.0726169242287652E+9 * MySection.Izz() * DeflectionMax / (Lcr_z(iSegment) ^ 2 * MEdzMax) - 1) * NEd / N_cr_z(iSegment)
+                                                    End If
+                                                    If Not MyMember.LateralRestraints.IsContinue Then
+                                                        bLT = 0.5 * beta_Mw3 * lambdabar_0 ^ 2 * MEdMax / (ChiLT(iSegment) * Mc_Rd) * MEdzMax / Mcz_Rd
+                                                        cLT = 10 * beta_Mw3 * lambdabar_0 ^ 2 / (5 + lambdabar_z(iSegment) ^ 4) * MEdMax / (Cmy(iSegment) * ChiLT(iSegment) * Mc_Rd)
+                                                        dLT = 2 * beta_Mw3 * lambdabar_0 / (0.1 + lambdabar_z(iSegment) ^ 4) * MEdMax / (Cmy(iSegment) * ChiLT(iSegment) * Mc_Rd) * MEdzMax / (Cmz(iSegment) * Mcz_Rd)
+                                                        eLT = 1.7 * beta_Mw3 * lambdabar_0 / (0.1 + lambdabar_z(iSegment) ^ 4) * MEdMax / (Cmy(iSegment) * ChiLT(iSegment) * Mc_Rd)
+                                                    End If
+                                                End If
+                                                Cyy(iSegment) = Max(1 + (alpha_pl_y - 1) * ((2 - 1.6 * Cmy(iSegment) ^ 2 * lambdabar_max / alpha_pl_y - 1.6 * Cmy(iSegment) ^ 2 * lambdabar_max ^ 2 / alpha_pl_y) * nPl - bLT), MySection.Wely() / MySection.Wply())
                                                 Czy(iSegment) = Max(1 + (alpha_pl_y - 1) * ((2 - 14 * Cmy(iSegment) ^ 2 * lambdabar_max ^ 2 / alpha_pl_y ^ 5) * nPl - dLT), 0.6 * Sqrt(alpha_pl_y / alpha_pl_z) * MySection.Wely() / MySection.Wply())
                                                 ' Only classes 1 and 2 divide by the plastic C
                                                 ' factors.
@@ -1138,6 +1245,19 @@ Partial Module Mod_Calculation
                                                 Else
                                                     kyy(iSegment) = Cmy(iSegment) * CmLT(iSegment) * mu_y(0) / (1 - NEd / N_cr_y(0))
                                                     kzy(iSegment) = Cmy(iSegment) * CmLT(iSegment) * mu_z(iSegment) / (1 - NEd / N_cr_y(0))
+                                                End If
+                                                ' The z-z factors of a bi-axial member, as in the z-z
+                                                ' branch below with the segment's Ncr,z and mu_z.
+                                                If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                                                    Cyz(iSegment) = Max(1 + (alpha_pl_z - 1) * ((2 - 14 * Cmz(iSegment) ^ 2 * lambdabar_max ^ 2 / alpha_pl_z ^ 5) * nPl - cLT), 0.6 * Sqrt(alpha_pl_z / alpha_pl_y) * MySection.Welz() / MySection.Wplz())
+                                                    Czz(iSegment) = Max(1 + (alpha_pl_z - 1) * ((2 - 1.6 * Cmz(iSegment) ^ 2 * lambdabar_max / alpha_pl_z - 1.6 * Cmz(iSegment) ^ 2 * lambdabar_max ^ 2 / alpha_pl_z) * nPl - eLT), MySection.Welz() / MySection.Wplz())
+                                                    If [Class] <= 2 Then
+                                                        kyz(iSegment) = Cmz(iSegment) * mu_y(0) / (1 - NEd / N_cr_z(iSegment)) / Cyz(iSegment) * 0.6 * Sqrt(alpha_pl_z / alpha_pl_y)
+                                                        kzz(iSegment) = Cmz(iSegment) * mu_z(iSegment) / (1 - NEd / N_cr_z(iSegment)) / Czz(iSegment)
+                                                    Else
+                                                        kyz(iSegment) = Cmz(iSegment) * mu_y(0) / (1 - NEd / N_cr_z(iSegment))
+                                                        kzz(iSegment) = Cmz(iSegment) * mu_z(iSegment) / (1 - NEd / N_cr_z(iSegment))
+                                                    End If
                                                 End If
                                             Else
                                                 lambdabar_max = Max(lambdabar_z(0), lambdabar_y(iSegment))
@@ -1180,7 +1300,7 @@ Partial Module Mod_Calculation
                                             Else
                                                 CmFactor = 0.95 + 0.05 * Mh / Ms * (1 + 2 * Psi)
                                             End If
-                                            If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                            If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                                 Cmy(iSegment) = CmFactor
                                                 If Not MyMember.LateralRestraints.IsContinue Then
                                                     PsiForLinearM(KeyPointStart, KeyPointEnd, MyCombinations.MEd, Mh, Psi)
@@ -1227,6 +1347,41 @@ Partial Module Mod_Calculation
                                                         kzy(iSegment) = Max(1 - 0.05 * lambdabar_z(iSegment) * NEd / ((CmLT(iSegment) - 0.25) * ChiZ * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1), 1 - 0.05 * NEd / ((CmLT(iSegment) - 0.25) * ChiZ * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1))
                                                     End If
                                                 End If
+                                                ' A bi-axial member takes Cmz from its z-z moments over
+                                                ' the segment (as CmLT), then kzz and kyz as in the z-z
+                                                ' branch below with the segment's slenderness.
+                                                If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                                                    CmFactor = 1.0
+                                                    If MEdzMax > 0.000001 Then
+                                                        PsiForLinearM(KeyPointStart, KeyPointEnd, MyCombinations.MEd_zz, Mh, Psi)
+                                                        Ms = MyCombinations.MEd_zz(CenterOfSegment(MyCombinations, KeyPointStart, KeyPointEnd))
+                                                        If Abs(Ms / Mh - (1 + Psi) / 2) <= 0.000001 Then
+                                                            CmFactor = Max(0.6 + 0.4 * Psi, 0.4)
+                                                        ElseIf Mh < 0 Then
+                                                            If Ms / Mh >= 0 Then
+                                                                CmFactor = Max(0.2 + 0.8 * Ms / Mh, 0.4)
+                                                            ElseIf Psi >= 0 Then
+                                                                CmFactor = Max(0.1 - 0.8 * Ms / Mh, 0.4)
+                                                            Else
+                                                                CmFactor = Max(0.1 * (1 - Psi) - 0.8 * Ms / Mh, 0.4)
+                                                            End If
+                                                        ElseIf Mh / Ms >= 0 Then
+                                                            CmFactor = 0.95 + 0.05 * Mh / Ms
+                                                        ElseIf Psi >= 0 Then
+                                                            CmFactor = 0.95 + 0.05 * Mh / Ms
+                                                        Else
+                                                            CmFactor = 0.95 + 0.05 * Mh / Ms * (1 + 2 * Psi)
+                                                        End If
+                                                    End If
+                                                    Cmz(iSegment) = CmFactor
+                                                    If [Class] <= 2 Then
+                                                        kzz(iSegment) = Min(Cmz(iSegment) * (1 + (2 * lambdabar_z(iSegment) - 0.6) * NEd / (ChiZ * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)), Cmz(iSegment) * (1 + 1.4 * NEd / (ChiZ * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)))
+                                                        kyz(iSegment) = 0.6 * kzz(iSegment)
+                                                    Else
+                                                        kzz(iSegment) = Min(Cmz(iSegment) * (1 + 0.6 * lambdabar_z(iSegment) * NEd / (ChiZ * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)), Cmz(iSegment) * (1 + 0.6 * NEd / (ChiZ * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)))
+                                                        kyz(iSegment) = kzz(iSegment)
+                                                    End If
+                                                End If
                                             Else
                                                 Cmz(iSegment) = CmFactor
                                                 If [Class] <= 2 Then
@@ -1240,10 +1395,15 @@ Partial Module Mod_Calculation
                                                 End If
                                             End If
                                         End If
-                                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                             ' ChiLT enters only for bending about y-y.
                                             BMN1(iSegment) = NEd / (ChiY * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1) + kyy(iSegment) * MEdMax / (ChiLT(iSegment) * Mc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)
                                             BMN2(iSegment) = NEd / (ChiZ * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1) + kzy(iSegment) * MEdMax / (ChiLT(iSegment) * Mc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)
+                                            ' A bi-axial member adds its Mz term.
+                                            If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                                                BMN1(iSegment) += kyz(iSegment) * MEdzMax / (Mcz_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)
+                                                BMN2(iSegment) += kzz(iSegment) * MEdzMax / (Mcz_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)
+                                            End If
                                         Else
                                             BMN1(iSegment) = NEd / (ChiY * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1) + kyz(iSegment) * MEdMax / (Mc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)
                                             BMN2(iSegment) = NEd / (ChiZ * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1) + kzz(iSegment) * MEdMax / (Mc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)
@@ -1253,8 +1413,8 @@ Partial Module Mod_Calculation
                             End If
 
                             ' Joins the segment-indexed results into IsSatisfied.
-                            IsSatisfied = IsSatisfied And CritBz(iSegment) <= 1 And CritLT(iSegment) <= 1 And BMN1(iSegment) <= 1 And BMN2(iSegment) <= 1
-                            If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                            IsSatisfied = IsSatisfied And CritBy(iSegment) <= 1 And CritBz(iSegment) <= 1 And CritLT(iSegment) <= 1 And BMN1(iSegment) <= 1 And BMN2(iSegment) <= 1
+                            If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                 If CritBy(iSegment) > GovCritCombo(8) Then
                                     GovCritCombo(8) = CritBy(iSegment)
                                 End If
@@ -1292,8 +1452,8 @@ Partial Module Mod_Calculation
                     Next
 
                     'Governing criteria for all combinations
-                    For iGov As Integer = 0 To 10
-                        If GovCritCombo(iGov) > GovCrit(iGov) Then
+                    For iGov As Integer = 0 To 14
+                        If (iGov <= 10 OrElse iGov >= 13) AndAlso GovCritCombo(iGov) > GovCrit(iGov) Then
                             GovCrit(iGov) = GovCritCombo(iGov)
                             ComboForGovCrit(iGov) = iCombo
                             PositionForGovCrit(iGov) = PositionForGovCritCombo(iGov)
@@ -1319,7 +1479,7 @@ Partial Module Mod_Calculation
                         AddLigneNDC(TABW2 & Bloc("CLASS") & ":\T60" & CStr([Class]))
                         If [Class] = 4 Then
                             AddLigneNDC(TABW2 & Bloc("PROPERTIES") & ":\T60A\-eff\=\T68= " & GetStringInUnit(Aeff, Enum_TypeOfVariable.Surface, False) & " cm\+2\=")
-                            If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                            If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                 AddLigneNDC("\T60W\-eff,y,com\=\T68= " & GetStringInUnit(Weff_y_com, Enum_TypeOfVariable.InertiaModulusCM3, False) & " cm\+3\=")
                                 AddLigneNDC("\T60W\-eff,y,ten\=\T68= " & GetStringInUnit(Weff_y_ten, Enum_TypeOfVariable.InertiaModulusCM3, False) & " cm\+3\=")
                             Else
@@ -1332,8 +1492,16 @@ Partial Module Mod_Calculation
                         AddLigneNDC("\T60\SG\s\-N,max\=\T68" & CriteriaInNDC(GovCritCombo(0)))
                         AddLigneNDC(TABW2 & Bloc("SHEAR") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCritCombo(1), Enum_TypeOfVariable.Length, True) & ") :")
                         AddLigneNDC("\T60\SG\s\-V,max\=\T68" & CriteriaInNDC(GovCritCombo(1)))
+                        If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                            AddLigneNDC(TABW2 & Bloc("SHEAR") & " " & Bloc("ALONGYY") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCritCombo(14), Enum_TypeOfVariable.Length, True) & ") :")
+                            AddLigneNDC("\T60\SG\s\-Vy,max\=\T68" & CriteriaInNDC(GovCritCombo(14)))
+                        End If
                         AddLigneNDC(TABW2 & Bloc("MOMENT") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCritCombo(2), Enum_TypeOfVariable.Length, True) & ") :")
                         AddLigneNDC("\T60\SG\s\-M,max\=\T68" & CriteriaInNDC(GovCritCombo(2)))
+                        If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                            AddLigneNDC(TABW2 & Bloc("MOMENT") & " " & Bloc("ZZAXIS") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCritCombo(13), Enum_TypeOfVariable.Length, True) & ") :")
+                            AddLigneNDC("\T60\SG\s\-Mz,max\=\T68" & CriteriaInNDC(GovCritCombo(13)))
+                        End If
                         If GovCritCombo(0) <= 1 AndAlso GovCritCombo(2) <= 1 Then
                             AddLigneNDC(TABW2 & Bloc("INTERACTIONMN") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCritCombo(3), Enum_TypeOfVariable.Length, True) & ") :")
                             AddLigneNDC("\T60\SG\s\-MN,max\=\T68" & CriteriaInNDC(GovCritCombo(3)))
@@ -1451,7 +1619,7 @@ Partial Module Mod_Calculation
                         End If
 
                         'Web resistance
-                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                             AddTitre(3, Bloc("WEBRESISTANCE"))
                             If VEdMax <= 0.000001 Then
                                 AddLigneNDC(TABW2 & Bloc("NOVERIFICATION") & " " & Bloc("BECAUSE") & ": \T60V\-Ed\= = 0")
@@ -1508,7 +1676,7 @@ Partial Module Mod_Calculation
                         End If
 
                         'Flexural buckling
-                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                             AddTitre(3, Bloc("MEMBERRESISTANCE") & " - " & Bloc("BUCKLINGY"))
                             ' An |NEd| up to 1e-6 is reported as zero; anything below that is
                             ' tension.
@@ -1681,7 +1849,7 @@ Partial Module Mod_Calculation
                         End If
 
                         'Lateral torsional buckling
-                        If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                        If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                             AddTitre(3, Bloc("MEMBERRESISTANCE") & " - " & Bloc("LTBUCKLING"))
                             If MyMember.LateralRestraints.IsContinue Then
                                 AddLigneNDC(TABW2 & Bloc("NOVERIFICATION") & " " & Bloc("BECAUSE") & " " & Bloc("CONTINUOUS"))
@@ -1802,7 +1970,7 @@ Partial Module Mod_Calculation
                             End If
                             SauteLigne()
                             If (NiveauNDC = Enum_NiveauDetailNDC.Detaillee OrElse (NiveauNDC = Enum_NiveauDetailNDC.Perso AndAlso MyMember.NDCperso.lULS_Details)) And MyMember.ECFactors.BucklingMN = Enum_BucklingMN.AnnexeA Then
-                                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                     AddLigneNDC(TABW2 & Bloc("LENGTH") & ":\T60L\-cr,y\= \T68 = " & GetStringInUnit(Lcr_y(0), Enum_TypeOfVariable.Length, True))
                                     AddLigneNDC(TABW2 & Bloc("NCRY") & ":")
                                     AddLigneNDC("\T60N\-cr,y\= \T68 = " & GetStringInUnit(N_cr_y(0), Enum_TypeOfVariable.Force, True))
@@ -1824,7 +1992,7 @@ Partial Module Mod_Calculation
                                     End If
                                     If NiveauNDC = Enum_NiveauDetailNDC.Detaillee OrElse (NiveauNDC = Enum_NiveauDetailNDC.Perso AndAlso MyMember.NDCperso.lULS_Details) Then
                                         If MyMember.ECFactors.BucklingMN = Enum_BucklingMN.AnnexeA Then
-                                            If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                            If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                                 If Not MyMember.LateralRestraints.IsContinue Then
                                                     AddLigneNDC(TABW2 & Bloc("LENGTH") & ":\T60L\-cr,z\= \T68 = " & GetStringInUnit(Lcr_z(iSegment), Enum_TypeOfVariable.Length, True))
                                                     SauteLigne()
@@ -1838,13 +2006,24 @@ Partial Module Mod_Calculation
                                                     SauteLigne()
                                                     AddLigneNDC(TABW2 & Bloc("FACTORS") & " C\-ij\= :\T60C\-yy\= \T68 = " & GetStringInUnit(Cyy(iSegment), Enum_TypeOfVariable.None, False))
                                                     AddLigneNDC("\T60C\-zy\= \T68 = " & GetStringInUnit(Czy(iSegment), Enum_TypeOfVariable.None, False))
+                                                    If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                                                        AddLigneNDC("\T60C\-yz\= \T68 = " & GetStringInUnit(Cyz(iSegment), Enum_TypeOfVariable.None, False))
+                                                        AddLigneNDC("\T60C\-zz\= \T68 = " & GetStringInUnit(Czz(iSegment), Enum_TypeOfVariable.None, False))
+                                                    End If
                                                 End If
                                                 SauteLigne()
                                                 AddLigneNDC(TABW2 & Bloc("EQUIVALENTUNIFORMMOMENT") & ":\T60C\-my\= \T68 = " & GetStringInUnit(Cmy(iSegment), Enum_TypeOfVariable.None, False))
                                                 AddLigneNDC("\T60C\-mLT\= \T68 = " & GetStringInUnit(CmLT(iSegment), Enum_TypeOfVariable.None, False))
+                                                If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                                                    AddLigneNDC("\T60C\-mz\= \T68 = " & GetStringInUnit(Cmz(iSegment), Enum_TypeOfVariable.None, False))
+                                                End If
                                                 SauteLigne()
                                                 AddLigneNDC(TABW2 & Bloc("INTERACTIONFACTORS") & ":\T60k\-yy\= \T68 = " & GetStringInUnit(kyy(iSegment), Enum_TypeOfVariable.None, False))
                                                 AddLigneNDC("\T60k\-zy\= \T68 = " & GetStringInUnit(kzy(iSegment), Enum_TypeOfVariable.None, False))
+                                                If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                                                    AddLigneNDC("\T60k\-yz\= \T68 = " & GetStringInUnit(kyz(iSegment), Enum_TypeOfVariable.None, False))
+                                                    AddLigneNDC("\T60k\-zz\= \T68 = " & GetStringInUnit(kzz(iSegment), Enum_TypeOfVariable.None, False))
+                                                End If
                                             Else
                                                 If Not MyMember.LateralRestraints.IsContinue Then
                                                     AddLigneNDC(TABW2 & Bloc("LENGTH") & ":\T60L\-cr,y\= \T68 = " & GetStringInUnit(Lcr_y(iSegment), Enum_TypeOfVariable.Length, True))
@@ -1866,12 +2045,19 @@ Partial Module Mod_Calculation
                                                 AddLigneNDC(TABW2 & Bloc("INTERACTIONFACTORS") & ":\T60k\-yz\= \T68 = " & GetStringInUnit(kyz(iSegment), Enum_TypeOfVariable.None, False))
                                                 AddLigneNDC("\T60k\-zz\= \T68 = " & GetStringInUnit(kzz(iSegment), Enum_TypeOfVariable.None, False))
                                             End If
-                                        ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                                        ElseIf MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                             AddLigneNDC(TABW2 & Bloc("EQUIVALENTUNIFORMMOMENT") & ":\T60C\-my\= \T68 = " & GetStringInUnit(Cmy(iSegment), Enum_TypeOfVariable.None, False))
                                             AddLigneNDC("\T60C\-mLT\= \T68 = " & GetStringInUnit(CmLT(iSegment), Enum_TypeOfVariable.None, False))
+                                            If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                                                AddLigneNDC("\T60C\-mz\= \T68 = " & GetStringInUnit(Cmz(iSegment), Enum_TypeOfVariable.None, False))
+                                            End If
                                             SauteLigne()
                                             AddLigneNDC(TABW2 & Bloc("INTERACTIONFACTORS") & ":\T60k\-yy\= \T68 = " & GetStringInUnit(kyy(iSegment), Enum_TypeOfVariable.None, False))
                                             AddLigneNDC("\T60k\-zy\= \T68 = " & GetStringInUnit(kzy(iSegment), Enum_TypeOfVariable.None, False))
+                                            If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                                                AddLigneNDC("\T60k\-yz\= \T68 = " & GetStringInUnit(kyz(iSegment), Enum_TypeOfVariable.None, False))
+                                                AddLigneNDC("\T60k\-zz\= \T68 = " & GetStringInUnit(kzz(iSegment), Enum_TypeOfVariable.None, False))
+                                            End If
                                         Else
                                             AddLigneNDC(TABW2 & Bloc("EQUIVALENTUNIFORMMOMENT") & ":\T60C\-mz\= \T68 = " & GetStringInUnit(Cmz(iSegment), Enum_TypeOfVariable.None, False))
                                             SauteLigne()
@@ -1894,20 +2080,40 @@ Partial Module Mod_Calculation
             '-------------------- Synthesis (every level but None; under Perso only with lULS_Synthesis)
             If NiveauNDC <> Enum_NiveauDetailNDC.None AndAlso (NiveauNDC <> Enum_NiveauDetailNDC.Perso OrElse MyMember.NDCperso.lULS_Synthesis) Then
                 AddTitre(2, Bloc("SYNTHESIS"))
+                LinesA3CR.Add("ULS VERIFICATIONS")
+                ' Clés de LinesA3CR selon l'axe de flexion : V et M le long de z-z et autour de y-y, ou l'inverse.
+                Dim AxeV As String = If(MyMember.BendingAxis <> Enum_BendingAxis.zz, "Z", "Y")
+                Dim AxeM As String = If(MyMember.BendingAxis <> Enum_BendingAxis.zz, "Y", "Z")
                 AddTitre(3, Bloc("CROSSSECTIONS"))
                 ' Slots 0 to 2 are always set by the first checked combination, because their
                 ' ratios are never negative.
                 AddLigneNDC(TABW2 & Bloc("AXIAL") & " (Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(0)).Name & "): \T60\SG\s\-N,max\=\T68" & CriteriaInNDC(GovCrit(0)))
+                LinesA3CR.Add("  GAMMAN             = " & GetStringInUnit(GovCrit(0), Enum_TypeOfVariable.None) & " (x = " & GetStringInUnit(PositionForGovCrit(0), Enum_TypeOfVariable.None) & " m, ULS" & Format(ComboForGovCrit(0) + 1, "00") & ")")
                 SauteLigne()
                 AddLigneNDC(TABW2 & Bloc("SHEAR") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCrit(1), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(1)).Name & "): ")
                 AddLigneNDC("\T60\SG\s\-V,max\=\T68" & CriteriaInNDC(GovCrit(1)))
+                LinesA3CR.Add("  GAMMAV" & AxeV & "            = " & GetStringInUnit(GovCrit(1), Enum_TypeOfVariable.None) & " (x = " & GetStringInUnit(PositionForGovCrit(1), Enum_TypeOfVariable.None) & " m, ULS" & Format(ComboForGovCrit(1) + 1, "00") & ")")
+                If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                    SauteLigne()
+                    AddLigneNDC(TABW2 & Bloc("SHEAR") & " " & Bloc("ALONGYY") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCrit(14), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(14)).Name & "): ")
+                    AddLigneNDC("\T60\SG\s\-Vy,max\=\T68" & CriteriaInNDC(GovCrit(14)))
+                    LinesA3CR.Add("  GAMMAVY            = " & GetStringInUnit(GovCrit(14), Enum_TypeOfVariable.None) & " (x = " & GetStringInUnit(PositionForGovCrit(14), Enum_TypeOfVariable.None) & " m, ULS" & Format(ComboForGovCrit(14) + 1, "00") & ")")
+                End If
                 SauteLigne()
                 AddLigneNDC(TABW2 & Bloc("MOMENT") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCrit(2), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(2)).Name & "): ")
                 AddLigneNDC("\T60\SG\s\-M,max\=\T68" & CriteriaInNDC(GovCrit(2)))
+                LinesA3CR.Add("  GAMMAM" & AxeM & "            = " & GetStringInUnit(GovCrit(2), Enum_TypeOfVariable.None) & " (x = " & GetStringInUnit(PositionForGovCrit(2), Enum_TypeOfVariable.None) & " m, ULS" & Format(ComboForGovCrit(2) + 1, "00") & ")")
+                If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                    SauteLigne()
+                    AddLigneNDC(TABW2 & Bloc("MOMENT") & " " & Bloc("ZZAXIS") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCrit(13), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(13)).Name & "): ")
+                    AddLigneNDC("\T60\SG\s\-Mz,max\=\T68" & CriteriaInNDC(GovCrit(13)))
+                    LinesA3CR.Add("  GAMMAMZ            = " & GetStringInUnit(GovCrit(13), Enum_TypeOfVariable.None) & " (x = " & GetStringInUnit(PositionForGovCrit(13), Enum_TypeOfVariable.None) & " m, ULS" & Format(ComboForGovCrit(13) + 1, "00") & ")")
+                End If
                 SauteLigne()
                 If GovCrit(0) <= 1 AndAlso GovCrit(2) <= 1 Then
                     AddLigneNDC(TABW2 & Bloc("INTERACTIONMN") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCrit(3), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(3)).Name & "): ")
                     AddLigneNDC("\T60\SG\s\-MN,max\=\T68" & CriteriaInNDC(GovCrit(3)))
+                    LinesA3CR.Add("  GAMMAM" & If(MyMember.BendingAxis = Enum_BendingAxis.BiAxial, "YMZN         = ", AxeM & "N           = ") & GetStringInUnit(GovCrit(3), Enum_TypeOfVariable.None) & " (x = " & GetStringInUnit(PositionForGovCrit(3), Enum_TypeOfVariable.None) & " m, ULS" & Format(ComboForGovCrit(3) + 1, "00") & ")")
                 Else
                     AddLigneNDC(TABW2 & Bloc("INTERACTIONMN"))
                     ReasonText = Bloc("NOVERIFICATION") & " " & Bloc("BECAUSE") & " : "
@@ -1919,11 +2125,13 @@ Partial Module Mod_Calculation
                     End If
                     ReasonText = ReasonText.Remove(ReasonText.Length - 1, 1)
                     AddLigneNDC("\T20" & ReasonText)
+                    LinesA3CR.Add("  GAMMAMN            = NO VERIFICATION")
                 End If
                 SauteLigne()
                 If GovCrit(1) <= 1 AndAlso GovCrit(2) <= 1 Then
                     AddLigneNDC(TABW2 & Bloc("INTERACTIONMV") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCrit(4), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(4)).Name & "): ")
                     AddLigneNDC("\T60\SG\s\-MV,max\=\T68" & CriteriaInNDC(GovCrit(4)))
+                    LinesA3CR.Add("  GAMMAM" & AxeM & "V           = " & GetStringInUnit(GovCrit(4), Enum_TypeOfVariable.None) & " (x = " & GetStringInUnit(PositionForGovCrit(4), Enum_TypeOfVariable.None) & " m, ULS" & Format(ComboForGovCrit(4) + 1, "00") & ")")
                 Else
                     AddLigneNDC(TABW2 & Bloc("INTERACTIONMV"))
                     ReasonText = Bloc("NOVERIFICATION") & " " & Bloc("BECAUSE") & " : "
@@ -1935,11 +2143,13 @@ Partial Module Mod_Calculation
                     End If
                     ReasonText = ReasonText.Remove(ReasonText.Length - 1, 1)
                     AddLigneNDC("\T20" & ReasonText)
+                    LinesA3CR.Add("  GAMMAMV            = NO VERIFICATION")
                 End If
                 SauteLigne()
                 If GovCrit(0) <= 1 AndAlso GovCrit(1) <= 1 AndAlso GovCrit(2) <= 1 Then
                     AddLigneNDC(TABW2 & Bloc("INTERACTIONMNV") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCrit(5), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(5)).Name & "): ")
                     AddLigneNDC("\T60\SG\s\-MNV,max\=\T68" & CriteriaInNDC(GovCrit(5)))
+                    LinesA3CR.Add("  GAMMAM" & If(MyMember.BendingAxis = Enum_BendingAxis.BiAxial, "YMZNV        = ", AxeM & "NV          = ") & GetStringInUnit(GovCrit(5), Enum_TypeOfVariable.None) & " (x = " & GetStringInUnit(PositionForGovCrit(5), Enum_TypeOfVariable.None) & " m, ULS" & Format(ComboForGovCrit(5) + 1, "00") & ")")
                 Else
                     AddLigneNDC(TABW2 & Bloc("INTERACTIONMNV"))
                     ReasonText = Bloc("NOVERIFICATION") & " " & Bloc("BECAUSE") & " : "
@@ -1954,80 +2164,100 @@ Partial Module Mod_Calculation
                     End If
                     ReasonText = ReasonText.Remove(ReasonText.Length - 1, 1)
                     AddLigneNDC("\T20" & ReasonText)
+                    LinesA3CR.Add("  GAMMAMNV           = NO VERIFICATION")
                 End If
                 SauteLigne()
 
-                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                     AddTitre(3, Bloc("WEBRESISTANCE"))
                     If VEdMax <= 0.000001 Then
                         AddLigneNDC(TABW2 & Bloc("NOVERIFICATION") & " (V\-Ed\= = 0)")
+                        LinesA3CR.Add("  GAMMAVB            = NO VERIFICATION")
                     ElseIf lSectionI AndAlso MySection.c_tw() > 72 * epsilon / MyMember.ECFactors.Eta Then
                         AddLigneNDC(TABW2 & Bloc("WEBBUCKLING") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCrit(6), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(6)).Name & "): ")
                         AddLigneNDC("\T60\SG\s\-Vb,max\= \T68" & CriteriaInNDC(GovCrit(6)))
+                        LinesA3CR.Add("  GAMMAVB            = " & GetStringInUnit(GovCrit(6), Enum_TypeOfVariable.None) & " (x = " & GetStringInUnit(PositionForGovCrit(6), Enum_TypeOfVariable.None) & " m, ULS" & Format(ComboForGovCrit(6) + 1, "00") & ")")
                         SauteLigne()
                         If GovCrit(7) <= 0.000001 Then
                             AddLigneNDC(TABW2 & Bloc("WEBINTERACTION") & ":\T60" & Bloc("NOVERIFICATION"))
+                            LinesA3CR.Add("  GAMMAMNVB          = NO VERIFICATION")
                         Else
                             AddLigneNDC(TABW2 & Bloc("WEBBUCKLING") & " - " & Bloc("WEBINTERACTION") & " (" & Bloc("AT") & " x = " & GetStringInUnit(PositionForGovCrit(7), Enum_TypeOfVariable.Length, True) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(7)).Name & "):")
                             AddLigneNDC("\T60\SG\s\-MNVb,max\= \T68" & CriteriaInNDC(GovCrit(7)))
+                            LinesA3CR.Add("  GAMMAMNVB          = " & GetStringInUnit(GovCrit(7), Enum_TypeOfVariable.None) & " (x = " & GetStringInUnit(PositionForGovCrit(7), Enum_TypeOfVariable.None) & " m, ULS" & Format(ComboForGovCrit(7) + 1, "00") & ")")
                         End If
                     Else
                         AddLigneNDC(TABW2 & Bloc("WEBBUCKLING") & ":\T60" & Bloc("NOVERIFICATION"))
+                        LinesA3CR.Add("  GAMMAVB            = NO VERIFICATION")
                     End If
                 End If
                 SauteLigne()
 
                 AddTitre(3, Bloc("MEMBERRESISTANCE"))
-                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                     If GovCrit(8) <= 0 Then
                         AddLigneNDC(TABW2 & Bloc("BUCKLINGY") & ":\T60" & Bloc("NOVERIFICATION"))
+                        LinesA3CR.Add("  GAMMABY            = NO VERIFICATION")
                     Else
                         AddLigneNDC(TABW2 & Bloc("BUCKLINGY") & " (Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(8)).Name & "): ")
                         AddLigneNDC("\T60\SG\s\-by\=\T68" & CriteriaInNDC(GovCrit(8)))
+                        LinesA3CR.Add("  GAMMABY            = " & GetStringInUnit(GovCrit(8), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(8) + 1, "00") & ")")
                     End If
                     SauteLigne()
                     ' Exactly two restraint positions mean a single segment, so no segment
                     ' number is printed.
                     If MyMember.LateralRestraints.IsContinue OrElse GovCrit(9) <= 0 Then
                         AddLigneNDC(TABW2 & Bloc("BUCKLINGZ") & ": \T60" & Bloc("NOVERIFICATION"))
+                        LinesA3CR.Add("  GAMMABZ            = NO VERIFICATION")
                     ElseIf MyMember.LateralRestraints.xSections.Count = 2 Then
                         AddLigneNDC(TABW2 & Bloc("BUCKLINGZ") & " (Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(9)).Name & "): ")
                         AddLigneNDC("\T60\SG\s\-bz,max\=\T68" & CriteriaInNDC(GovCrit(9)))
+                        LinesA3CR.Add("  GAMMABZ            = " & GetStringInUnit(GovCrit(9), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(9) + 1, "00") & ")")
                     Else
                         AddLigneNDC(TABW2 & Bloc("BUCKLINGZ") & " (" & Bloc("SEGMENT") & " " & CStr(CInt(PositionForGovCrit(9)) + 1) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(9)).Name & "): ")
                         AddLigneNDC("\T60\SG\s\-bz,max\=\T68" & CriteriaInNDC(GovCrit(9)))
+                        LinesA3CR.Add("  GAMMABZ            = " & GetStringInUnit(GovCrit(9), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(9) + 1, "00") & ")")
                     End If
                 Else
                     If GovCrit(8) <= 0 Then
                         AddLigneNDC(TABW2 & Bloc("BUCKLINGZ") & ": \T60" & Bloc("NOVERIFICATION"))
+                        LinesA3CR.Add("  GAMMABZ            = NO VERIFICATION")
                     Else
                         AddLigneNDC(TABW2 & Bloc("BUCKLINGZ") & " (Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(8)).Name & "): ")
                         AddLigneNDC("\T60\SG\s\-bz\=\T68" & CriteriaInNDC(GovCrit(8)))
+                        LinesA3CR.Add("  GAMMABZ            = " & GetStringInUnit(GovCrit(8), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(8) + 1, "00") & ")")
                     End If
                     SauteLigne()
                     If MyMember.LateralRestraints.IsContinue OrElse GovCrit(9) <= 0 Then
                         AddLigneNDC(TABW2 & Bloc("BUCKLINGY") & ":\T60" & Bloc("NOVERIFICATION"))
+                        LinesA3CR.Add("  GAMMABY            = NO VERIFICATION")
                     ElseIf MyMember.LateralRestraints.xSections.Count = 2 Then
                         AddLigneNDC(TABW2 & Bloc("BUCKLINGY") & " (Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(9)).Name & "): ")
                         AddLigneNDC("\T60\SG\s\-by,max\=\T68" & CriteriaInNDC(GovCrit(9)))
+                        LinesA3CR.Add("  GAMMABY            = " & GetStringInUnit(GovCrit(9), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(9) + 1, "00") & ")")
                     Else
                         AddLigneNDC(TABW2 & Bloc("BUCKLINGY") & " (" & Bloc("SEGMENT") & " " & CStr(CInt(PositionForGovCrit(9)) + 1) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(9)).Name & "): ")
                         AddLigneNDC("\T60\SG\s\-by,max\=\T68" & CriteriaInNDC(GovCrit(9)))
+                        LinesA3CR.Add("  GAMMABY            = " & GetStringInUnit(GovCrit(9), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(9) + 1, "00") & ")")
                     End If
                 End If
                 SauteLigne()
 
-                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                     If MyMember.LateralRestraints.IsContinue Then
                         AddLigneNDC(TABW2 & Bloc("LTBUCKLING") & ": \T60" & Bloc("NOVERIFICATION"))
+                        LinesA3CR.Add("  GAMMALT            = NO VERIFICATION")
                     ElseIf GovCrit(10) <= 0 Then
                         AddLigneNDC(TABW2 & Bloc("LTBUCKLING") & ":\T60" & Bloc("NOVERIFICATION"))
+                        LinesA3CR.Add("  GAMMALT            = NO VERIFICATION")
                     ElseIf MyMember.LateralRestraints.xSections.Count = 2 Then
                         AddLigneNDC(TABW2 & Bloc("LTBUCKLING") & " (Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(10)).Name & "): ")
                         AddLigneNDC("\T60\SG\s\-LT,max\=\T68" & CriteriaInNDC(GovCrit(10)))
+                        LinesA3CR.Add("  GAMMALT            = " & GetStringInUnit(GovCrit(10), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(10) + 1, "00") & ")")
                     Else
                         AddLigneNDC(TABW2 & Bloc("LTBUCKLING") & " (" & Bloc("SEGMENT") & " " & CStr(CInt(PositionForGovCrit(10)) + 1) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(10)).Name & "): ")
                         AddLigneNDC("\T60\SG\s\-LT,max\=\T68" & CriteriaInNDC(GovCrit(10)))
+                        LinesA3CR.Add("  GAMMALT            = " & GetStringInUnit(GovCrit(10), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(10) + 1, "00") & ")")
                     End If
                 End If
                 SauteLigne()
@@ -2036,36 +2266,43 @@ Partial Module Mod_Calculation
                 ' here.
                 If NcrTExceededOnce OrElse NcrYExceededOnce OrElse NcrZExceededOnce Then
                     AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & ":\T60" & Bloc("INSTABLE"))
+                    LinesA3CR.Add("  GAMMABMN           = UNSTABLE")
                 ElseIf GovCrit(11) <= 0 Then
                     AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & ":\T60" & Bloc("NOVERIFICATION"))
+                    LinesA3CR.Add("  GAMMABMN           = NO VERIFICATION")
                 ElseIf MyMember.LateralRestraints.IsContinue OrElse MyMember.LateralRestraints.xSections.Count = 2 Then
                     AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & " - " & Bloc("CRITERION") & " 6.61 (Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(11)).Name & "): ")
                     AddLigneNDC("\T60\SG\s\-bMN1,max\=\T68" & CriteriaInNDC(GovCrit(11)))
+                    LinesA3CR.Add("  GAMMABMN1          = " & GetStringInUnit(GovCrit(11), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(11) + 1, "00") & ")")
                     AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & " - " & Bloc("CRITERION") & " 6.62 (Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(12)).Name & "): ")
                     AddLigneNDC("\T60\SG\s\-bMN2,max\=\T68" & CriteriaInNDC(GovCrit(12)))
+                    LinesA3CR.Add("  GAMMABMN2          = " & GetStringInUnit(GovCrit(12), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(12) + 1, "00") & ")")
                 Else
                     AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & " - " & Bloc("CRITERION") & " 6.61 (" & Bloc("SEGMENT") & " " & CStr(CInt(PositionForGovCrit(11)) + 1) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(11)).Name & "): ")
                     AddLigneNDC("\T60\SG\s\-bMN1,max\=\T68" & CriteriaInNDC(GovCrit(11)))
+                    LinesA3CR.Add("  GAMMABMN1          = " & GetStringInUnit(GovCrit(11), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(11) + 1, "00") & ")")
                     AddLigneNDC(TABW2 & Bloc("MNBUCKLING") & " - " & Bloc("CRITERION") & " 6.62 (" & Bloc("SEGMENT") & " " & CStr(CInt(PositionForGovCrit(12)) + 1) & ", Comb. " & MyMember.CombinaisonsELU(ComboForGovCrit(12)).Name & "): ")
                     AddLigneNDC("\T60\SG\s\-bMN2,max\=\T68" & CriteriaInNDC(GovCrit(12)))
+                    LinesA3CR.Add("  GAMMABMN2          = " & GetStringInUnit(GovCrit(12), Enum_TypeOfVariable.None) & " (ULS" & Format(ComboForGovCrit(12) + 1, "00") & ")")
                 End If
             End If
         End If
     End Sub
 
     ''' <summary>
-    ''' Plastic moment of a hollow section under NEd about the member's bending axis, at the yield
-    ''' strength fyd (reduced by the caller for shear). SHS / RHS: EN 1993-1-1 (6.39) / (6.40),
-    ''' Mpl (1 - n) / (1 - 0.5 a) with a = (A - 2 b t) / A ≤ 0.5, b the wall width across the
-    ''' bending plane; CHS: the linear N-M interaction of the fire check.
+    ''' Plastic moment of a hollow section under NEd about the member's bending axis (about z-z with
+    ''' lAxisZ, the z-z part of a bi-axial member), at the yield strength fyd (reduced by the caller
+    ''' for shear). SHS / RHS: EN 1993-1-1 (6.39) / (6.40), Mpl (1 - n) / (1 - 0.5 a) with
+    ''' a = (A - 2 b t) / A ≤ 0.5, b the wall width across the bending plane; CHS: the linear N-M
+    ''' interaction of the fire check.
     ''' </summary>
-    Private Function MplN_HS(MyMember As cls_Member, MySection As cls_Section, fyd As Double, NEd As Double) As Double
+    Private Function MplN_HS(MyMember As cls_Member, MySection As cls_Section, fyd As Double, NEd As Double, Optional lAxisZ As Boolean = False) As Double
         Dim nRatio As Double = Abs(NEd) / (MySection.Area() * fyd)
         Select Case MySection.TypeOfProfile
             Case enu_TypeOfProfile.CHS_Catalogue, enu_TypeOfProfile.CHS_Dimensions
                 Return MySection.Wply() * fyd * Max(1 - nRatio, 0.0)
             Case Else
-                If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+                If MyMember.BendingAxis <> Enum_BendingAxis.zz AndAlso Not lAxisZ Then
                     Return MySection.Wply() * fyd * Max(Min((1 - nRatio) / (1 - 0.5 * Min((MySection.Area() - 2 * MySection.B * MySection.t) / MySection.Area(), 0.5)), 1), 0.0)
                 End If
                 Return MySection.Wplz() * fyd * Max(Min((1 - nRatio) / (1 - 0.5 * Min((MySection.Area() - 2 * MySection.H_HS() * MySection.t) / MySection.Area(), 0.5)), 1), 0.0)

@@ -234,7 +234,7 @@ Partial Module Mod_Calculation
             ' 0.01 of a key-point coordinate. If the restraint at indRestraint holds fewer
             ' flanges, or no coordinate is close enough, the loop ends without a match and the
             ' function returns its default of 0.
-            If MyMember.BendingAxis = Enum_BendingAxis.yy Then
+            If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                 For i = 0 To MyLoadCase.xSections.Count - 1
                     If MyMember.LateralRestraints.xSections(indRestraint).RestrainedFlanges = enu_RestrainedFlanges.Both Then
                         If Math.Abs(MyMember.LateralRestraints.xSections(indRestraint).x - MyLoadCase.xSections(i)) <= 0.01 Then

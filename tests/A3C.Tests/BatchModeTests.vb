@@ -106,6 +106,8 @@ Public Class BatchModeTests
         RunA3C("/SYNTHESIS " & Steel)
         RunA3C("/SYNTHESIS " & Column)
         Assert.InRange(Value(Path.Combine(Dir, "beam.a3cr"), "WZMAX"), WzMax - 0.1, WzMax + 0.1)
+        ' La vérification ELU acier écrit aussi sa synthèse : ΓM,max = M / (Wpl fy)
+        Assert.InRange(Value(Path.Combine(Dir, "beam.a3cr"), "GAMMAMY"), RatioM - 0.001, RatioM + 0.001)
         Dim Lines As String() = File.ReadAllLines(Path.Combine(Dir, "column.a3cr"))
         Assert.Contains("ULS VERIFICATIONS", Lines)
         Assert.InRange(Value(Path.Combine(Dir, "column.a3cr"), "GAMMAN"), GammaN - 0.001, GammaN + 0.001)

@@ -100,6 +100,47 @@ Public Class SteelCalculationTests
         Assert.False(ULS(s, 1.01 * qLim, True, 0.5))
     End Sub
 
+    <Fact>
+    Public Sub BiaxialIPE_MyAndMzAddUpInTheCrossSectionCheck()
+        ' Flexion bi-axiale, maintien continu, N = 0 : My / Mpl,y + Mz / Mpl,z <= 1 (6.2.9.1 (6),
+        ' exposants 1), My selon y-y comme une barre fléchie selon y-y seule ; gz = 2 kN/m dans G
+        ' selon z-z : Mz = 1.35 gz L² / 8, Wpl,z = 125.2 cm3
+        Dim RatioMz As Double = 1.35 * 2.0 * L ^ 2 / 8 / (125.2E-6 * FY)
+        Dim qLim As Double = LimitQ((1 - RatioMz) * 628.4E-6 * FY)
+        For Each k As Double In {0.98, 1.02}
+            Dim m As cls_Member = Beam(k * qLim, True)
+            m.BendingAxis = Enum_BendingAxis.BiAxial
+            m.LoadCases(0).DistributedLoads_zz.Add(New cls_DistributedLoads(0.0, 2.0, L, 2.0, enu_LoadApplicationPoint.CentreG))
+            LoadsCombinationEL(m)
+            Dim ok As Boolean
+            ULSChecking_Steel(m, IPE300(), ok, Enum_NiveauDetailNDC.None, False)
+            Assert.Equal(k < 1, ok)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ZZColumn_OutOfPlaneBucklingJoinsTheVerdict()
+        ' Poteau fléchi selon z-z sous N seul, PRS 200 x 400 x 25 x 10 S235 : iy < iz, le flambement
+        ' y-y entre maintiens (courbe b) gouverne devant z-z (courbe c) ;
+        ' Nb,y,Rd = chi A fy / gM1, chi = 1 / (phi + Sqrt(phi² - lam²)) (6.46, 6.49)
+        TestEnvironment.Prepare()
+        Dim s As New cls_Section(enu_TypeOfProfile.Welded_Dimensions, "PRS", "PRS 200x400", 0.2, 0.4, 0.025, 0.01, 0.0)
+        s.AcierNew = New Cls_SteelNew() : s.AcierNew.ImposeFy(235)
+        Dim A As Double = 2 * 0.4 * 0.025 + 0.15 * 0.01
+        Dim lam As Double = L / Sqrt((0.4 * 0.2 ^ 3 - 0.39 * 0.15 ^ 3) / 12 / A) / (PI * Sqrt(210000.0 / 235))
+        Dim phi As Double = 0.5 * (1 + 0.34 * (lam - 0.2) + lam ^ 2)
+        Dim chi As Double = 1 / (phi + Sqrt(phi ^ 2 - lam ^ 2))
+        For Each k As Double In {0.98, 1.02}
+            Dim m As cls_Member = Beam(0.0, False, 0.0)
+            m.BendingAxis = Enum_BendingAxis.zz
+            m.LoadCases(1).AxialForce = k * chi * A * FY / 1.5
+            LoadsCombinationEL(m)
+            Dim ok As Boolean
+            ULSChecking_Steel(m, s, ok, Enum_NiveauDetailNDC.None, False)
+            Assert.Equal(k < 1, ok)
+        Next
+    End Sub
+
     ''' <summary>Première valeur "Symbole = nombre" de la note (texte de EcrireNote).</summary>
     Friend Shared Function SheetValue(ByVal Lines As List(Of String), ByVal Symbol As String) As Double
         For Each Line As String In Lines
