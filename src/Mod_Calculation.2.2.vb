@@ -1348,32 +1348,14 @@ Partial Module Mod_Calculation
                                                     End If
                                                 End If
                                                 ' A bi-axial member takes Cmz from its z-z moments over
-                                                ' the segment (as CmLT), then kzz and kyz as in the z-z
-                                                ' branch below with the segment's slenderness.
+                                                ' the segment (Table B.3, Cm_AnnexeB), then kzz and kyz as
+                                                ' in the z-z branch below with the segment's slenderness.
                                                 If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
-                                                    CmFactor = 1.0
+                                                    Cmz(iSegment) = 1.0
                                                     If MEdzMax > 0.000001 Then
                                                         PsiForLinearM(KeyPointStart, KeyPointEnd, MyCombinations.MEd_zz, Mh, Psi)
-                                                        Ms = MyCombinations.MEd_zz(CenterOfSegment(MyCombinations, KeyPointStart, KeyPointEnd))
-                                                        If Abs(Ms / Mh - (1 + Psi) / 2) <= 0.000001 Then
-                                                            CmFactor = Max(0.6 + 0.4 * Psi, 0.4)
-                                                        ElseIf Mh < 0 Then
-                                                            If Ms / Mh >= 0 Then
-                                                                CmFactor = Max(0.2 + 0.8 * Ms / Mh, 0.4)
-                                                            ElseIf Psi >= 0 Then
-                                                                CmFactor = Max(0.1 - 0.8 * Ms / Mh, 0.4)
-                                                            Else
-                                                                CmFactor = Max(0.1 * (1 - Psi) - 0.8 * Ms / Mh, 0.4)
-                                                            End If
-                                                        ElseIf Mh / Ms >= 0 Then
-                                                            CmFactor = 0.95 + 0.05 * Mh / Ms
-                                                        ElseIf Psi >= 0 Then
-                                                            CmFactor = 0.95 + 0.05 * Mh / Ms
-                                                        Else
-                                                            CmFactor = 0.95 + 0.05 * Mh / Ms * (1 + 2 * Psi)
-                                                        End If
+                                                        Cmz(iSegment) = Cm_AnnexeB(MyCombinations.MEd_zz(CenterOfSegment(MyCombinations, KeyPointStart, KeyPointEnd)), Mh, Psi, enu_McrAnalytique.AutreCas)
                                                     End If
-                                                    Cmz(iSegment) = CmFactor
                                                     If [Class] <= 2 Then
                                                         kzz(iSegment) = Min(Cmz(iSegment) * (1 + (2 * lambdabar_z(iSegment) - 0.6) * NEd / (ChiZ * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)), Cmz(iSegment) * (1 + 1.4 * NEd / (ChiZ * Nc_Rd * MyGamma.GammaM0 / MyGamma.GammaM1)))
                                                         kyz(iSegment) = 0.6 * kzz(iSegment)
