@@ -477,23 +477,23 @@ Partial Module Mod_Calculation
                     ' not written.
                     If NiveauNDC = Enum_NiveauDetailNDC.Intermediaire OrElse NiveauNDC = Enum_NiveauDetailNDC.Detaillee OrElse (NiveauNDC = Enum_NiveauDetailNDC.Perso AndAlso MyMember.NDCperso.lULS_Details AndAlso MyMember.CombinaisonsELU(iCombo).IsSelected) Then
                         ComboText = MyMember.CombinaisonsELU(iCombo).Name & " = "
-                        If GetStringInUnit(MyMember.CombinaisonsELU(iCombo).Coefficients(0), Enum_TypeOfVariable.None, False) <> "1" Then
-                            ComboText &= GetStringInUnit(MyMember.CombinaisonsELU(iCombo).Coefficients(0), Enum_TypeOfVariable.None, False)
+                        If GetStringInUnit(coefELU(MyMember, MyMember.CombinaisonsELU(iCombo), 0), Enum_TypeOfVariable.None, False) <> "1" Then
+                            ComboText &= GetStringInUnit(coefELU(MyMember, MyMember.CombinaisonsELU(iCombo), 0), Enum_TypeOfVariable.None, False)
                         End If
                         ComboText &= "G"
                         If MyMember.CombinaisonsELU(iCombo).Coefficients.GetUpperBound(0) > 0 Then
-                            If Abs(MyMember.CombinaisonsELU(iCombo).Coefficients(MyMember.CombinaisonsELU(iCombo).BasicLiveLoad)) > 0 Then
+                            If Abs(coefELU(MyMember, MyMember.CombinaisonsELU(iCombo), MyMember.CombinaisonsELU(iCombo).BasicLiveLoad)) > 0 Then
                                 ComboText &= "+"
-                                If GetStringInUnit(MyMember.CombinaisonsELU(iCombo).Coefficients(MyMember.CombinaisonsELU(iCombo).BasicLiveLoad), Enum_TypeOfVariable.None, False) <> "1" Then
-                                    ComboText &= GetStringInUnit(MyMember.CombinaisonsELU(iCombo).Coefficients(MyMember.CombinaisonsELU(iCombo).BasicLiveLoad), Enum_TypeOfVariable.None, False)
+                                If GetStringInUnit(coefELU(MyMember, MyMember.CombinaisonsELU(iCombo), MyMember.CombinaisonsELU(iCombo).BasicLiveLoad), Enum_TypeOfVariable.None, False) <> "1" Then
+                                    ComboText &= GetStringInUnit(coefELU(MyMember, MyMember.CombinaisonsELU(iCombo), MyMember.CombinaisonsELU(iCombo).BasicLiveLoad), Enum_TypeOfVariable.None, False)
                                 End If
                                 ComboText &= MyMember.LoadCases(MyMember.CombinaisonsELU(iCombo).BasicLiveLoad).Notation
                             End If
                             For iLoad As Integer = 1 To MyMember.CombinaisonsELU(iCombo).Coefficients.GetUpperBound(0)
-                                If Not (iLoad = MyMember.CombinaisonsELU(iCombo).BasicLiveLoad) And Abs(MyMember.CombinaisonsELU(iCombo).Coefficients(iLoad)) > 0 Then
+                                If Not (iLoad = MyMember.CombinaisonsELU(iCombo).BasicLiveLoad) And Abs(coefELU(MyMember, MyMember.CombinaisonsELU(iCombo), iLoad)) > 0 Then
                                     ComboText &= "+"
-                                    If GetStringInUnit(MyMember.CombinaisonsELU(iCombo).Coefficients(iLoad), Enum_TypeOfVariable.None, False) <> "1" Then
-                                        ComboText &= GetStringInUnit(MyMember.CombinaisonsELU(iCombo).Coefficients(iLoad), Enum_TypeOfVariable.None, False)
+                                    If GetStringInUnit(coefELU(MyMember, MyMember.CombinaisonsELU(iCombo), iLoad), Enum_TypeOfVariable.None, False) <> "1" Then
+                                        ComboText &= GetStringInUnit(coefELU(MyMember, MyMember.CombinaisonsELU(iCombo), iLoad), Enum_TypeOfVariable.None, False)
                                     End If
                                     ComboText &= MyMember.LoadCases(iLoad).Notation
                                 End If
@@ -1049,11 +1049,13 @@ Partial Module Mod_Calculation
                             End If
 
                             ' ChiLT resets to 1 per segment, so the interaction uses 1 when
-                            ' lateral-torsional buckling is not computed.
-                            If MEdMax > 0.000001 Then
+                            ' lateral-torsional buckling is not computed. A bi-axial segment
+                            ' with Mz alone (MEdzMax stays 0 for the other axes) takes the
+                            ' member check below, but no lateral-torsional buckling.
+                            If MEdMax > 0.000001 OrElse MEdzMax > 0.000001 Then
                                 ChiLT(iSegment) = 1.0
                                 'Lateral torsional buckling (not for CHS, SHS and square RHS)
-                                If Not MyMember.LateralRestraints.IsContinue AndAlso MySection.IsDeversement() Then
+                                If MEdMax > 0.000001 AndAlso Not MyMember.LateralRestraints.IsContinue AndAlso MySection.IsDeversement() Then
                                     CriticalMoment(MyMember, MyCombinations, MySection, KeyPointStart, KeyPointEnd, IsMcrAnalytique(MyMember, MyCombinations), Mcr(iSegment), C1Factor(iSegment), C2Factor(iSegment), CritMomentAux(iSegment))
                                     ' W_Mod follows the class, with Weff_y for class 4. It is
                                     ' reused for lambdabar_0 below.
@@ -1168,7 +1170,9 @@ Partial Module Mod_Calculation
                                                     ' runs under the same guards (discrete restraints
                                                     ' and a segment moment above 1e-6), so W_Mod is
                                                     ' current here. If either block moves or its guard
-                                                    ' changes, this value goes stale.
+                                                    ' changes, this value goes stale. A bi-axial segment
+                                                    ' with Mz alone skips that step; its Cmy and CmLT are
+                                                    ' then set to 1 below.
                                                     lambdabar_0 = Sqrt(W_Mod * fy / Mcr0)
                                                     If Abs(EquivalentUniformLoad(MyCombinations, KeyPointStart, KeyPointEnd)) < 0.000001 Then
                                                         PsiForLinearM(KeyPointStart, KeyPointEnd, MyCombinations.MEd, MaxMoment, Psi)
@@ -1206,6 +1210,13 @@ Partial Module Mod_Calculation
                                                     CmLT0 = Cmy0Segment + (1 - Cmy0Segment) * Sqrt(epsilon_y) * beta_Mw3 / (1 + Sqrt(epsilon_y) * beta_Mw3)
                                                     ' CmLT never drops below 1.
                                                     CmLT(iSegment) = Max(CmLT0 ^ 2 * beta_Mw3 / Sqrt((1 - NEd / N_cr_z(iSegment)) * (1 - NEd / N_cr_TF(iSegment))), 1)
+                                                End If
+                                                ' A bi-axial segment with Mz alone has no My diagram
+                                                ' for Cmy,0 and no C1: Cmy and CmLT are taken as 1, the
+                                                ' My terms being 0.
+                                                If MEdMax <= 0.000001 Then
+                                                    Cmy(iSegment) = 1.0
+                                                    CmLT(iSegment) = 1.0
                                                 End If
                                                 ' With one moment the cross terms bLT, cLT, dLT and eLT
                                                 ' are 0. A bi-axial member takes Cmz,0 from its z-z
@@ -1324,6 +1335,13 @@ Partial Module Mod_Calculation
                                                     End If
                                                     CmLT(iSegment) = CmFactor
                                                 Else
+                                                    CmLT(iSegment) = 1.0
+                                                End If
+                                                ' A bi-axial segment with Mz alone has Ms = Mh = 0,
+                                                ' so CmFactor is NaN: Cmy and CmLT are taken as 1, the
+                                                ' My terms being 0.
+                                                If MEdMax <= 0.000001 Then
+                                                    Cmy(iSegment) = 1.0
                                                     CmLT(iSegment) = 1.0
                                                 End If
                                                 If [Class] <= 2 Then
@@ -1909,8 +1927,10 @@ Partial Module Mod_Calculation
 
                         'Bending and axial compression
                         AddTitre(3, Bloc("MEMBERRESISTANCE") & " - " & Bloc("MNBUCKLING"))
-                        If NEd <= 0 OrElse MEdMax <= 0.000001 Then
-                            If NEd <= 0 AndAlso MEdMax <= 0.000001 Then
+                        ' MEdMax and MEdzMax hold the last segment's values; MEdzMax stays 0
+                        ' unless the member is bi-axial.
+                        If NEd <= 0 OrElse (MEdMax <= 0.000001 AndAlso MEdzMax <= 0.000001) Then
+                            If NEd <= 0 AndAlso MEdMax <= 0.000001 AndAlso MEdzMax <= 0.000001 Then
                                 AddLigneNDC(TABW2 & Bloc("NOVERIFICATION") & " " & Bloc("BECAUSE") & ":\T60 N\-Ed\= <= 0, M\-Ed\= = 0")
                             ElseIf NEd <= 0 Then
                                 AddLigneNDC(TABW2 & Bloc("NOVERIFICATION") & " " & Bloc("BECAUSE") & ":\T60 N\-Ed\= <= 0")

@@ -187,4 +187,30 @@ Public Class SteelCalculationTests
         Assert.False(lOut)
     End Sub
 
+    <Fact>
+    Public Sub BiaxialColumn_MzAloneStillTakesTheMemberCheck()
+        ' HE 400 B S355 JR (tf = 24 mm : fy = 345), bi-axiale, maintiens aux appuis, N = 2000 kN et
+        ' qz = 28 kN/m selon z-z dans G, sans My. Annexe A, classe 1 : (6.62) = NEd / (chiz NRk)
+        ' + kzz Mz / Mz,Rk = 0.697 + 1.44 x 0.447 > 1, avec chiz = 0.568 (courbe b, lamz = 1.047),
+        ' kzz = Cmz muz / (1 - NEd / Ncr,z) / Czz = 1.012 x 0.751 / 0.567 / 0.933, Wpl,z = 1104 cm3
+        TestEnvironment.Prepare()
+        Dim s As New cls_Section(enu_TypeOfProfile.Rolled_Catalogue)
+        Dim lOK As Boolean
+        s.Gamme = "HE" : s.Etiquette = "HE 400 B"
+        s.TransfertFromNewBase(s.Gamme, s.Etiquette, lOK)
+        s.AcierNew = New Cls_SteelNew() : s.AcierNew.ImposeFy(345)
+        Dim m As cls_Member = Beam(0.0, False, 0.0)
+        m.BendingAxis = Enum_BendingAxis.BiAxial
+        m.LoadCases(0).AxialForce = 2000.0
+        m.LoadCases(0).DistributedLoads_zz.Add(New cls_DistributedLoads(0.0, 28.0, L, 28.0, enu_LoadApplicationPoint.CentreG))
+        LoadsCombinationEL(m)
+        MyNote = New cls_CalculationSheet("Arial", 1.5F, 3, 3)
+        Dim ok As Boolean
+        ULSChecking_Steel(m, s, ok, Enum_NiveauDetailNDC.Intermediaire, False)
+        Dim Lines As New List(Of String)
+        MyNote.EcrireNote(Lines)
+        Assert.False(ok)
+        Assert.Equal(0.697 + 1.44 * 1.35 * 28.0 * L ^ 2 / 8 / (1104.0E-6 * 345000.0), SheetValue(Lines, "ΓbMN2"), 2)
+    End Sub
+
 End Class
