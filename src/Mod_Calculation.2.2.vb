@@ -566,19 +566,10 @@ Partial Module Mod_Calculation
                             Case Else
                                 Mc_Rd = Weff_y * fy / MyGamma.GammaM0
                         End Select
-                    Else
-                        Vpl_Rd = MySection.Avy() * fy / Sqrt(3) / MyGamma.GammaM0
-                        Select Case [Class]
-                            Case 1, 2
-                                Mc_Rd = MySection.Wplz() * fy / MyGamma.GammaM0
-                            Case 3
-                                Mc_Rd = MySection.Welz() * fy / MyGamma.GammaM0
-                            Case Else
-                                Mc_Rd = Weff_z * fy / MyGamma.GammaM0
-                        End Select
                     End If
-                    ' The z-z part of a bi-axial member: Vpl,y,Rd and Mc,z,Rd as for a z-z member.
-                    If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
+                    ' Vpl,y,Rd and Mc,z,Rd: those of a z-z member, and the z-z part of a bi-axial
+                    ' member.
+                    If MyMember.BendingAxis <> Enum_BendingAxis.yy Then
                         Vply_Rd = MySection.Avy() * fy / Sqrt(3) / MyGamma.GammaM0
                         Select Case [Class]
                             Case 1, 2
@@ -588,6 +579,10 @@ Partial Module Mod_Calculation
                             Case Else
                                 Mcz_Rd = Weff_z * fy / MyGamma.GammaM0
                         End Select
+                        If MyMember.BendingAxis = Enum_BendingAxis.zz Then
+                            Vpl_Rd = Vply_Rd
+                            Mc_Rd = Mcz_Rd
+                        End If
                     End If
 
                     'Moment resistance of the flanges

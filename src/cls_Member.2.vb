@@ -441,7 +441,7 @@ Partial Public Class cls_Member
                 If lMainBendingAxis Then
                     LoadCases(indLoadCaseEnCours).InternalForces(Me)
                 ElseIf BendingAxis = Enum_BendingAxis.BiAxial AndAlso LateralRestraints.xSections.Count > 2 Then
-                    ' Comme la fenêtre des charges et le calcul : poutre continue sur les maintiens
+                    ' As the loads window and the check do: the continuous beam over the restraints
                     Mod_Analyse2D.ElasticAnalysis2D_zz(Me, Section, LoadCases(indLoadCaseEnCours), My.Forms.frm_MAIN.txt_TagAnalyse2D)
                 Else
                     LoadCases(indLoadCaseEnCours).InternalForces_zz(Me)

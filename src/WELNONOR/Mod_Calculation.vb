@@ -1857,7 +1857,7 @@ Imports Microsoft.VisualBasic.FileIO
                     If NiveauNDC <> Enum_NiveauDetailNDC.Synthese Then SautePage()
                     AddTitre(2, Bloc("SYNTHESIS"))
                     LinesA3CR.Add("FLS VERIFICATIONS")
-                    ' Clés de LinesA3CR selon l'axe de flexion, comme la synthèse ELU acier.
+                    ' LinesA3CR keys follow the bending axis, as in the steel ULS synthesis.
                     Dim AxeV As String = If(MyMember.BendingAxis = Enum_BendingAxis.yy, "Z", "Y")
                     Dim AxeM As String = If(MyMember.BendingAxis = Enum_BendingAxis.yy, "Y", "Z")
                     If FireSatisfied Or (Rule AndAlso i_option = maxval AndAlso i_val > 0.000001) OrElse (i_ThicknessLoad AndAlso i_val < 0.000001) OrElse (CombFireSatisfied AndAlso i_ThicknessLoad AndAlso i_val < 15) Then

@@ -55,10 +55,7 @@ Public Class FireProductTests
     ''' </summary>
     <Fact>
     Public Sub FireDialog_NewSteelMember_TickAndOK_TakesTheFirstGenericMaterial()
-        TestEnvironment.Prepare()
-        Dim Main As frm_MAIN = Global.A3C.My.MyProject.Forms.frm_MAIN
-        If Not Main.Visible Then Main.Show()
-        Main.NewSection(enu_TypeSection.Acier_I)
+        TestEnvironment.NewSteelMember()
         Using f As New frm_Fire
             f.Show()
             f.chk_FireCalculation.Checked = True

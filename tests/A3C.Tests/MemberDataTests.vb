@@ -205,10 +205,7 @@ Public Class MemberDataTests
     ''' </summary>
     <Fact>
     Public Sub LoadsWindow_zzTab_ShowsTheMinorAxisExtremes()
-        TestEnvironment.Prepare()
-        Dim Main As frm_MAIN = Global.A3C.My.MyProject.Forms.frm_MAIN
-        If Not Main.Visible Then Main.Show()
-        Main.NewSection(enu_TypeSection.Acier_I)
+        TestEnvironment.NewSteelMember()
         tabMembers(indMemberEnCours).BendingAxis = Enum_BendingAxis.BiAxial
         tabMembers(indMemberEnCours).LoadCases(0).DistributedLoads_zz.Add(New cls_DistributedLoads(0, 4, 6, 4))
         Using f As New frm_Loads
@@ -226,10 +223,7 @@ Public Class MemberDataTests
     ''' </summary>
     <Fact>
     Public Sub Draw_zzDiagrams_WithIntermediateRestraint_TakesTheContinuousBeam()
-        TestEnvironment.Prepare()
-        Dim Main As frm_MAIN = Global.A3C.My.MyProject.Forms.frm_MAIN
-        If Not Main.Visible Then Main.Show()
-        Main.NewSection(enu_TypeSection.Acier_I)
+        TestEnvironment.NewSteelMember()
         Dim m As cls_Member = tabMembers(indMemberEnCours), lc As cls_LoadCase = m.LoadCases(0)
         m.BendingAxis = Enum_BendingAxis.BiAxial
         m.LateralRestraints.AddRestraints()
@@ -247,10 +241,7 @@ Public Class MemberDataTests
     ''' </summary>
     <Fact>
     Public Sub CombinationsWindow_GeneratedULS_ShowsItsFactors()
-        TestEnvironment.Prepare()
-        Dim Main As frm_MAIN = Global.A3C.My.MyProject.Forms.frm_MAIN
-        If Not Main.Visible Then Main.Show()
-        Main.NewSection(enu_TypeSection.Acier_I)
+        TestEnvironment.NewSteelMember()
         tabMembers(indMemberEnCours).LoadCases.Add(New cls_LoadCase("Q1", ""))
         Using f As New frm_Combinaisons
             f.Show()

@@ -39,6 +39,16 @@ Friend Module TestEnvironment
         EurocodesFactors = EurocodesFactorsDefaut
     End Sub
 
+    ''' <summary>
+    ''' Fenêtre principale affichée, avec une barre acier neuve (frm_MAIN.NewSection), comme Fichier > Nouveau.
+    ''' </summary>
+    Public Sub NewSteelMember()
+        Prepare()
+        Dim Main As frm_MAIN = Global.A3C.My.MyProject.Forms.frm_MAIN
+        If Not Main.Visible Then Main.Show()
+        Main.NewSection(enu_TypeSection.Acier_I)
+    End Sub
+
     Public Sub StartUp(ByVal Name As String, ParamArray Args() As Object)
         GetType(cls_Member).Assembly.GetType("A3C.Mod_StartUp").GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, Args)
     End Sub
