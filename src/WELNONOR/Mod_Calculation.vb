@@ -406,30 +406,31 @@ Imports Microsoft.VisualBasic.FileIO
                     Criterium(iCrit) = -1.0
                     MaxCrit(iCrit) = 0.0
                 Next
-                ' Builds the combination label. Coefficient 0 belongs to G. The basic live load
+                ' Builds the combination label from the factors coefELF gives (a generated
+                ' combination's psi factors). Coefficient 0 belongs to G. The basic live load
                 ' comes next, then every other non-zero coefficient, and a factor that formats to
                 ' 1.00 is left out. For example, coefficients 1.00 and 1.50 with BasicLiveLoad = 1
                 ' give "Name = G+1.50" followed by load case 1's Notation.
                 If NiveauNDC = Enum_NiveauDetailNDC.Intermediaire Or NiveauNDC = Enum_NiveauDetailNDC.Detaillee Then
                     StringDLF = MyMember.CombinaisonsELF(I).Name & " = "
-                    If Format(MyMember.CombinaisonsELF(I).Coefficients(0), "0.00") <> Format(1, "0.00") Then
-                        StringDLF &= GetStringInUnit(MyMember.CombinaisonsELF(I).Coefficients(0), Enum_TypeOfVariable.None, False)
+                    If Format(coefELF(MyMember, MyMember.CombinaisonsELF(I), 0), "0.00") <> Format(1, "0.00") Then
+                        StringDLF &= GetStringInUnit(coefELF(MyMember, MyMember.CombinaisonsELF(I), 0), Enum_TypeOfVariable.None, False)
                     End If
                     StringDLF &= "G"
                     If MyMember.CombinaisonsELF(I).Coefficients.GetUpperBound(0) > 0 Then
-                        If Abs(MyMember.CombinaisonsELF(I).Coefficients(MyMember.CombinaisonsELF(I).BasicLiveLoad)) > 0.0# Then
+                        If Abs(coefELF(MyMember, MyMember.CombinaisonsELF(I), MyMember.CombinaisonsELF(I).BasicLiveLoad)) > 0.0# Then
                             StringDLF &= "+"
-                            If Format(MyMember.CombinaisonsELF(I).Coefficients(MyMember.CombinaisonsELF(I).BasicLiveLoad), "0.00") <> Format(1, "0.00") Then
-                                StringDLF &= Format(MyMember.CombinaisonsELF(I).Coefficients(MyMember.CombinaisonsELF(I).BasicLiveLoad), "0.00")
+                            If Format(coefELF(MyMember, MyMember.CombinaisonsELF(I), MyMember.CombinaisonsELF(I).BasicLiveLoad), "0.00") <> Format(1, "0.00") Then
+                                StringDLF &= Format(coefELF(MyMember, MyMember.CombinaisonsELF(I), MyMember.CombinaisonsELF(I).BasicLiveLoad), "0.00")
                             End If
                             StringDLF &= MyMember.LoadCases(MyMember.CombinaisonsELF(I).BasicLiveLoad).Notation
                         End If
 
                         For iCoef = 1 To MyMember.CombinaisonsELF(I).Coefficients.GetUpperBound(0)
-                            If Not iCoef = MyMember.CombinaisonsELF(I).BasicLiveLoad And Abs(MyMember.CombinaisonsELF(I).Coefficients(iCoef)) > 0 Then
+                            If Not iCoef = MyMember.CombinaisonsELF(I).BasicLiveLoad And Abs(coefELF(MyMember, MyMember.CombinaisonsELF(I), iCoef)) > 0 Then
                                 StringDLF &= "+"
-                                If Format(MyMember.CombinaisonsELF(I).Coefficients(iCoef), "0.00") <> Format(1, "0.00") Then
-                                    StringDLF &= Format(MyMember.CombinaisonsELF(I).Coefficients(iCoef), "0.00")
+                                If Format(coefELF(MyMember, MyMember.CombinaisonsELF(I), iCoef), "0.00") <> Format(1, "0.00") Then
+                                    StringDLF &= Format(coefELF(MyMember, MyMember.CombinaisonsELF(I), iCoef), "0.00")
                                 End If
                                 StringDLF &= MyMember.LoadCases(iCoef).Notation
                             End If
