@@ -158,8 +158,9 @@ Public Class ToolsTests
                 Threading.Thread.Sleep(100)
             End While
             Dim Lines() As String = File.ReadAllLines(Received)
-            Assert.Equal(Path.Combine(InstallDir, "Member_Help_EN.chm"), Lines(0))
-            Assert.StartsWith("mailto:support@helpdesk.example?subject=", Lines(1))
+            ' Les deux ouvreurs tournent en même temps : l'ordre des lignes n'est pas sûr.
+            Assert.Contains(Path.Combine(InstallDir, "Member_Help_EN.chm"), Lines)
+            Assert.Contains(Lines, Function(l) l.StartsWith("mailto:support@helpdesk.example?subject="))
         Finally
             Environment.SetEnvironmentVariable("PATH", OldPath)
         End Try
