@@ -562,15 +562,16 @@ Partial Module Mod_Calculation
                 ' These are shared work arrays of 21 slots. Every slot from Enum_Gamma.N up to 20
                 ' is set to -1 before use. Arrays are reference types, so FLSsteelCritical and
                 ' FLSsteelChecking read and write these same buffers across calls and across
-                ' combinations.
+                ' combinations: FLSsteelChecking merges each combination's worst ratios into them
+                ' for the synthesis printed after the last one.
                 Dim i_tabTemperatureCriticalSteel As Enum_Gamma
 
                 For i_tabTemperatureCriticalSteel = Enum_Gamma.N To CType(20, Enum_Gamma)
                     tabTemperatureCriticalSteel(i_tabTemperatureCriticalSteel) = -1
                 Next
 
-                ' Further shared buffers, filled and read by the two steel routines for the
-                ' combination being processed.
+                ' Further shared buffers, filled and read by the two steel routines: the
+                ' combination and the abscissa of each merged ratio.
                 Dim ind_Combinaison(20) As Integer
                 Dim tabTemperatureCriticalSteelReference(20) As Double
                 Dim tabTemperatureCriticalSteelN(20) As Double
@@ -627,6 +628,12 @@ Partial Module Mod_Calculation
                 For ind_ELF = ind_first_ELF To ind_last_ELF
 
                     If MyMember.CombinaisonsELF(ind_ELF).IsChecked AndAlso Not MyMember.CombinaisonsELF(ind_ELF).CheckIfNoForces Then
+
+                        ' What the earlier combinations merged is kept aside here, and put back
+                        ' after each search below in place of what the search left there.
+                        Dim tabMergedCriticalSteel() As Double = CType(tabTemperatureCriticalSteel.Clone(), Double())
+                        Dim ind_MergedCombinaison() As Integer = CType(ind_Combinaison.Clone(), Integer())
+                        Dim tabMergedCriticalSteelReference() As Double = CType(tabTemperatureCriticalSteelReference.Clone(), Double())
 
                         '----------------------------------------------------------------------------------------------------------'
                         ' Comparison between the critical steel temperature and the temperature gradient 
@@ -686,9 +693,11 @@ Partial Module Mod_Calculation
                         '----------------------------------------------------------------------------------------------------------'
 
                         For ii As Integer = 0 To 20
-                            ' The shared array is cleared again so the next search does not start
-                            ' from values left by step 1.
-                            tabTemperatureCriticalSteel(ii) = -1
+                            ' The shared arrays go back to what the earlier combinations merged,
+                            ' so the next search does not start from values left by step 1.
+                            tabTemperatureCriticalSteel(ii) = tabMergedCriticalSteel(ii)
+                            ind_Combinaison(ii) = ind_MergedCombinaison(ii)
+                            tabTemperatureCriticalSteelReference(ii) = tabMergedCriticalSteelReference(ii)
                         Next
 
                         '----------------------------------------------------------------------------------------------------------'
@@ -764,9 +773,12 @@ Partial Module Mod_Calculation
                                 End If
                             End If
 
-                            ' The shared array is cleared before FLSsteelChecking uses it.
+                            ' The shared arrays go back to what the earlier combinations merged
+                            ' before FLSsteelChecking uses them.
                             For jjjj As Integer = 0 To 20
-                                tabTemperatureCriticalSteel(jjjj) = -1
+                                tabTemperatureCriticalSteel(jjjj) = tabMergedCriticalSteel(jjjj)
+                                ind_Combinaison(jjjj) = ind_MergedCombinaison(jjjj)
+                                tabTemperatureCriticalSteelReference(jjjj) = tabMergedCriticalSteelReference(jjjj)
                             Next
 
                             ' TempSup now holds the unprotected limit temperature.
@@ -855,7 +867,8 @@ Partial Module Mod_Calculation
 
                                 ' For horizontal members heated on three sides, TempSup is
                                 ' searched again with the same bisection, now with lNotThickness
-                                ' back to False. The shared array is cleared afterwards.
+                                ' back to False. The shared arrays go back afterwards to what the
+                                ' earlier combinations merged.
                                 If MyMember.Orientation = Enum_Orientation.Horizontal AndAlso MyFire.FireExposure = Enum_FireExposure.ThreeSides Then
 
                                     '----------------------------------------------------------------------------------------------------------'
@@ -895,7 +908,9 @@ Partial Module Mod_Calculation
                                     End If
 
                                     For iiiF As Integer = 0 To 20
-                                        tabTemperatureCriticalSteel(iiiF) = -1
+                                        tabTemperatureCriticalSteel(iiiF) = tabMergedCriticalSteel(iiiF)
+                                        ind_Combinaison(iiiF) = ind_MergedCombinaison(iiiF)
+                                        tabTemperatureCriticalSteelReference(iiiF) = tabMergedCriticalSteelReference(iiiF)
                                     Next
 
                                 End If

@@ -150,11 +150,9 @@ Public Class SteelCalculationTests
         Throw New Xunit.Sdk.XunitException(Symbol & " absent de la note")
     End Function
 
-    <Fact>
-    Public Sub Fire_CriticalTemperatureAndMomentRatioFollowKyTheta()
-        ' R30, 4 faces, maintien continu, matériau générique de la base (frm_Fire) ; G + 0.5Q
+    ''' <summary>R30, 4 faces, maintien continu, matériau générique de la base (frm_Fire) : note détaillée de FLS_options.</summary>
+    Private Function FireSheet(ByVal m As cls_Member, ByRef ok As Boolean, ByRef lOut As Boolean) As List(Of String)
         Dim s As cls_Section = IPE300()
-        Dim m As cls_Member = Beam(20.0, True)
         With m.Fire
             .lCalculation = True
             .Options = Enum_FireDesignOptions.Resistance
@@ -165,10 +163,18 @@ Public Class SteelCalculationTests
         End With
         LoadsCombinationEL(m)
         MyNote = New cls_CalculationSheet("Arial", 1.5F, 3, 3)
-        Dim ok As Boolean = True, lOut As Boolean
+        ok = True
         FLS_options(m, s, False, m.Fire, ok, lOut, Enum_NiveauDetailNDC.Detaillee)
         Dim Lines As New List(Of String)
         MyNote.EcrireNote(Lines)
+        Return Lines
+    End Function
+
+    <Fact>
+    Public Sub Fire_CriticalTemperatureAndMomentRatioFollowKyTheta()
+        ' G + 0.5Q
+        Dim ok As Boolean, lOut As Boolean
+        Dim Lines As List(Of String) = FireSheet(Beam(20.0, True), ok, lOut)
 
         ' EN 1993-1-2 : mu0 = Mfi,Ed / Mpl (kappa1 = kappa2 = 1, gM,fi = 1) ; ky,theta du tableau 3.1
         Dim Tky(,) As Double = {{400, 1.0}, {500, 0.78}, {600, 0.47}, {700, 0.23}, {800, 0.11}}
@@ -185,6 +191,19 @@ Public Class SteelCalculationTests
         Assert.Equal(mu0 / ky, SheetValue(Lines, "Γfi,M,max"), 2)
         Assert.True(ok)
         Assert.False(lOut)
+    End Sub
+
+    <Fact>
+    Public Sub Fire_SynthesisKeepsTheWorstCombinationOfAll()
+        ' G + 0.5Q puis G + 0.3Q : la synthèse (et le .a3cr) garde le rapport de la première
+        Dim m As cls_Member = Beam(20.0, True)
+        m.CombinaisonsELF.Add(New cls_Combinaison("FIRE2", "G+0.3Q", Enum_TypeOfG.G, 1, New Double() {1.0, 0.3}, False, Enum_FirePsi.Psi11))
+        Dim ok As Boolean, lOut As Boolean
+        Dim Lines As List(Of String) = FireSheet(m, ok, lOut)
+        Dim Gamma As Double = SheetValue(Lines, "Γfi,M,max")
+        Dim Synthesis As String = LinesA3CR.FindLast(Function(x) x.StartsWith("  GAMMAFIMY "))
+        Assert.EndsWith(", FIRE1)", Synthesis)
+        Assert.Equal(Gamma, SheetValue(New List(Of String) From {Synthesis}, "GAMMAFIMY"), 3)
     End Sub
 
     <Fact>
