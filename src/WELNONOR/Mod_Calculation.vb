@@ -1852,8 +1852,8 @@ Imports Microsoft.VisualBasic.FileIO
                     FireSatisfied = FireSatisfied And CombFireSatisfied
                 End If
             End If
-            ' The synthesis is written once, after the last combination.
-            If I = MyMember.CombinaisonsELF.Count - 1 AndAlso NiveauNDC <> Enum_NiveauDetailNDC.None Then
+            ' The synthesis is written once, after the last checked combination with forces (j_comb).
+            If I = j_comb AndAlso NiveauNDC <> Enum_NiveauDetailNDC.None Then
                 If CombFireSatisfied Or (CombFireSatisfied AndAlso i_ThicknessLoad AndAlso i_val < 15) OrElse (Rule AndAlso i_option = maxval AndAlso i_val > 0.000001) OrElse (i_ThicknessLoad AndAlso i_val < 0.000001) Then
                     If NiveauNDC <> Enum_NiveauDetailNDC.Synthese Then SautePage()
                     AddTitre(2, Bloc("SYNTHESIS"))

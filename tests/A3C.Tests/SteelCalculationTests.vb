@@ -163,6 +163,7 @@ Public Class SteelCalculationTests
         End With
         LoadsCombinationEL(m)
         MyNote = New cls_CalculationSheet("Arial", 1.5F, 3, 3)
+        LinesA3CR.Clear()
         ok = True
         FLS_options(m, s, False, m.Fire, ok, lOut, Enum_NiveauDetailNDC.Detaillee)
         Dim Lines As New List(Of String)
@@ -204,6 +205,19 @@ Public Class SteelCalculationTests
         Dim Synthesis As String = LinesA3CR.FindLast(Function(x) x.StartsWith("  GAMMAFIMY "))
         Assert.EndsWith(", FIRE1)", Synthesis)
         Assert.Equal(Gamma, SheetValue(New List(Of String) From {Synthesis}, "GAMMAFIMY"), 3)
+    End Sub
+
+    <Fact>
+    Public Sub Fire_SynthesisFollowsTheLastCheckedCombination()
+        ' G + 0.5Q cochée, puis G + 0.3Q décochée : la synthèse est écrite après la première
+        Dim m As cls_Member = Beam(20.0, True)
+        m.CombinaisonsELF.Add(New cls_Combinaison("FIRE2", "G+0.3Q", Enum_TypeOfG.G, 1, New Double() {1.0, 0.3}, False, Enum_FirePsi.Psi11))
+        m.CombinaisonsELF(1).IsChecked = False
+        Dim ok As Boolean, lOut As Boolean
+        Dim Lines As List(Of String) = FireSheet(m, ok, lOut)
+        Dim Synthesis As String = LinesA3CR.Find(Function(x) x.StartsWith("  GAMMAFIMY "))
+        Assert.EndsWith(", FIRE1)", Synthesis)
+        Assert.Equal(SheetValue(Lines, "Γfi,M,max"), SheetValue(New List(Of String) From {Synthesis}, "GAMMAFIMY"), 3)
     End Sub
 
     <Fact>
