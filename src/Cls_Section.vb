@@ -2054,12 +2054,13 @@ Public Class cls_Section
 
             End Select
 
-            ' The pen and brushes are disposed once the dimensions are drawn.
+            ' The pen and brush are disposed once the dimensions are drawn.
             Mypen.Dispose()
-            MyBrush.Dispose()
             MyBrush2.Dispose()
 
         End If
+
+        MyBrush.Dispose()
 
         ' Restores the unit index saved at the start.
         indDimensionUnit = iOldDimensionUnit
@@ -3524,8 +3525,8 @@ Public Class cls_Section
             MplEd -= (Ht - 2 * Tf) * Tw * fyw * (Ht / 2)
 
             'Moment de l'arrondi
-            MplEd -= 0.42920367320510344 * Rc ^ 2 * fyw * (Ht - Tf - 0.2233 * Rc)
-            MplEd -= 0.42920367320510344 * Rc ^ 2 * fyw * (Tf + 0.2233 * Rc)
+            MplEd -= 0.42920367320510344 * Rci ^ 2 * fyw * (Ht - Tf - 0.2233 * Rci)
+            MplEd -= 0.42920367320510344 * Rci ^ 2 * fyw * (Tf + 0.2233 * Rci)
 
             'Moment semelle comprimé
             MplEd -= bmin * Tf * fyf * Tf / 2
