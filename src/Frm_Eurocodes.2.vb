@@ -802,6 +802,14 @@ Public Class frm_Eurocodes
 
         Me.chk_CorrectionFactor.Checked = MyECFactors.CorrectionFactor
 
+        Me.cmb_BucklingM.SelectedIndex = MyECFactors.BucklingM
+        Me.cmb_BucklingMN.SelectedIndex = MyECFactors.BucklingMN
+        If Me.cmb_BucklingMN.SelectedIndex = 1 Then
+            Me.cmb_RecommendedValues.SelectedIndex = 0
+        Else
+            Me.cmb_RecommendedValues.SelectedIndex = MyECFactors.RecommendedValues
+        End If
+
         Me.cmb_Mpl.SelectedIndex = MyECFactors.PlasticMoment
         Me.cmb_Local2ndOrder.SelectedIndex = MyECFactors.SecondOrder
     End Sub
@@ -842,7 +850,6 @@ Public Class frm_Eurocodes
                                 ' invalidated, even when its values were already equal.
                                 Call .IsModified()
 
-                                .Gamma = Me.MyGamma
                                 .ECFactors = Me.MyECFactors
                                 'Réinit Num profil NDC (car si combi variable dom bat, décompo NDC ss f)
                                 .indNDCProfile = -1
@@ -878,6 +885,7 @@ Public Class frm_Eurocodes
                                     End If
                                 Next
 
+                                .Gamma = Me.MyGamma
                                 .Gamma.GammaGInf = Me.MyGamma.GammaGInf
                                 .Gamma.GammaGSup = Me.MyGamma.GammaGSup
                                 .Gamma.GammaQ = Me.MyGamma.GammaQ
@@ -899,6 +907,8 @@ Public Class frm_Eurocodes
                     Case Windows.Forms.DialogResult.Cancel
 
                 End Select
+            Else
+                Me.Close()
             End If
         Else
             ' Only a change in one of the fields listed below marks the member modified and
@@ -932,7 +942,6 @@ Public Class frm_Eurocodes
                     .ECFactors.SecondOrder = Me.MyECFactors.SecondOrder) Then
 
                     Call .IsModified()
-                    .Gamma = Me.MyGamma
                     .ECFactors = Me.MyECFactors
                     'Réinit Num profil NDC (car si combi variable dom bat, décompo NDC ss f)
                     .indNDCProfile = -1
@@ -966,6 +975,7 @@ Public Class frm_Eurocodes
                         End If
                     Next
 
+                    .Gamma = Me.MyGamma
                     .Gamma.GammaGInf = Me.MyGamma.GammaGInf
                     .Gamma.GammaGSup = Me.MyGamma.GammaGSup
                     .Gamma.GammaQ = Me.MyGamma.GammaQ
