@@ -88,6 +88,7 @@ Public Class Frm_TableScreen
 
         offset = PX2 + sH1 * 2
         FontProjet = New Font("Arial", 13, FontStyle.Bold)
+        brush3.Dispose()
         brush3 = New SolidBrush(BlueAM)
 
         If Not Task = "" Then
@@ -97,6 +98,12 @@ Public Class Frm_TableScreen
             MyGr.DrawString(Task, FontProjet, brush3, PX1, offset)
         End If
 
+        FontGeneric.Dispose()
+        FontVersion.Dispose()
+        FontProjet.Dispose()
+        OrangeBrush.Dispose()
+        brush2.Dispose()
+        brush3.Dispose()
 
     End Sub
 
@@ -163,6 +170,9 @@ Public Class Frm_TableScreen
         etq_Table.Refresh()
     End Sub
     Private Sub MyBackGWork_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles MyBackGWork.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
         Me.Close()
     End Sub
 
