@@ -291,7 +291,7 @@ Partial Module Mod_Calculation
 
                 Dim Wpa As Double = MySection.Tf * MySection.Bf ^ 2 / 2 + (MySection.Ht - 2 * MySection.Tf) * MySection.Tw ^ 2 / 4 + (4 - PI) * MySection.R() ^ 2 * MySection.Tw / 2 + (3 * PI - 10) * MySection.R() ^ 3 / 3
                 Dim Wpcn, Wpc, Wpsn As Double
-                Dim Wps As Double = 4 * DiamLongBars ^ 2 * PI * 0.25 * (0.5 * MySection.Bf - k2 * 10 ^ -3)
+                Dim Wps As Double = 4 * DiamLongBars ^ 2 * PI * 0.25 * (0.5 * MySection.Bf - k2)
                 ' The concrete modulus is the gross Ht x Bf rectangle minus the steel and the
                 ' bars.
                 Wpc = MySection.Ht * MySection.Bf ^ 2 / 4 - Wpa - Wps
@@ -305,7 +305,7 @@ Partial Module Mod_Calculation
                     Wpan = MySection.Ht * hn ^ 2
                 Else
                     hn = (MyCompositeSection.Ac() * fcd - AreaBarsInHn * (2 * fsd - fcd) + MySection.Tw * (2 * MySection.Tf - MySection.Ht) * (2 * fyd - fcd)) / (2 * MySection.Ht * fcd + 4 * MySection.Tf * (2 * fyd - fcd))
-                    If 0.5 * MySection.Ht - hn < k2 Then
+                    If 0.5 * MySection.Bf - hn < k2 Then
                         AreaBarsInHn = PI / 4 * DiamLongBars ^ 2
                         hn = (MyCompositeSection.Ac() * fcd - AreaBarsInHn * (2 * fsd - fcd) + MySection.Tw * (2 * MySection.Tf - MySection.Ht) * (2 * fyd - fcd)) / (2 * MySection.Ht * fcd + 4 * MySection.Tf * (2 * fyd - fcd))
                     End If
@@ -318,7 +318,7 @@ Partial Module Mod_Calculation
                     Wpsn = 0
                     Wpcn = 0
                 Else
-                    Wpsn = 4 * DiamLongBars ^ 2 * PI * 0.25 * (0.5 * MySection.Bf - k2 * 10 ^ -3)
+                    Wpsn = 4 * DiamLongBars ^ 2 * PI * 0.25 * (0.5 * MySection.Bf - k2)
                     Wpcn = MySection.Ht * hn ^ 2 - Wpan - Wpsn
                 End If
 
