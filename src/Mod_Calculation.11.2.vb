@@ -311,10 +311,10 @@ Partial Module Mod_Calculation
 
                     If MyCS.y0(j - 1) - 0.5 * p > d Then
                         NRd1 = NRd1 + MyCS.Ny(j - 1) * p ^ 2 * (fsd - fcd)
-                        NRd2 = NRd2 - MyCS.Ny(j - 1) * p ^ 2 * (fsd - fcd)
+                        NRd2 = NRd2 - MyCS.Ny(j - 1) * p ^ 2 * fsd
                     Else
                         NRd1 = NRd1 + MyCS.Ny(j - 1) * p * (MyCS.y0(j - 1) + 0.5 * p - (MyCS.Section.Bf / 2 - MyCS.Section.Tw / 2 - MyCS.Section.Rc)) * (fsd - fcd)
-                        NRd2 = NRd2 - MyCS.Ny(j - 1) * p * (MyCS.y0(j - 1) + 0.5 * p - (MyCS.Section.Bf / 2 - MyCS.Section.Tw / 2 - MyCS.Section.Rc)) * (fsd - fcd)
+                        NRd2 = NRd2 - MyCS.Ny(j - 1) * p * (MyCS.y0(j - 1) + 0.5 * p - (MyCS.Section.Bf / 2 - MyCS.Section.Tw / 2 - MyCS.Section.Rc)) * fsd
                     End If
                 End If
 
@@ -394,6 +394,7 @@ Partial Module Mod_Calculation
 
         End If
 
+        nd = NRd1 - NRd2
         ' Next stage: the axis is at the far fillet toe, Bf/2 + Tw/2 + Rc.
         NRd2 = 2 * (MyCS.Section.Bf / 2 + MyCS.Section.Tw / 2 + MyCS.Section.Rc) * MyCS.Section.Tf * (1 - ro) * fyd
         NRd1 = 2 * (MyCS.Section.Bf / 2 - MyCS.Section.Tw / 2 - MyCS.Section.Rc) * MyCS.Section.Tf * (1 - ro) * fyd
@@ -422,9 +423,8 @@ Partial Module Mod_Calculation
 
             dBet = MyCS.Section.Bf / 2 + MyCS.Section.Tw / 2
 
-            nd = NRd1 - NRd2
             MzNVRd1 = 0
-            MzNVRd1 = MzNVRd1 + 2 * (MyCS.Section.Bf ^ 2 / 4 - (MyCS.Section.Bf - 2 * dBet) ^ 2 / 4) * MyCS.Section.Tw * (1 - ro) * fyd
+            MzNVRd1 = MzNVRd1 + 2 * (MyCS.Section.Bf ^ 2 / 4 - (MyCS.Section.Bf - 2 * dBet) ^ 2 / 4) * MyCS.Section.Tf * (1 - ro) * fyd
             MzNVRd1 = MzNVRd1 + (MyCS.Section.Bf / 2 - MyCS.Section.Tw / 2) * (MyCS.Section.Ht - 2 * MyCS.Section.Tf) * fcd * (MyCS.Section.Bf / 4 + MyCS.Section.Tw / 4)
             MzNVRd1 = MzNVRd1 - 0.42920367320510344 * MyCS.Section.Rc ^ 2 * (MyCS.Section.Tw / 2 + 0.223368 * MyCS.Section.Rc) * fcd
 
@@ -448,7 +448,7 @@ Partial Module Mod_Calculation
             NDs1 = NRd1 - NRd2
 
             cc2 = 0
-            cc2 = cc2 + 2 * (MyCS.Section.Bf ^ 2 / 4 - (MyCS.Section.Bf - 2 * d) ^ 2 / 4) * MyCS.Section.Tw * (1 - ro) * fyd
+            cc2 = cc2 + 2 * (MyCS.Section.Bf ^ 2 / 4 - (MyCS.Section.Bf - 2 * d) ^ 2 / 4) * MyCS.Section.Tf * (1 - ro) * fyd
             cc2 = cc2 + (MyCS.Section.Bf / 2 - MyCS.Section.Tw / 2 - MyCS.Section.Rc) * (MyCS.Section.Ht - 2 * MyCS.Section.Tf) * fcd * (MyCS.Section.Bf / 4 + MyCS.Section.Tw / 4 + MyCS.Section.Rc / 2)
 
             For j = 1 To MyCS.nbBars
@@ -499,9 +499,9 @@ Partial Module Mod_Calculation
             NRd2 = NRd2 + 0.8584073464102069 * MyCS.Section.Rc ^ 2 * fyd
             NRd2 = NRd2 + (MyCS.Section.Ht - 2 * MyCS.Section.Tf) * MyCS.Section.Tw * fyd
 
-            ' The concrete area is measured from y1 to the flange edge, less the web and the bars
-            ' on that side.
-            ABet1 = (MyCS.Section.Bf - (y1 - (MyCS.Section.Bf - MyCS.Section.Bf) / 2) - MyCS.Section.Tw) * (MyCS.Section.Ht - 2 * MyCS.Section.Tf)
+            ' The concrete area is measured from y1 to the flange edge, less the bars on that
+            ' side.
+            ABet1 = (MyCS.Section.Bf - (y1 - (MyCS.Section.Bf - MyCS.Section.Bf) / 2)) * (MyCS.Section.Ht - 2 * MyCS.Section.Tf)
             ABet1 = ABet1 - NDs1
             NRd1 = NRd1 + ABet1 * fcd
 
