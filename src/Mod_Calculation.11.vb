@@ -154,9 +154,9 @@ Public Sub FLSPartEncField(MyMember As cls_Member, Myfire As cls_Fire, ByVal I A
             ' the Resistance option.
             If Myfire.Options = Enum_FireDesignOptions.Resistance AndAlso I = i_comb1 Then
 
-                ' Period 30 and non-elongated sections at 60–120 minutes print the 13.5·Bf limit.
-                ' Elongated sections at 60 minutes or more print 10·Bf instead.
-                If period = 30 OrElse ((period = 60 Or period = 90 Or period = 120) AndAlso IhGh2 = False) Then 'Modif4.2.3.1_190217 - Ajout de condition dans le cas de profil allongé
+                ' Period 30, periods above 120 and non-elongated sections at 60–120 minutes print the
+                ' 13.5·Bf limit. Elongated sections at 60 to 120 minutes print 10·Bf instead.
+                If period = 30 OrElse period > 120 OrElse ((period = 60 Or period = 90 Or period = 120) AndAlso IhGh2 = False) Then 'Modif4.2.3.1_190217 - Ajout de condition dans le cas de profil allongé
                     'Modif2_070115 - Ajout de la largeur extènal par rapport à la section constante identifiée plus haut
                     AddLigneNDC(TABW2 & Bloc("MAXILENGTH") & TAB01 & "\Il\i\-\Sq\s\=\T68<= " & Format(Bound_L_F, "0.000") & " m")
                     'Modif4.2.3.1_190217 - Cas de profile allongé, la grandeur de calcul rentre 10 x Ibr
@@ -167,7 +167,7 @@ Public Sub FLSPartEncField(MyMember As cls_Member, Myfire As cls_Fire, ByVal I A
                 End If
                 ' Below 90 minutes the 230 mm minimum applies. For 90 and 120 minutes the 300 mm
                 ' minimum set above is printed.
-                If period < 90 Then
+                If period < 90 OrElse period > 120 Then
                     AddLigneNDC(TABW2 & Bloc("MINIDEPTH") & TAB01 & "\Ih\i\=\T68>= " & Format(HtB01 * 1000, "0.0") & " mm")
                 Else
                     AddLigneNDC(TABW2 & Bloc("MINIDEPTH") & TAB01 & "\Ih\i\=\T68>= " & Format(GhTesth * 1000, "0.0") & " mm")
@@ -175,7 +175,7 @@ Public Sub FLSPartEncField(MyMember As cls_Member, Myfire As cls_Fire, ByVal I A
                 'Modif4.2.3.1_190217 - Modifications sur l'ordre des clauses        
                 AddLigneNDC(TABW2 & Bloc("MAXIDEPTH") & TAB01 & "\Ih\i\=\T68<= " & Format(HtB02 * 1000, "0.0") & " mm")
                 'MODIF4_280915 - Opérateur arrondi of format "0.0 mm"
-                If period < 90 Then
+                If period < 90 OrElse period > 120 Then
                     AddLigneNDC(TABW2 & Bloc("MINIWIDTH") & TAB01 & "\Ib\i\=\T68>= " & Format(BfB01 * 1000, "0.0") & " mm")
                 Else
                     AddLigneNDC(TABW2 & Bloc("MINIWIDTH") & TAB01 & "\Ib\i\=\T68>= " & Format(GhTesth * 1000, "0.0") & " mm")
