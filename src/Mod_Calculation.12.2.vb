@@ -430,7 +430,7 @@ Partial Module Mod_Calculation
         NT += 0.42920367320510344 * mdTs.Section.Rc ^ 2 * (1 - rho) * phy1d
         Nc += mdTs.Section.Rc * mdTs.Section.Tw * (1 - rho) * phy1d
         NT += (mdTs.Section.Ht - 2 * mdTs.Section.Tf - mdTs.Section.Rc) * mdTs.Section.Tw * (1 - rho) * phy1d
-        NT += (mdTs.Trueb * (mdTs.Trueh / 2 + mdTs.Section.Ht / 2 - mdTs.Section.Tf - mdTs.Section.Rc) - (Aa - mdTs.Section.Bf * mdTs.Section.Tf - 0.42920367320510344 * mdTs.Section.Rc ^ 2)) * phy2d
+        NT += (mdTs.Trueb * (mdTs.Trueh / 2 + mdTs.Section.Ht / 2 - mdTs.Section.Tf - mdTs.Section.Rc) - (Aa - mdTs.Section.Bf * mdTs.Section.Tf - 0.42920367320510344 * mdTs.Section.Rc ^ 2 - mdTs.Section.Rc * mdTs.Section.Tw)) * phy2d
 
         For i = 1 To mdTs.nbLayers
             Wr1 = Math.Sqrt(Math.PI) * mdTs.TrueLongDiameter / 2
@@ -960,7 +960,7 @@ Partial Module Mod_Calculation
                         Else
                             NT -= Wr1 * mdTs.Section.Bf * phy1d
                             Nc += Wr1 * mdTs.Section.Bf * phy1d
-                            A_concrete -= Wr1 * mdTs.Section.Bf
+                            A_concrete += (z1 - ((mdTs.Trueh + mdTs.Section.Ht) / 2 - mdTs.Section.Tf)) * mdTs.Section.Bf
                         End If
                         NT -= A_concrete * phy2d
 
@@ -969,7 +969,7 @@ Partial Module Mod_Calculation
                         ElseIf mdTs.z(i) - Math.Sqrt(Math.PI) * mdTs.TrueLongDiameter / 4 >= mdTs.Trueh / 2 + mdTs.Section.Ht / 2 Then
                             NT -= mdTs.Section.Bf * ((mdTs.Trueh + mdTs.Section.Ht) / 2 - (z1 + Wr1)) * phy1d
                             Nc += mdTs.Section.Bf * ((mdTs.Trueh + mdTs.Section.Ht) / 2 - (z1 + Wr1)) * phy1d
-                            NT -= mdTs.Section.Bf * ((mdTs.Trueh + mdTs.Section.Ht) / 2 - (z1 + Wr1)) * phy2d
+                            NT -= (mdTs.Trueb - mdTs.Section.Bf) * ((mdTs.Trueh + mdTs.Section.Ht) / 2 - (z1 + Wr1)) * phy2d
                             If NEd >= NT - Nc Then
                                 zANP = (mdTs.Trueh + mdTs.Section.Ht) / 2 - (NEd + Nc - NT) / ((mdTs.Trueb - mdTs.Section.Bf) * phy2d + 2 * mdTs.Section.Bf * phy1d)
                             End If
