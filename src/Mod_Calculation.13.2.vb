@@ -644,7 +644,7 @@ Partial Module Mod_Calculation
                                 Nwf = Nwf - fitop * (Section.Section.Ht - 2 * Section.Section.Tf) * f2
                                 Nwfref = Nwfref + fitop * (Section.Section.Ht - 2 * Section.Section.Tf) * f2
 
-                                yw = (Section.Trueb - Section.Ny(i - 1) * fitop - Section.Section.Ht) * fitop
+                                yw = (Section.Trueh - Section.Ny(i - 1) * fitop - Section.Section.Ht) * fitop
 
                                 Nwf = Nwf - yw * f1
                             End If
@@ -1033,7 +1033,7 @@ Partial Module Mod_Calculation
                                 yw = yw - 2 * AbwN1
                                 Nwf = Nwf - yw * f1
                             Else
-                                yw = Section.Trueb * fitop
+                                yw = Section.Trueh * fitop
                                 yw = yw - Section.Ny(i - 1) * fitop ^ 2
                                 yw = yw - 2 * fitop * Section.Section.Tf
                                 Nwf = Nwf - yw * f1
@@ -1097,11 +1097,11 @@ Partial Module Mod_Calculation
                                 yw = yw - 2 * AbwN1
                                 Nwf = Nwf - yw * f1
                             Else
-                                yw = yw - 2 * Section.Section.Tf * ((Section.Trueb + Section.Section.Bf) / 2 - zref)
+                                yw = Section.Trueh * fitop - Section.Ny(i - 1) * fitop ^ 2 - 2 * Section.Section.Tf * ((Section.Trueb + Section.Section.Bf) / 2 - zref)
                                 Nwf = Nwf - yw * f1
                             End If
                             If NEd >= Nwf - Nwfref Then
-                                yANP = Section.Trueb / 2 + Section.Section.Tw / 2 - (NEd + Nwfref - Nwf) / ((Section.Trueh - 2 * Section.Section.Tf - Section.Ny(i - 1) * fitop) * f1 + 4 * Section.Section.Tf * (1 - Ratio) * f2 + 2 * Section.Ny(i - 1) * fitop * fsd)
+                                yANP = Section.Trueb / 2 + Section.Section.Bf / 2 - (NEd + Nwfref - Nwf) / ((Section.Trueh - 2 * Section.Section.Tf - Section.Ny(i - 1) * fitop) * f1 + 4 * Section.Section.Tf * (1 - Ratio) * f2 + 2 * Section.Ny(i - 1) * fitop * fsd)
                             End If
                         End If
                     End If
@@ -1190,7 +1190,7 @@ Partial Module Mod_Calculation
                     If zref < (Section.Trueb + Section.Section.Bf) / 2 Then
                         'NNa dans la semelle inferieur
                         Nwf = Nwf + 2 * (Section.Trueb / 2 + Section.Section.Bf / 2 - zref) * Section.Section.Tf * (1 - Ratio) * f2
-                        Nwfref = Nwfref + 2 * zref * Section.Section.Tf * (1 - Ratio) * f2 + (A1 - 2 * Section.Section.Bf * Section.Section.Tf) * f2
+                        Nwfref = Nwfref + 2 * (zref - (Section.Trueb - Section.Section.Bf) / 2) * Section.Section.Tf * (1 - Ratio) * f2 + (A1 - 2 * Section.Section.Bf * Section.Section.Tf) * f2
                         yw = Section.Trueh * (Section.Trueb - zref) - 2 * (Section.Trueb / 2 + Section.Section.Bf / 2 - zref) * Section.Section.Tf
                     Else
                         Nwfref = Nwfref + 2 * Section.Section.Bf * Section.Section.Tf * (1 - Ratio) * f2 + (A1 - 2 * Section.Section.Bf * Section.Section.Tf) * f2
@@ -1214,7 +1214,7 @@ Partial Module Mod_Calculation
 
                             If NEd >= Nwf - Nwfref Then
                                 yANP = zref + fitop - (NEd + Nwfref - Nwf) / ((Section.Trueh - Section.Ny(i - 1) * fitop) * f1 + 2 * Section.Ny(i - 1) * fitop * fsd)
-                            ElseIf i = Section.nbBars - 1 Then
+                            ElseIf i = Section.nbBars Then
                                 Nwf = Nwf - Section.Trueh * (Section.Trueb - (zref + fitop)) * f1
                                 If NEd >= Nwf - Nwfref Then
                                     yANP = Section.Trueb - (NEd + Nwfref - Nwf) / (Section.Trueh * f1)
@@ -1225,7 +1225,7 @@ Partial Module Mod_Calculation
                             Nwf = Nwf - fitop * (Section.Trueh - Section.Ny(i - 1) * fitop) * f1
                             If NEd >= Nwf - Nwfref Then
                                 yANP = zref + fitop - (NEd + Nwfref - Nwf) / ((Section.Trueh - Section.Ny(i - 1) * fitop) * f1 + 2 * Section.Ny(i - 1) * fitop * fsd)
-                            ElseIf i = Section.nbBars - 1 Then
+                            ElseIf i = Section.nbBars Then
                                 Nwf = Nwf - Section.Trueh * (Section.Trueb - (zref + fitop)) * f1
                                 If NEd >= Nwf - Nwfref Then
                                     yANP = Section.Trueb - (NEd + Nwfref - Nwf) / (Section.Trueh * f1)
