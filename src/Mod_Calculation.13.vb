@@ -123,7 +123,7 @@ Partial Module Mod_Calculation
             NfiplRd_f = 2 * symase.Bf * symase.Tf * fy_teta / GammaMfi_steel
 
             'inertia of the flanges for yy axis
-            EIfi_f = Ea_teta * symase.Bf * symase.Tf ^ 3 / 6
+            EIfi_f = Ea_teta * (symase.Bf * symase.Tf ^ 3 / 6 + 0.5 * symase.Bf * symase.Tf * (symase.Ht - symase.Tf) ^ 2)
 
             'web
             hw = HwReduction(period)
