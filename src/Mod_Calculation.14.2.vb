@@ -63,8 +63,8 @@ Partial Module Mod_Calculation
             ' notation.
             Dim alpha_y As Double = 0.34
             Dim alpha_z As Double = 0.49
-            ' 1 means no reduction. chi is declared outside the combination loop and is replaced
-            ' only when the slenderness exceeds 0.2.
+            ' 1 means no reduction. chi is reset to 1 for each combination and is replaced only
+            ' when the slenderness exceeds 0.2.
             Dim chi_y As Double = 1
             Dim chi_z As Double = 1
 
@@ -856,6 +856,8 @@ Partial Module Mod_Calculation
                         '------------------------------------------------------
 
                         ' Calcul chi_y
+                        chi_y = 1
+                        chi_z = 1
                         If lambda_y > 0.2 Then
                             ' Example: λ = 0.632 and α = 0.34 give φ = 0.5 × (1 + 0.34 × 0.432 +
                             ' 0.399) = 0.773 and χ = 1 / (0.773 + sqrt(0.598 - 0.399)) = 0.821.
@@ -904,8 +906,7 @@ Partial Module Mod_Calculation
                                 If lLambdaOK Then
                                     ' lAu2ndOrdre is set once any combination reaches the
                                     ' buckling-with-bending check. The summary shows the
-                                    ' interaction and buckling-with-bending results only when it
-                                    ' is set.
+                                    ' buckling-with-bending results only when it is set.
                                     lAu2ndOrdre = True
 
                                     '----------------------------------------------------------------------
@@ -1974,9 +1975,9 @@ Partial Module Mod_Calculation
 
                     SauteLigne()
                     AddLigneNDC(TABW2 & Bloc("INTERACTIONMNV") & " :")
-                    ' The section interaction results are summarised only when lAu2ndOrdre is set.
-                    ' Otherwise the "M = 0" message is printed.
-                    If lAu2ndOrdre Then
+                    ' The section interaction results are summarised only when some combination
+                    ' carries a moment. Otherwise the "M = 0" message is printed.
+                    If lMy_UnstablePlus OrElse lMz_UnstablePlus Then
                         If lGammaNVzVySatistifed Then
 
                             If lMy_UnstablePlus Then
@@ -2035,7 +2036,7 @@ Partial Module Mod_Calculation
                         Else
                             AddLigneNDC("\T20 " & Bloc("UNSTABLE"))
                         End If
-                    ElseIf lAu2ndOrdre Then
+                    ElseIf lAu2ndOrdre OrElse Not lGammaNVzVySatistifed Then
 
                         If lGammaNVzVySatistifed Then
                             If lMy_UnstablePlus Then
