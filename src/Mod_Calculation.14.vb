@@ -304,7 +304,11 @@ Partial Module Mod_Calculation
                 ' Linear interpolation between the two ring centres. Example: with Δr = 0.0046875
                 ' and a target of 0.145, (0.145 − 0.1429688)/0.0046875 = 0.433, so Temp = T1(1) +
                 ' 0.433·(T1(0) − T1(1)).
-                Temp = T_sup + (T_inf - T_sup) * (r_T1min - r_B1 - r_sup) / (r_inf - r_sup)
+                If i < Maille_r.GetUpperBound(0) Then
+                    Temp = T_sup + (T_inf - T_sup) * (r_T1min - r_B1 - r_sup) / (r_inf - r_sup)
+                Else
+                    Temp = T1(Maille_r.GetUpperBound(0))
+                End If
             Else
                 ' The flange point lies inside r_B1, deeper than the mesh reaches, so the
                 ' innermost ring temperature is used.
@@ -373,7 +377,13 @@ Partial Module Mod_Calculation
             r_inf = r_sup
             T1_inf = T1_sup
         Next
-        r_pelage = r_sup + (r_inf - r_sup) * (T_pelage - T1_sup) / (T1_inf - T1_sup)
+        If i < Maille_r.GetUpperBound(0) Then
+            r_pelage = r_sup + (r_inf - r_sup) * (T_pelage - T1_sup) / (T1_inf - T1_sup)
+        ElseIf T1(0) < T_pelage Then
+            r_pelage = Rayon_f
+        Else
+            r_pelage = 0.0
+        End If
         ep_n = Rayon_f - r_pelage
         Calcul_ep_neglige = ep_n
     End Function
