@@ -675,17 +675,17 @@ Partial Module Mod_Calculation
                                     Mod_CalculationSheet.AddLigneNDC("\TW2\T60\I\Sa\s\i\-M\=\T68 = " & Mod_Tools.GetStringInUnit(Alpha_M, Enum_TypeOfVariable.None, False))
                                     Mod_CalculationSheet.AddLigneNDC(TABW2 & Bloc("PLASTICMOMENT") & "\T60\IM\i\-fi,y,pl,Rd\=\T68 = " & Mod_Tools.GetStringInUnit(M_fi_y_pl_Rd * 0.001, Enum_TypeOfVariable.Moment, True))
                                     Mod_CalculationSheet.AddLigneNDC("\TW2\T60\IM\i\-fi,y,N,Rd\=\T68 = " & Mod_Tools.GetStringInUnit(M_fi_y_N_Rd * 0.001, Enum_TypeOfVariable.Moment, True))
-                                    ' The wording is picked by comparing Gamma_y_MN with 1, while
-                                    ' the value printed beside it is Alpha_M. The failing case is
+                                    ' The wording is picked by comparing Gamma_y_MN with 1, and
+                                    ' that limit is the value printed beside it. The failing case is
                                     ' wrapped in the \G and \g markers, like other highlighted
                                     ' results.
                                     txt_crit_y = " = " & Mod_Tools.GetStringInUnit(Gamma_y_MN, Enum_TypeOfVariable.None, False)
                                     If Gamma_y_MN < 1 Then
-                                        txt_crit_y = txt_crit_y & " < " & Mod_Tools.GetStringInUnit(Alpha_M, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("SATISFIED") & "\i"
+                                        txt_crit_y = txt_crit_y & " < " & Mod_Tools.GetStringInUnit(1.0, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("SATISFIED") & "\i"
                                     ElseIf Gamma_y_MN = 1 Then
-                                        txt_crit_y = txt_crit_y & " = " & Mod_Tools.GetStringInUnit(Alpha_M, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("SATISFIED") & "\i"
+                                        txt_crit_y = txt_crit_y & " = " & Mod_Tools.GetStringInUnit(1.0, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("SATISFIED") & "\i"
                                     Else
-                                        txt_crit_y = "\G" & txt_crit_y & "\g > " & Mod_Tools.GetStringInUnit(Alpha_M, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("NOSATISFIED") & "\i"
+                                        txt_crit_y = "\G" & txt_crit_y & "\g > " & Mod_Tools.GetStringInUnit(1.0, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("NOSATISFIED") & "\i"
                                     End If
                                     Mod_CalculationSheet.AddLigneNDC(TABW2 & Bloc("CRITERION") & "\T60\SG\s\-fi,y,MN\=\T68" & txt_crit_y)
                                     ' NRd_fi_y_ecc is printed after the cap by the pure buckling
@@ -727,14 +727,14 @@ Partial Module Mod_Calculation
                                     Mod_CalculationSheet.AddLigneNDC(TABW2 & Bloc("PLASTICMOMENT") & "\T60\IM\i\-fi,z,pl,Rd\=\T68 = " & Mod_Tools.GetStringInUnit(M_fi_z_pl_Rd * 0.001, Enum_TypeOfVariable.Moment, True))
                                     Mod_CalculationSheet.AddLigneNDC("\TW2\T60\IM\i\-fi,z,N,Rd\=\T68 = " & Mod_Tools.GetStringInUnit(M_fi_z_N_Rd * 0.001, Enum_TypeOfVariable.Moment, True))
                                     ' Same wording rule as for y: the comparison with 1 chooses
-                                    ' the text, and Alpha_M is the value printed.
+                                    ' the text, and 1 is the value printed.
                                     txt_crit_z = " = " & Mod_Tools.GetStringInUnit(Gamma_z_MN, Enum_TypeOfVariable.None, False)
                                     If Gamma_z_MN < 1 Then
-                                        txt_crit_z = txt_crit_z & " < " & Mod_Tools.GetStringInUnit(Alpha_M, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("SATISFIED") & "\i"
+                                        txt_crit_z = txt_crit_z & " < " & Mod_Tools.GetStringInUnit(1.0, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("SATISFIED") & "\i"
                                     ElseIf Gamma_z_MN = 1 Then
-                                        txt_crit_z = txt_crit_z & " = " & Mod_Tools.GetStringInUnit(Alpha_M, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("SATISFIED") & "\i"
+                                        txt_crit_z = txt_crit_z & " = " & Mod_Tools.GetStringInUnit(1.0, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("SATISFIED") & "\i"
                                     Else
-                                        txt_crit_z = "\G" & txt_crit_z & "\g > " & Mod_Tools.GetStringInUnit(Alpha_M, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("NOSATISFIED") & "\i"
+                                        txt_crit_z = "\G" & txt_crit_z & "\g > " & Mod_Tools.GetStringInUnit(1.0, Enum_TypeOfVariable.None, False) & "  => \I" & Bloc("NOSATISFIED") & "\i"
                                     End If
                                     Mod_CalculationSheet.AddLigneNDC(TABW2 & Bloc("CRITERION") & "\T60\SG\s\-fi,z,MN\=\T68" & txt_crit_z)
                                     Mod_CalculationSheet.AddLigneNDC(TABW2 & Bloc("BUCKLINGECC") & "\T60\IN\i\-fi,z,Rd,\Sd\s\=\T68 = " & Mod_Tools.GetStringInUnit(NRd_fi_z_ecc * 0.001, Enum_TypeOfVariable.Force, True))
