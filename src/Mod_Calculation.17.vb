@@ -835,18 +835,17 @@ Partial Module Mod_Calculation
                 ' Remaining force using MyCompoSection.Ac.
                 Aa_partiecomprimee = NRd_pl - Alpha_2_Aac_3 - (MyCompoSection.Ac - Ac_Beton_0) * fcd_theta
 
-                ' Here the limits move as in the near-side bands, not as in the other far-side
-                ' bands.
+                ' Limits move as in the other far-side bands.
                 If NfiEd >= Alpha_2_Aac_3 - Aa_partiecomprimee Then
-                    y_SemelleInf_NP = yANP
-                Else
                     y_AamePlast = yANP
+                Else
+                    y_SemelleInf_NP = yANP
                 End If
 
             Loop
 
             ' Moment from the concrete segment alone, using the same sector-and-triangle centroid
-            ' construction. yANP is returned as found, without reflection.
+            ' construction. yANP is then reflected about Dext.
             X_alpha_ANP = beta_NP * (MyCompoSection.Dext_BetonCirculaire) ^ 2 / 4
             ' Sector centroid at the final angle.
             y_BetonC_0 = (MyCompoSection.Dext_BetonCirculaire) / 2 - 2 * ((MyCompoSection.Dext_BetonCirculaire) / 2) / (3 * beta_NP) * Sin(beta_NP) + MyCompoSection.CHS_Exterior.t
@@ -860,6 +859,8 @@ Partial Module Mod_Calculation
 
             'Calcul du moment rsistant plastique
             MNVfiRd = (X_alpha_ANP - Ic) * fcd_theta * (MyCompoSection.Dext / 2 - y_Compo_NP)
+            ' Reflect about Dext.
+            yANP = MyCompoSection.Dext - yANP
 
             'Remise  l'tat initial
             MyCompoSection.CHS_Exterior.t = ep_500_save
