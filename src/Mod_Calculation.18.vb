@@ -132,9 +132,9 @@ Partial Module Mod_Calculation
         As_beton = MyCompositeSection.Ac() - Math.PI * (Rayon_c ^ 2 - Rayon_int ^ 2)
 
         Dim NplRdfi As Double
-        ' Full plastic axial resistance: each material's area times its fire strength, divided
-        ' once more by its partial factor, summed over profile, concrete and bars.
-        NplRdfi = As_steel * Fa_theta / Gamma_M0fi + As_beton * Fc_theta / Gamma_c_fi + A_reinforcing_bars * Fs_theta / Gamma_ssfi
+        ' Full plastic axial resistance: each material's area times its fire design strength,
+        ' summed over profile, concrete and bars.
+        NplRdfi = As_steel * Fa_theta + As_beton * Fc_theta + A_reinforcing_bars * Fs_theta
 
         ' 3. Classification of a section and sign of the axial strength N
         If Math.Abs(NfiEd) >= NplRdfi Then
@@ -224,7 +224,8 @@ Partial Module Mod_Calculation
             ' Stops when Npy_c − NssTen matches NfiEd within IsEqual, compared directly for zero
             ' load and as a ratio of 1 otherwise. If the boundary values already match, the body
             ' never runs and zANP stays at ubInitial.
-            While (IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))
+            ' It also stops once the midpoint of the bracket equals one of its ends.
+            While ((IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))) AndAlso (ubDepart + ubInitial) / 2 <> ubDepart AndAlso (ubDepart + ubInitial) / 2 <> ubInitial
 
                 ' Midpoint of the bracket [ubDepart, ubInitial]. With Dext_c = 360 and Htotal =
                 ' 300 the first trial is (−180 − 150)/2 = −165.
@@ -305,7 +306,7 @@ Partial Module Mod_Calculation
                 ubInitial = ubDepart + MyCompositeSection.Section.Tf
                 zANP = ubInitial
 
-                While (IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))
+                While ((IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))) AndAlso (ubDepart + ubInitial) / 2 <> ubDepart AndAlso (ubDepart + ubInitial) / 2 <> ubInitial
                     ' Searching the interval of attach
                     zANP = (ubDepart + ubInitial) / 2
                     gama = Math.Acos(Math.Abs(zANP) / diam_c * 2)
@@ -387,7 +388,7 @@ Partial Module Mod_Calculation
 
                         zANP = ubInitial
 
-                        While (IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))
+                        While ((IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))) AndAlso (ubDepart + ubInitial) / 2 <> ubDepart AndAlso (ubDepart + ubInitial) / 2 <> ubInitial
                             ' Searching the interval of attach
                             zANP = (ubDepart + ubInitial) / 2
                             gama = Math.Acos(Math.Abs(zANP) / diam_c * 2)
@@ -503,7 +504,7 @@ Partial Module Mod_Calculation
                     ubInitial = 0
                     zANP = ubInitial
 
-                    While (IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))
+                    While ((IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))) AndAlso (ubDepart + ubInitial) / 2 <> ubDepart AndAlso (ubDepart + ubInitial) / 2 <> ubInitial
                         ' Searching the interval of attach
                         zANP = (ubDepart + ubInitial) / 2
                         gama = Math.Acos(Math.Abs(zANP) / diam_c * 2)
@@ -589,7 +590,7 @@ Partial Module Mod_Calculation
             ubInitial = 0
             zANP = ubInitial
 
-            While (IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))
+            While ((IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))) AndAlso (ubDepart + ubInitial) / 2 <> ubDepart AndAlso (ubDepart + ubInitial) / 2 <> ubInitial
                 ' Searching the interval of attach
                 zANP = (ubDepart + ubInitial) / 2
 
@@ -660,7 +661,7 @@ Partial Module Mod_Calculation
                     ubInitial = ubDepart + MyRc
                     zANP = ubInitial
 
-                    While (IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))
+                    While ((IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))) AndAlso (ubDepart + ubInitial) / 2 <> ubDepart AndAlso (ubDepart + ubInitial) / 2 <> ubInitial
                         ' Searching the interval of attach
                         zANP = (ubDepart + ubInitial) / 2
 
@@ -745,7 +746,7 @@ Partial Module Mod_Calculation
                 ubInitial = ubDepart + MyCompositeSection.Section.Tf
                 zANP = ubInitial
 
-                While (IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))
+                While ((IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))) AndAlso (ubDepart + ubInitial) / 2 <> ubDepart AndAlso (ubDepart + ubInitial) / 2 <> ubInitial
                     ' Searching the interval of attach
                     zANP = (ubDepart + ubInitial) / 2
 
@@ -776,11 +777,10 @@ Partial Module Mod_Calculation
                 MNVfiRd = T_ten * Fa_theta * (Dext_c - 2 * zcT)
                 MNVfiRd = MNVfiRd + 2 * zGs_MyReinforcingBars2 * Fs_theta
 
-                ' The sector area and the first part of the centroid take their diameter from
-                ' Dext_BetonCirculaire(); the other terms use diam_c.
-                As_c_steel_ten = gama * (MyCompositeSection.Dext_BetonCirculaire() ^ 2) / 4
+                ' The sector area and the centroid terms all use diam_c.
+                As_c_steel_ten = gama * (diam_c ^ 2) / 4
 
-                yG_A_after = (MyCompositeSection.Dext_BetonCirculaire() / 2) - ((2 * (diam_c / 2)) / (3 * gama)) * Math.Sin(gama)
+                yG_A_after = (diam_c / 2) - ((2 * (diam_c / 2)) / (3 * gama)) * Math.Sin(gama)
                 yG_Sy_after = (diam_c ^ 2 / 4) * Math.Cos(gama) * Math.Sin(gama)
                 yG_Sz_after = (diam_c / 2) * (1 - (Math.Cos(gama) * 2 / 3))
 
@@ -805,21 +805,19 @@ Partial Module Mod_Calculation
             ubInitial = -MyCompositeSection.Section.Htotal / 2
             zANP = ubInitial
 
-            While (IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))
+            While ((IsEqual(NfiEd, 0) AndAlso Not IsEqual(Npy_c, NssTen)) OrElse (Not IsEqual(NfiEd, 0) AndAlso Not IsEqual((Npy_c - NssTen) / NfiEd, 1))) AndAlso (ubDepart + ubInitial) / 2 <> ubDepart AndAlso (ubDepart + ubInitial) / 2 <> ubInitial
                 ' Searching the interval of attach
                 zANP = (ubDepart + ubInitial) / 2
 
                 MyCompositeSection.Calculer_AsTen_z(zANP, VectorZp, AsTen2, zGs_steel2, zGs_MyReinforcingBars2)
 
                 Npy_c = AsTen2 * Fs_theta
-                ' The angle here divides by Dext_BetonCirculaire(), while the segment area on the
-                ' next line uses diam_c.
-                gama = Math.Acos(Math.Abs(zANP) / MyCompositeSection.Dext_BetonCirculaire() * 2)
+                ' The angle here and the segment area on the next line both use diam_c.
+                gama = Math.Acos(Math.Abs(zANP) / diam_c * 2)
                 Ac_steel = 2 * ((gama / (2 * Math.PI)) * Math.PI * (diam_c ^ 2) / 4 - (diam_c * Math.Abs(zANP) * Math.Sin(gama)) / 4)
 
-                ' Npy_c is overwritten with only the concrete force; the bar force from the
-                ' previous line is dropped.
-                Npy_c = (Ac_steel - AsTen2) * Fc_theta
+                ' The concrete force is added to the bar force from the line above.
+                Npy_c = Npy_c + (Ac_steel - AsTen2) * Fc_theta
                 NssTen = NplRdfi - Npy_c - (As_beton - (Ac_steel - AsTen2)) * Fc_theta
 
                 If NfiEd >= Npy_c - NssTen Then
