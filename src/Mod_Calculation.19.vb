@@ -101,7 +101,7 @@ Partial Module Mod_Calculation
 
         ' NRdpl is the squash load of profile, reduced core concrete and all bars; it bounds every
         ' equilibrium value tested below.
-        NRdpl = Aa * fyfia / Gamma_a + Aire_max * fcfir / Gamma_c + As_i * fyfis / Gamma_s
+        NRdpl = Aa * fyfia + Aire_max * fcfir + As_i * fyfis
 
         ' At or above the squash load no neutral axis exists, so both outputs are returned as 0.
         If Math.Abs(NfiEd) >= NRdpl Then
@@ -175,7 +175,9 @@ Partial Module Mod_Calculation
             While (IsEqual(NfiEd, 0.0) AndAlso Not IsEqual(NRd_bis, A_delta)) OrElse (Not IsEqual(NfiEd, 0.0) AndAlso Not IsEqual((NRd_bis - A_delta) / NfiEd, 1.0))
                 ' Each pass halves [y1, y2] and recomputes the segment and bar terms at the
                 ' midpoint exactly as in the zone test, so the comparison stays consistent.
+                ' The search stops once the bounds can no longer be split.
                 yANP = (y1 + y2) / 2
+                If yANP = y1 OrElse yANP = y2 Then Exit While
 
                 TETA = Math.Acos(Math.Abs(yANP) / D_ref * 2)
                 A_balayage = 2 * (TETA / (2 * Math.PI) * Math.PI * D_ref ^ 2 / 4 - D_ref * Math.Abs(yANP) * Math.Sin(TETA) / 4)
@@ -244,6 +246,7 @@ Partial Module Mod_Calculation
             yANP = y2
             While (IsEqual(NfiEd, 0.0) AndAlso Not IsEqual(NRd_bis, A_delta)) OrElse (Not IsEqual(NfiEd, 0.0) AndAlso Not IsEqual((NRd_bis - A_delta) / NfiEd, 1.0))
                 yANP = (y1 + y2) / 2
+                If yANP = y1 OrElse yANP = y2 Then Exit While
                 Ad_1 = 2 * (My_CompSection.Section.Bf / 2 + yANP) * My_CompSection.Section.Tf
                 A_delta = Ad_1 * fyfia * (1 - rho)
                 My_CompSection.Calculer_AsTen_y(yANP, list, myAreaSteel, myYbar_Steel, MyArea_rs)
@@ -304,6 +307,7 @@ Partial Module Mod_Calculation
                 yANP = y2
                 While (IsEqual(NfiEd, 0.0) AndAlso Not IsEqual(NRd_bis, A_delta)) OrElse (Not IsEqual(NfiEd, 0.0) AndAlso Not IsEqual((NRd_bis - A_delta) / NfiEd, 1.0))
                     yANP = (y1 + y2) / 2
+                    If yANP = y1 OrElse yANP = y2 Then Exit While
                     ' TETA_RA grows from 0 at the fillet start to π/2 at the web face. At π/2,
                     ' A_RA equals the full fillet value above; at 0 it is zero.
                     TETA_RA = Math.Asin((My_CompSection.Section.Tw / 2 + r0 + yANP) / r0)
@@ -373,6 +377,7 @@ Partial Module Mod_Calculation
             yANP = y2
             While (IsEqual(NfiEd, 0.0) AndAlso Not IsEqual(NRd_bis, A_delta)) OrElse (Not IsEqual(NfiEd, 0.0) AndAlso Not IsEqual((NRd_bis - A_delta) / NfiEd, 1.0))
                 yANP = (y1 + y2) / 2
+                If yANP = y1 OrElse yANP = y2 Then Exit While
                 ' Web, flange and fillet terms are recomputed with each midpoint, but A_RA stays
                 ' full because the axis is past the fillets.
                 A_ME = (My_CompSection.Section.Tw / 2 + yANP) * My_CompSection.Section.Hw()
@@ -440,6 +445,7 @@ Partial Module Mod_Calculation
             ' the opposite of the first search.
             While (IsEqual(NfiEd, 0.0) AndAlso Not IsEqual(NRd_bis, A_delta)) OrElse (Not IsEqual(NfiEd, 0.0) AndAlso Not IsEqual((NRd_bis - A_delta) / NfiEd, 1.0))
                 yANP = (y1 + y2) / 2
+                If yANP = y1 OrElse yANP = y2 Then Exit While
                 My_CompSection.Calculer_AsTen_y(yANP, list, MyAreaSteel_w, myyBar_Steel_w, MyArea_rs_w)
                 NRd_bis = MyAreaSteel_w * fyfis
                 A_ME = (My_CompSection.Section.Tw / 2 + yANP) * My_CompSection.Section.Hw()
@@ -500,6 +506,7 @@ Partial Module Mod_Calculation
                 yANP = y2
                 While (IsEqual(NfiEd, 0.0) AndAlso Not IsEqual(NRd_bis, A_delta)) OrElse (Not IsEqual(NfiEd, 0.0) AndAlso Not IsEqual((NRd_bis - A_delta) / NfiEd, 1.0))
                     yANP = (y1 + y2) / 2
+                    If yANP = y1 OrElse yANP = y2 Then Exit While
                     TETA_RA = Math.Asin((My_CompSection.Section.Tw / 2 + r0 + yANP) / r0)
                     A_RA = 2 * (r0 ^ 2) * (Math.Sin(TETA_RA) - 0.5 * Math.Sin(TETA_RA) * Math.Cos(TETA_RA) - 0.5 * TETA_RA)
                     Ad_1 = 2 * (My_CompSection.Section.Bf / 2 + yANP) * My_CompSection.Section.Tf
@@ -559,6 +566,7 @@ Partial Module Mod_Calculation
             yANP = y2
             While (IsEqual(NfiEd, 0.0) AndAlso Not IsEqual(NRd_bis, A_delta)) OrElse (Not IsEqual(NfiEd, 0.0) AndAlso Not IsEqual((NRd_bis - A_delta) / NfiEd, 1.0))
                 yANP = (y1 + y2) / 2
+                If yANP = y1 OrElse yANP = y2 Then Exit While
                 Ad_1 = 2 * (My_CompSection.Section.Bf / 2 + yANP) * My_CompSection.Section.Tf
                 NRd_bis = Ad_1 * fyfia * (1 - rho)
                 My_CompSection.Calculer_AsTen_y(yANP, list, MyAreaSteel_w, myyBar_Steel_w, MyArea_rs_w)
@@ -604,6 +612,7 @@ Partial Module Mod_Calculation
 
             While (IsEqual(NfiEd, 0.0) AndAlso Not IsEqual(NRd_bis, A_delta)) OrElse (Not IsEqual(NfiEd, 0.0) AndAlso Not IsEqual((NRd_bis - A_delta) / NfiEd, 1.0))
                 yANP = (y1 + y2) / 2
+                If yANP = y1 OrElse yANP = y2 Then Exit While
                 My_CompSection.Calculer_AsTen_y(yANP, list, MyAreaSteel_w, myyBar_Steel_w, MyArea_rs_w)
 
                 NRd_bis = MyAreaSteel_w * fyfis
