@@ -184,12 +184,11 @@ Partial Module Mod_Calculation
 
                 If NzPm > MyEncasedSection.Section.Ht - MyEncasedSection.Section.Tf - MyEncasedSection.Section.Rc Then
                     Beep()
-                Else
-                    NWpaRd += (0.42920367320510344 * MyEncasedSection.Section.Rc ^ 2 * (1 - Rho) * fyd)
-                    NWpaRd += ((MyEncasedSection.Section.Ht - MyEncasedSection.Section.Tf - NzPm) * MyEncasedSection.Section.Tw * (1 - Rho) * fyd)
-                    NEtfRd += (0.42920367320510344 * MyEncasedSection.Section.Rc ^ 2 * (1 - Rho) * fyd)
-                    NEtfRd += ((NzPm - MyEncasedSection.Section.Tf) * MyEncasedSection.Section.Tw * (1 - Rho) * fyd)
                 End If
+                NWpaRd += (0.42920367320510344 * MyEncasedSection.Section.Rc ^ 2 * (1 - Rho) * fyd)
+                NWpaRd += ((MyEncasedSection.Section.Ht - MyEncasedSection.Section.Tf - NzPm) * MyEncasedSection.Section.Tw * (1 - Rho) * fyd)
+                NEtfRd += (0.42920367320510344 * MyEncasedSection.Section.Rc ^ 2 * (1 - Rho) * fyd)
+                NEtfRd += ((NzPm - MyEncasedSection.Section.Tf) * MyEncasedSection.Section.Tw * (1 - Rho) * fyd)
 
                 Dim Acb As Double
                 ' Concrete above NzPm less the bars there, because the bar forces were already
