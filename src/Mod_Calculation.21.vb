@@ -304,10 +304,10 @@ Partial Module Mod_Calculation
                 If Cmpd.y0(j - 1) + h1 / 2 > d1g Then
                     If Cmpd.y0(j - 1) - h1 / 2 > d1g Then
                         NRd1 = NRd1 + Cmpd.Ny(j - 1) * (Ny1 ^ 2) * (fsd - k)
-                        Ar2 = Ar2 - Cmpd.Ny(j - 1) * (Ny1 ^ 2) * (fsd - k)
+                        Ar2 = Ar2 - Cmpd.Ny(j - 1) * (Ny1 ^ 2) * fsd
                     Else
                         NRd1 = NRd1 + Cmpd.Ny(j - 1) * Ny1 * (Cmpd.y0(j - 1) + h1 / 2 - (Cmpd.Section.Bf / 2 - Cmpd.Section.Tw / 2 - Cmpd.Section.Rc)) * (fsd - k)
-                        Ar2 = Ar2 - Cmpd.Ny(j - 1) * Ny1 * (Cmpd.y0(j - 1) + h1 / 2 - (Cmpd.Section.Bf / 2 - Cmpd.Section.Tw / 2 - Cmpd.Section.Rc)) * (fsd - k)
+                        Ar2 = Ar2 - Cmpd.Ny(j - 1) * Ny1 * (Cmpd.y0(j - 1) + h1 / 2 - (Cmpd.Section.Bf / 2 - Cmpd.Section.Tw / 2 - Cmpd.Section.Rc)) * fsd
                     End If
                 End If
             Next
@@ -403,8 +403,7 @@ Partial Module Mod_Calculation
             NUd = NRd1 - Ar2
             MzNVRd1 = 0
             MzNVRd1 = MzNVRd1 + 2 * ((Cmpd.Section.Bf ^ 2) / 4 - (Cmpd.Section.Bf - 2 * d1) ^ 2 / 4) * Cmpd.Section.Tf * (1 - TauEd) * An
-            MzNVRd1 = MzNVRd1 + (Cmpd.Section.Bf / 2 - Cmpd.Section.Tw / 2) * (Cmpd.Section.Ht - 2 * Cmpd.Section.Tf) * k * (Cmpd.Section.Bf / 4 + Cmpd.Section.Tw / 4)
-            MzNVRd1 = MzNVRd1 - (4 - Math.PI) / 2 * (Cmpd.Section.Rc ^ 2) * (Cmpd.Section.Tw / 2 + 0.223368 * Cmpd.Section.Rc) * k
+            MzNVRd1 = MzNVRd1 + (Cmpd.Section.Bf / 2 - Cmpd.Section.Tw / 2 - Cmpd.Section.Rc) * (Cmpd.Section.Ht - 2 * Cmpd.Section.Tf) * k * (Cmpd.Section.Bf / 4 + Cmpd.Section.Tw / 4 + Cmpd.Section.Rc / 2)
             For j = 1 To Cmpd.nbBars
                 h1 = 0.5 * Math.Sqrt(Math.PI) * Cmpd.TrueLongDiameter
                 If Math.Abs(d1 - Cmpd.y0(j - 1)) < h1 / 2 Then
@@ -438,7 +437,8 @@ Partial Module Mod_Calculation
             NUd1 = NRd1 - Ar2
             MzNVRd2 = 0
             MzNVRd2 = MzNVRd2 + 2 * ((Cmpd.Section.Bf ^ 2) / 4 - (Cmpd.Section.Bf - 2 * d1g) ^ 2 / 4) * Cmpd.Section.Tf * (1 - TauEd) * An
-            MzNVRd2 = MzNVRd2 + (Cmpd.Section.Bf / 2 - Cmpd.Section.Tw / 2 - Cmpd.Section.Rc) * (Cmpd.Section.Ht - 2 * Cmpd.Section.Tf) * k * (Cmpd.Section.Bf / 4 + Cmpd.Section.Tw / 4 + Cmpd.Section.Rc / 2)
+            MzNVRd2 = MzNVRd2 + (Cmpd.Section.Bf / 2 - Cmpd.Section.Tw / 2) * (Cmpd.Section.Ht - 2 * Cmpd.Section.Tf) * k * (Cmpd.Section.Bf / 4 + Cmpd.Section.Tw / 4)
+            MzNVRd2 = MzNVRd2 - (4 - Math.PI) / 2 * (Cmpd.Section.Rc ^ 2) * (Cmpd.Section.Tw / 2 + 0.223368 * Cmpd.Section.Rc) * k
             For j = 1 To Cmpd.nbBars
                 h1 = 0.5 * Math.Sqrt(Math.PI) * Cmpd.TrueLongDiameter
                 If Math.Abs(d1g - Cmpd.y0(j - 1)) < h1 / 2 Then
@@ -475,7 +475,7 @@ Partial Module Mod_Calculation
             NRd1 = NRd1 + 2 * (Cmpd.Section.Bf - d) * Cmpd.Section.Tf * (1 - TauEd) * An
             Ar2 = Ar2 + (4 - Math.PI) * (Cmpd.Section.Rc ^ 2) * An
             Ar2 = Ar2 + (Cmpd.Section.Ht - 2 * Cmpd.Section.Tf) * Cmpd.Section.Tw * An
-            Ac = (Cmpd.Section.Bf - (d - (Cmpd.Section.Bf - Cmpd.Section.Bf) / 2) - Cmpd.Section.Tw) * (Cmpd.Section.Ht - 2 * Cmpd.Section.Tf)
+            Ac = (Cmpd.Section.Bf - (d - (Cmpd.Section.Bf - Cmpd.Section.Bf) / 2)) * (Cmpd.Section.Ht - 2 * Cmpd.Section.Tf)
             Ac = Ac - NyAP
             NRd1 = NRd1 + Ac * k
             If NEd >= NRd1 - Ar2 Then
