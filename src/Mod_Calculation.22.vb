@@ -613,7 +613,7 @@ Partial Module Mod_Calculation
         ' The web from z1 down to the bottom flange, length Ht - 2*Tf - Rc, is compressed.
         d2 += (CompositeSection.Section.Ht - 2 * CompositeSection.Section.Tf - CompositeSection.Section.Rc) * CompositeSection.Section.Tw * (1 - etaSh) * fyd_star
         ' Concrete below z1 across the full width, less the steel area below z1.
-        d2 += (CompositeSection.Trueb * ((CompositeSection.Trueh / 2) + (CompositeSection.Section.Ht / 2) - CompositeSection.Section.Tf - CompositeSection.Section.Rc) - (A - (CompositeSection.Section.Bf * CompositeSection.Section.Tf) - (0.42920367320510344 * CompositeSection.Section.Rc ^ 2))) * fcd
+        d2 += (CompositeSection.Trueb * ((CompositeSection.Trueh / 2) + (CompositeSection.Section.Ht / 2) - CompositeSection.Section.Tf - CompositeSection.Section.Rc) - (A - (CompositeSection.Section.Bf * CompositeSection.Section.Tf) - (0.42920367320510344 * CompositeSection.Section.Rc ^ 2) - (CompositeSection.Section.Tw * CompositeSection.Section.Rc))) * fcd
 
         ' Bars are classified against z1: wholly below, wholly above, or split.
         For C = 1 To CompositeSection.nbLayers
@@ -1327,7 +1327,7 @@ Partial Module Mod_Calculation
                             ' With d1 in the flange, the band is flange of width Bf.
                             d2 -= r1 * CompositeSection.Section.Bf * fyd_star
                             d3 += r1 * CompositeSection.Section.Bf * fyd_star
-                            Cc1 -= r1 * CompositeSection.Section.Bf
+                            Cc1 += (d1 - ((CompositeSection.Trueh + CompositeSection.Section.Ht) / 2 - CompositeSection.Section.Tf)) * CompositeSection.Section.Bf
                         End If
 
                         ' The remaining band concrete leaves compression.
@@ -1341,7 +1341,7 @@ Partial Module Mod_Calculation
                             ' steel bottom, and the flange strip under this layer switches.
                             d2 -= CompositeSection.Section.Bf * ((CompositeSection.Trueh + CompositeSection.Section.Ht) / 2 - (d1 + r1)) * fyd_star
                             d3 += CompositeSection.Section.Bf * ((CompositeSection.Trueh + CompositeSection.Section.Ht) / 2 - (d1 + r1)) * fyd_star
-                            d2 -= CompositeSection.Section.Bf * ((CompositeSection.Trueh + CompositeSection.Section.Ht) / 2 - (d1 + r1)) * fcd
+                            d2 -= (CompositeSection.Trueb - CompositeSection.Section.Bf) * ((CompositeSection.Trueh + CompositeSection.Section.Ht) / 2 - (d1 + r1)) * fcd
                             If NEd >= d2 - d3 Then
                                 ' Axis between the layer bottom and the steel bottom, solved on
                                 ' flange and concrete only.
