@@ -707,7 +707,7 @@ Partial Module Mod_Calculation
                             ' switches.
                             NComp -= At_Bas * (MyLocalSect.Section.Ht - 2 * MyLocalSect.Section.Tf) * fyd
                             NTens += At_Bas * (MyLocalSect.Section.Ht - 2 * MyLocalSect.Section.Tf) * fyd
-                            Ac = (MyLocalSect.Trueb - MyLocalSect.Ny(i - 1) * At_Bas - MyLocalSect.Section.Ht) * At_Bas
+                            Ac = (MyLocalSect.Trueh - MyLocalSect.Ny(i - 1) * At_Bas - MyLocalSect.Section.Ht) * At_Bas
                             NComp -= Ac * fcd
                         End If
                         If NEd >= NComp - NTens Then
@@ -1100,7 +1100,7 @@ Partial Module Mod_Calculation
                             Ac -= 2 * ASeg
                             NComp -= Ac * fcd
                         Else
-                            Ac = MyLocalSect.Trueb * At_Bas
+                            Ac = MyLocalSect.Trueh * At_Bas
                             Ac -= MyLocalSect.Ny(i - 1) * At_Bas ^ 2
                             Ac -= 2 * At_Bas * MyLocalSect.Section.Tf
                             NComp -= Ac * fcd
@@ -1169,11 +1169,13 @@ Partial Module Mod_Calculation
                             Ac -= 2 * ASeg
                             NComp -= Ac * fcd
                         Else
+                            Ac = MyLocalSect.Trueh * At_Bas
+                            Ac -= MyLocalSect.Ny(i - 1) * At_Bas ^ 2
                             Ac -= 2 * MyLocalSect.Section.Tf * ((MyLocalSect.Trueb + MyLocalSect.Section.Bf) / 2 - objet_Centre)
                             NComp -= Ac * fcd
                         End If
                         If NEd >= NComp - NTens Then
-                            yANP = MyLocalSect.Trueb / 2 + MyLocalSect.Section.Tw / 2 - (NEd + NTens - NComp) / ((MyLocalSect.Trueh - 2 * MyLocalSect.Section.Tf - MyLocalSect.Ny(i - 1) * At_Bas) * fcd + 4 * MyLocalSect.Section.Tf * (1 - Rho) * fyd + 2 * MyLocalSect.Ny(i - 1) * At_Bas * fsd)
+                            yANP = MyLocalSect.Trueb / 2 + MyLocalSect.Section.Bf / 2 - (NEd + NTens - NComp) / ((MyLocalSect.Trueh - 2 * MyLocalSect.Section.Tf - MyLocalSect.Ny(i - 1) * At_Bas) * fcd + 4 * MyLocalSect.Section.Tf * (1 - Rho) * fyd + 2 * MyLocalSect.Ny(i - 1) * At_Bas * fsd)
                         End If
                     End If
                 End If
@@ -1270,7 +1272,7 @@ Partial Module Mod_Calculation
                 ' to the tip is compressed, and the concrete excludes that flange steel.
                 If objet_Centre < (MyLocalSect.Trueb + MyLocalSect.Section.Bf) / 2 Then
                     NComp += 2 * (MyLocalSect.Trueb / 2 + MyLocalSect.Section.Bf / 2 - objet_Centre) * MyLocalSect.Section.Tf * (1 - Rho) * fyd
-                    NTens = NTens + 2 * objet_Centre * MyLocalSect.Section.Tf * (1 - Rho) * fyd + (NplStructure - 2 * MyLocalSect.Section.Bf * MyLocalSect.Section.Tf) * fyd
+                    NTens = NTens + 2 * (objet_Centre - (MyLocalSect.Trueb - MyLocalSect.Section.Bf) / 2) * MyLocalSect.Section.Tf * (1 - Rho) * fyd + (NplStructure - 2 * MyLocalSect.Section.Bf * MyLocalSect.Section.Tf) * fyd
                     Ac = MyLocalSect.Trueh * (MyLocalSect.Trueb - objet_Centre) - 2 * (MyLocalSect.Trueb / 2 + MyLocalSect.Section.Bf / 2 - objet_Centre) * MyLocalSect.Section.Tf
                 Else
                     ' If the bottom edge lies past the flanges, the whole profile is in tension.
@@ -1295,7 +1297,7 @@ Partial Module Mod_Calculation
                             ' The axis lies inside the row, at the concrete rate net of the bars
                             ' plus twice the bar force.
                             yANP = objet_Centre + At_Bas - (NEd + NTens - NComp) / ((MyLocalSect.Trueh - MyLocalSect.Ny(i - 1) * At_Bas) * fcd + 2 * MyLocalSect.Ny(i - 1) * At_Bas * fsd)
-                        ElseIf i = MyLocalSect.nbBars - 1 Then
+                        ElseIf i = MyLocalSect.nbBars Then
                             NComp -= MyLocalSect.Trueh * (MyLocalSect.Trueb - (objet_Centre + At_Bas)) * fcd
                             If NEd >= NComp - NTens Then
                                 ' The axis is measured back from Trueb.
@@ -1307,7 +1309,7 @@ Partial Module Mod_Calculation
                         NComp -= At_Bas * (MyLocalSect.Trueh - MyLocalSect.Ny(i - 1) * At_Bas) * fcd
                         If NEd >= NComp - NTens Then
                             yANP = objet_Centre + At_Bas - (NEd + NTens - NComp) / ((MyLocalSect.Trueh - MyLocalSect.Ny(i - 1) * At_Bas) * fcd + 2 * MyLocalSect.Ny(i - 1) * At_Bas * fsd)
-                        ElseIf i = MyLocalSect.nbBars - 1 Then
+                        ElseIf i = MyLocalSect.nbBars Then
                             NComp -= MyLocalSect.Trueh * (MyLocalSect.Trueb - (objet_Centre + At_Bas)) * fcd
                             If NEd >= NComp - NTens Then
                                 yANP = MyLocalSect.Trueb - (NEd + NTens - NComp) / (MyLocalSect.Trueh * fcd)
