@@ -891,6 +891,7 @@ Partial Module Mod_Calculation
                             ' = 1/(Phi + sqrt(Phi² − lambda²)), capped at 1. For lambda = 1.0 and
                             ' alpha = 0.34, Phi = 1.136 and chi = 1/(1.136 + 0.539) = 0.597. This
                             ' branch runs only when both slendernesses are at most 2.
+                            kappaY = 1.0
                             If PCRy > 0.2 Then
                                 PhiY = 0.5 * (1.0 + alphaY * (PCRy - 0.2) + PCRy ^ 2)
                                 kappaY = Math.Min(1.0 / (PhiY + Math.Sqrt(PhiY ^ 2 - PCRy ^ 2)), 1.0)
@@ -900,6 +901,7 @@ Partial Module Mod_Calculation
                             ' Its ratio is N / Nb,Rd, so 1000 gives 0.67.
                             NplyRd_M1 = .CompositeSection.NplRd(MyMember, .Gamma.GammaM1, 0.0, coef_Asy, coef_Acy)
                             NbyRd = kappaY * NplyRd_M1
+                            kappaZ = 1.0
                             If PCRz > 0.2 Then
                                 PhiZ = 0.5 * (1.0 + alphaZ * (PCRz - 0.2) + PCRz ^ 2)
                                 ' About z the same curve formula uses alphaZ, which for non-CHS_I
@@ -950,6 +952,7 @@ Partial Module Mod_Calculation
                                                 End If
                                             Else
                                                 PsiY = 1.0
+                                                MEndY = 0.0
                                             End If
                                             ' beta = max(0.66 + 0.44 psi, 0.44), k1 = beta / (1 −
                                             ' N/Ncr,II) and k2 = max(1/(1 − N/Ncr,II), 1). For psi
@@ -980,6 +983,7 @@ Partial Module Mod_Calculation
                                                 End If
                                             Else
                                                 PsiZ = 1.0
+                                                MEndZ = 0.0
                                             End If
                                             BetaZ = Math.Max(0.66 + 0.44 * PsiZ, 0.44)
                                             k1z = BetaZ / (1.0 - AxialForce / coef_Elz2nd_Ap2eZ)
@@ -2368,7 +2372,7 @@ Partial Module Mod_Calculation
                                     AddLigneNDC("\T20 " & Bloc("UNSTABLE"))
                                 End If
                                 LinesA3CR.Add("  GAMMABMN           = UNSTABLE")
-                            ElseIf lBucklingMNVDone Then
+                            ElseIf lBucklingMNVDone OrElse Not lGammaNVzVySatistifed Then
                                 If lGammaNVzVySatistifed Then
                                     If lMyNonZero OrElse lBucklingYY Then
                                         AddLigneNDC("\T20- " & Bloc("YYAXIS") & " (" & Bloc("COMBINATION") & " " & Bloc("ULS") & Format(indCombULS(8) + 1, "00") & ", " & Bloc("AT") & " x = " & GetStringInUnit(xSection(8), Enum_TypeOfVariable.Length, True) & ") : ")
