@@ -449,7 +449,7 @@ Partial Module Mod_Calculation
         If NEd >= N1 - N2 Then
             zInf = (MyCompositeSection.Dext() - MyCompositeSection.Section.Htotal()) / 2 + MyCompositeSection.Section.Tf + Rc
             zSup = MyCompositeSection.Dext() / 2
-            zANP = zSup
+            zANP = zInf
             Do While (Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual(N1, N2)) OrElse (Not Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual((N1 - N2) / NEd, 1))
                 zANP = (zInf + zSup) / 2
                 AAme = MyCompositeSection.Section.Tw * (MyCompositeSection.Section.Hw() / 2 - (MyCompositeSection.Dext() / 2 - zANP))
@@ -581,7 +581,7 @@ Partial Module Mod_Calculation
         If NEd >= N1 - N2 Then
             zInf = (MyCompositeSection.Dext() - MyCompositeSection.Section.Htotal()) / 2
             zSup = zInf + MyCompositeSection.Section.Tf
-            zANP = zSup
+            zANP = zInf
             Do While (Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual(N1, N2)) OrElse (Not Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual((N1 - N2) / NEd, 1))
                 zANP = (zInf + zSup) / 2
                 ' Dext/2 + zPos is the block's upper edge, so ASemelle grows from 0 up to Bf·Tf
@@ -635,7 +635,7 @@ Partial Module Mod_Calculation
             ' upper-half depths.
             zInf = MyCompositeSection.CHS_Exterior.t
             zSup = (MyCompositeSection.Dext() - MyCompositeSection.Section.Htotal()) / 2
-            zANP = zSup
+            zANP = zInf
             Do While (Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual(N1, N2)) OrElse (Not Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual((N1 - N2) / NEd, 1))
                 zANP = (zInf + zSup) / 2
                 alphaBeton = Acos((MyCompositeSection.Dext() / 2 - zANP) / MyCompositeSection.Dext_BetonCirculaire() * 2)
