@@ -421,7 +421,7 @@ Partial Module Mod_Calculation
         If NEd >= NResistant - NActif Then
             BorneMin = (mySectionEcr.Dext - mySectionEcr.Section.Tw) / 2
             BorneMax = mySectionEcr.Dext / 2
-            yANP = BorneMax
+            yANP = BorneMin
             Do While (Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual(NResistant, NActif)) OrElse (Not Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual((NResistant - NActif) / NEd, 1))
                 yANP = (BorneMin + BorneMax) / 2
                 AFlange = 2 * (yANP - (mySectionEcr.Dext - mySectionEcr.Section.Bf) / 2) * mySectionEcr.Section.Tf
@@ -484,7 +484,7 @@ Partial Module Mod_Calculation
             If NEd >= NResistant - NActif Then
                 BorneMin = (mySectionEcr.Dext - mySectionEcr.Section.Tw) / 2 - Rc
                 BorneMax = (mySectionEcr.Dext - mySectionEcr.Section.Tw) / 2
-                yANP = BorneMax
+                yANP = BorneMin
                 Do While (Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual(NResistant, NActif)) OrElse (Not Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual((NResistant - NActif) / NEd, 1))
                     yANP = (BorneMin + BorneMax) / 2
                     ' Same fillet angle as on the tension side: 0 at the band start and π/2 at the
@@ -540,7 +540,7 @@ Partial Module Mod_Calculation
         If NEd >= NResistant - NActif Then
             BorneMin = (mySectionEcr.Dext - mySectionEcr.Section.Bf) / 2
             BorneMax = (mySectionEcr.Dext - mySectionEcr.Section.Tw) / 2 - Rc
-            yANP = BorneMax
+            yANP = BorneMin
             Do While (Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual(NResistant, NActif)) OrElse (Not Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual((NResistant - NActif) / NEd, 1))
                 yANP = (BorneMin + BorneMax) / 2
                 ' Compression flange strips count at limFy·(1 − rho_V), as on the tension side.
@@ -588,7 +588,7 @@ Partial Module Mod_Calculation
             ' concrete only.
             BorneMin = mySectionEcr.CHS_Exterior.t
             BorneMax = (mySectionEcr.Dext - mySectionEcr.Section.Bf) / 2
-            yANP = BorneMax
+            yANP = BorneMin
             Do While (Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual(NResistant, NActif)) OrElse (Not Mod_Tools.IsEqual(NEd, 0) AndAlso Not Mod_Tools.IsEqual((NResistant - NActif) / NEd, 1))
                 yANP = (BorneMin + BorneMax) / 2
                 Teta_Beton = Math.Acos((mySectionEcr.Dext / 2 - yANP) / mySectionEcr.Dext_BetonCirculaire * 2)
@@ -598,9 +598,9 @@ Partial Module Mod_Calculation
                 NResistant = ACHS_Comp * fywd + ABeton * p_fc
                 NActif = NplRd_z - NResistant - (mySectionEcr.Ac - ABeton) * p_fc
                 If NEd >= NResistant - NActif Then
-                    BorneMax = yANP
-                Else
                     BorneMin = yANP
+                Else
+                    BorneMax = yANP
                 End If
             Loop
             ' The moment is assembled as in the concrete-and-tube region of the tension-side
@@ -617,6 +617,8 @@ Partial Module Mod_Calculation
             vTriangle = mySectionEcr.Dext / 2 * (1 - Math.Cos(Teta_Chord) * 2 / 3)
             vCHS = (vSecteur * ASecteur - vTriangle * ATriangle - (vSecteurBeton * ASecteurBeton - vTriangleBeton * ATriangleBeton)) / (ASecteur - ATriangle - (ASecteurBeton - ATriangleBeton))
             MNVRd = MNVRd + (ASecteur - ATriangle - (ASecteurBeton - ATriangleBeton)) * fywd * (mySectionEcr.Dext - 2 * vCHS)
+            ' Converted back to the tension-side reference edge.
+            yANP = mySectionEcr.Dext - yANP
             Exit Sub
         End If
 
