@@ -100,7 +100,7 @@ Partial Module Mod_Calculation
                 ' capacity gives alpha = 0.5, and N = 0 with no moment gives alpha = 2.
                 alpha = 2 - Abs(N) / ((MySection.Bf - MySection.Tw - 2 * MySection.Rc) * 2 * MySection.Tf * FyfTf)
             End If
-            If N < -0.000001 AndAlso Abs(M) <= 0.000001 Then
+            If (N < -0.000001 AndAlso Abs(M) <= 0.000001) OrElse alpha <= 0 Then
                 Class1 = 1
             Else
                 kesi = MySection.c_tf
