@@ -269,6 +269,7 @@ Partial Module Mod_Calculation
         Dim j As Integer
         Dim k As Integer
         Dim lCLIsRestraint As Boolean
+        Dim lCLCentered As Boolean
 
         '----------------------------------------------
         '---------- Initialisation ----------
@@ -308,6 +309,7 @@ Partial Module Mod_Calculation
             If IsMcrAnalytique = enu_McrAnalytique.Non AndAlso MyLoadCase.DistributedLoads.Count = 0 AndAlso MyMember.LateralRestraints.nbRestraints = 2 AndAlso MyMember.TypeOfSupport = Enum_TypeOfSupport.SimplySupported Then
 
                 '----- Vérification que la charge est centrée
+                lCLCentered = True
                 For i = 0 To MyLoadCase.ConcentratedLoads.Count - 1
                     ' This scan is reached only when some point load fell between restraints,
                     ' there are no distributed loads, there are exactly two restraints and the
@@ -315,7 +317,7 @@ Partial Module Mod_Calculation
                     ' compared with midspan.
                     If IsGreater(Math.Abs(MyLoadCase.ConcentratedLoads(i).F), 0) AndAlso IsGreater(MyLoadCase.ConcentratedLoads(i).x, 0) AndAlso IsSmaller(MyLoadCase.ConcentratedLoads(i).x, MyMember.Length) Then
                         If Not IsEqual(MyLoadCase.ConcentratedLoads(i).x, MyMember.Length / 2) Then
-                            IsMcrAnalytique = enu_McrAnalytique.Non
+                            lCLCentered = False
                             Exit For
                         End If
                     End If
@@ -323,12 +325,12 @@ Partial Module Mod_Calculation
 
                 ' End moments above 0.00001 in magnitude select the second special case, and
                 ' negligible ones the first.
-                If IsMcrAnalytique = enu_McrAnalytique.Non Then
+                If IsMcrAnalytique = enu_McrAnalytique.Non AndAlso lCLCentered Then
                     If Math.Abs(MyLoadCase.EndMoments(0)) > 0.00001 OrElse Math.Abs(MyLoadCase.EndMoments(1)) > 0.00001 Then
-                        ' A pair whose sum is at most 0.00001 gives CasParticulier2. Example: 10
+                        ' A pair whose sum is within 0.00001 of zero gives CasParticulier2. Example: 10
                         ' and −10 sum to 0 and qualify, while 10 and 5 (sum 15) leave the result
                         ' at Non.
-                        If MyLoadCase.EndMoments(0) + MyLoadCase.EndMoments(1) <= 0.00001 Then
+                        If Math.Abs(MyLoadCase.EndMoments(0) + MyLoadCase.EndMoments(1)) <= 0.00001 Then
                             IsMcrAnalytique = enu_McrAnalytique.CasParticulier2
                         End If
                     Else
