@@ -136,7 +136,7 @@ Partial Module Mod_Calculation
                 Ncr_z(0) = Math.PI ^ 2 * 210000000.0 * MySection.Izz / Lcr_z ^ 2
             End If
             ReDim lambda_yTab(0)
-            lambda_yTab(0) = Lcr_yTab(0) / MySection.iy
+            lambda_yTab(0) = Lcr_y / MySection.iy
             ReDim lambdabar_yTab(0)
             ReDim lambdabar_yfiTab(0)
             ReDim lambda_zTab(0)
@@ -157,8 +157,8 @@ Partial Module Mod_Calculation
             ReDim lambdabar_zTab(MyMember.LateralRestraints.xSections.Count - 2)
             ReDim lambdabar_zfiTab(MyMember.LateralRestraints.xSections.Count - 2)
             ReDim Ncr_z(MyMember.LateralRestraints.xSections.Count - 2)
-            Lcr_yTab(0) = MyMember.Length * MyFire.BucklingLengthCoef
-            Lcr_zTab(0) = MyMember.Length * MyFire.BucklingLengthCoef
+            Lcr_yTab(0) = Lcr
+            Lcr_zTab(0) = Lcr
             Lcr_y = Lcr_yTab(0)
             Lcr_z = Lcr_zTab(0)
             Ncr_y(0) = Math.PI ^ 2 * 210000000.0 * MySection.Iyy / Lcr_yTab(0) ^ 2
@@ -538,6 +538,8 @@ Partial Module Mod_Calculation
                         ' The ambient slenderness is scaled by sqrt(kyTheta / kETheta) to the
                         ' steel temperature.
                         lambdabar_yfi = lambdabar_y * Math.Sqrt(kyTheta / kETheta)
+                        lambdabar_yTab(0) = lambdabar_y
+                        lambdabar_yfiTab(0) = lambdabar_yfi
                         If SupportZZLimited Then
                             lambda_z = Lcr_z / MySection.iz
                             lambdabar_z = lambda_z / (Math.PI * Math.Sqrt(210000000.0 / 235000.0) * Epsilon)
@@ -570,6 +572,8 @@ Partial Module Mod_Calculation
                 ElseIf MyMember.BendingAxis = Enum_BendingAxis.yy Then
                     lambdabar_y = Math.Sqrt(Aeff * fyb / Ncr_y(0))
                     lambdabar_yfi = lambdabar_y * Math.Sqrt(kp02Theta / kETheta)
+                    lambdabar_yTab(0) = lambdabar_y
+                    lambdabar_yfiTab(0) = lambdabar_yfi
                     If SupportZZLimited Then
                         lambdabar_z = Math.Sqrt(Aeff * fyb / Ncr_z(0))
                         lambdabar_zfi = lambdabar_z * Math.Sqrt(kp02Theta / kETheta)
@@ -1048,7 +1052,7 @@ Partial Module Mod_Calculation
                                             M1_LT = MyLoadCase.MEd(indEnd)
                                             M2_LT = MyLoadCase.MEd(indStart)
                                         End If
-                                        MQ_LT = qEq_y * (MyLoadCase.xSections(indEnd) - MyLoadCase.xSections(indStart)) ^ 2 / 8
+                                        MQ_LT = qEq_LT * (MyLoadCase.xSections(indEnd) - MyLoadCase.xSections(indStart)) ^ 2 / 8
                                         BetaMQ_LT = 1.3
                                         xMax_LT = ((M2_LT - M1_LT) / (MyLoadCase.xSections(indEnd) - MyLoadCase.xSections(indStart)) + qEq_LT * (MyLoadCase.xSections(indEnd) - MyLoadCase.xSections(indStart)) / 2) / qEq_LT
                                         MQmax_LT = -0.5 * qEq_LT * xMax_LT ^ 2 + ((M2_LT - M1_LT) / (MyLoadCase.xSections(indEnd) - MyLoadCase.xSections(indStart)) + 0.5 * qEq_LT * (MyLoadCase.xSections(indEnd) - MyLoadCase.xSections(indStart))) * xMax_LT + M1_LT
@@ -1151,7 +1155,7 @@ Partial Module Mod_Calculation
                                         NExceedsNcrZ = NEd > Ncr_z(indSegment)
                                     Else
                                         Ncr_y(indSegment) = Math.PI ^ 2 * 210000000.0 * MySection.Iyy / Lcr_yTab(indSegment) ^ 2
-                                        NExceedsNcrZ = NEd > Ncr_y(indSegment)
+                                        NExceedsNcrY = NEd > Ncr_y(indSegment)
                                     End If
                                 End If
                                 ' Interaction factors are computed only while NEd stays below
