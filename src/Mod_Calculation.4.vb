@@ -1251,7 +1251,7 @@ Partial Module Mod_Calculation
 
                                             ' Finds the pair of consecutive section factors that
                                             ' brackets MassiveIso, each end within 1e-5.
-                                            If DurationsArray(1) <= MassiveIso + 1.0E-5 AndAlso DurationsArray(UBound(DurationsArray)) >= MassiveIso + 1.0E-5 Then
+                                            If DurationsArray(1) <= MassiveIso + 1.0E-5 AndAlso DurationsArray(UBound(DurationsArray)) >= MassiveIso - 1.0E-5 Then
                                                 For iix = 1 To UBound(DurationsArray) - 1
 
                                                     StepThicknessMinStiff = DurationsArray(iix)
@@ -1848,6 +1848,7 @@ RETRY2:
                             ' The load level and LimProf are computed here exactly as in
                             ' resistance mode.
                             FireLoadLevel_CompositeSection(MyMember, MyMember.CombinaisonsELF(ind_ELF_PI).LoadCase, ind_ELF_PI, MyMember.Length, TempPart_PI, FireCombi_PI, Tab_Facto_PI, LimProf_PI)
+                            LimVar_PI = LimVar_PI AndAlso LimProf_PI
 
                             If NiveauNDC = Enum_NiveauDetailNDC.Intermediaire OrElse NiveauNDC = Enum_NiveauDetailNDC.Detaillee OrElse (NiveauNDC = Enum_NiveauDetailNDC.Perso AndAlso MyMember.NDCperso.lFIRE_Details AndAlso MyMember.CombinaisonsELF.Item(ind_ELF_PI).IsSelected <> False) Then
                                 legend_PI = String.Empty
@@ -2932,12 +2933,14 @@ RETRY4:
 
                 ' Diameter limits: a CHS outer diameter below 0.4, or a circular concrete diameter
                 ' below 0.3, is out of scope. Example: a 0.35 CHS exits here with CalculateOK
-                ' False, and IsSatisfied and lOutOfRange are left as they were.
+                ' and IsSatisfied False, and lOutOfRange True.
                 If (MyMember.ElementType = Enum_ElementTypes.CHS_I AndAlso MyMember.CompositeSection.CHS_Exterior.Dext < 0.4) OrElse (MyMember.ElementType = Enum_ElementTypes.Circular_I AndAlso MyMember.CompositeSection.Dext_BetonCirculaire() < 0.3) Then
                     If NiveauNDC <> Enum_NiveauDetailNDC.None Then
                         AddLigneNDC("\TW2\G" & Bloc.Item("CHSOUTOFSCOPE") & "\g")
                     End If
                     CalculateOK = False
+                    IsSatisfied = False
+                    lOutOfRange = True
                     Exit Sub
 
                 Else
