@@ -269,16 +269,16 @@ Partial Module Mod_Calculation
                 constante_de_temps = (Cp_prot * Ro_prot) / (Cp_acier * RHOACIER) * Epaisseur * Massivite
 
                 Dim X1 As Double
-                ' Zero on the first pass of a step; afterwards it is the steel rise found so far,
-                ' which the exponential term subtracts.
-                X1 = Temp_iter - Temp_Init
+                ' Rise of the gas temperature over the step, which the exponential term subtracts.
+                X1 = Newtemp_acier - (345 * Math.Log10(8 * (TabTemp(i - 1, 1) / 60) + 1) + 20)
                 ' Heat conducted through the layer (conductivity over thickness, times section
                 ' factor over steel heat capacity) is damped by 1 / (1 + φ / 3) and applied for 5
                 ' s. With φ ≈ 0.25, the correction factor is e^0.025 − 1 ≈ 0.025.
                 PHI = (Lambda_prot / Epaisseur) * (Massivite / (Cp_acier * RHOACIER)) * (1 / (1 + constante_de_temps / 3)) * (Newtemp_acier - Temp_iter) * Pas_TempsAcier _
                       - (Math.Exp(constante_de_temps / 10) - 1) * X1
 
-                DT = PHI
+                ' The steel does not cool while the gas heats: EN 1993-1-2 (4.27), Δθa,t >= 0 if Δθg,t > 0.
+                DT = If(X1 > 0 AndAlso PHI < 0, 0, PHI)
                 Temp_acier = Temp_Init + DT
                 ' Same 0.1 °C convergence test as the bare branch, with every property re-sampled
                 ' at the new estimate.
@@ -290,11 +290,11 @@ Partial Module Mod_Calculation
                     Cp_acier = ChaleurSpecAcier(Temp_iter)
                     constante_de_temps = (Cp_prot * Ro_prot) / (Cp_acier * RHOACIER) * Epaisseur * Massivite
 
-                    X1 = Temp_iter - Temp_Init
+                    X1 = Newtemp_acier - (345 * Math.Log10(8 * (TabTemp(i - 1, 1) / 60) + 1) + 20)
                     PHI = (Lambda_prot / Epaisseur) * (Massivite / (Cp_acier * RHOACIER)) * (1 / (1 + constante_de_temps / 3)) * (Newtemp_acier - Temp_iter) * Pas_TempsAcier _
                           - (Math.Exp(constante_de_temps / 10) - 1) * X1
 
-                    DT = PHI
+                    DT = If(X1 > 0 AndAlso PHI < 0, 0, PHI)
                     Temp_acier = Temp_Init + DT
 
                 End While
@@ -523,8 +523,8 @@ Partial Module Mod_Calculation
         tab(8, 6) = 0.025
         tab(9, 6) = 0.025
         tab(10, 6) = 0.025
-        tab(12, 6) = 0.025
-        tab(11, 6) = 0
+        tab(12, 6) = 0
+        tab(11, 6) = 0.025
 
         'Ky beton Normal 
         tab(0, 7) = 1
