@@ -238,8 +238,8 @@ Partial Module Mod_Calculation
             ReDim LambdaBarZ(MyMember.LateralRestraints.xSections.Count - 2)
             ReDim LambdaBarZTheta(MyMember.LateralRestraints.xSections.Count - 2)
             ReDim NcrZ(MyMember.LateralRestraints.xSections.Count - 2)
-            LcrY(0) = CDbl(MyMember.Length * MyFire.BucklingLengthCoef)
-            LcrZ(0) = CDbl(MyMember.Length * MyFire.BucklingLengthCoef)
+            LcrY(0) = dLength
+            LcrZ(0) = dLength
             LcrY0 = LcrY(0)
             LcrZ0 = LcrZ(0)
             NcrY(0) = PiSquareE * MySection.Iyy() / LcrY(0) ^ 2
@@ -1072,8 +1072,8 @@ Partial Module Mod_Calculation
                                 BetaMZ(0) = BetaMPsiZ
                             End If
                         End If
-                    ElseIf Math.Abs(EquivalentUniformLoad(MyLoadCase, 0, MyLoadCase.xSections.Count - 1)) < 0.00001 Then
-                        PsiForLinearM(0, MyLoadCase.xSections.Count - 1, MyLoadCase.MEd, MaxMEd, PsiZ)
+                    ElseIf Math.Abs(EquivalentUniformLoad_zz(MyLoadCase, 0, MyLoadCase.xSections.Count - 1)) < 0.00001 Then
+                        PsiForLinearM(0, MyLoadCase.xSections.Count - 1, MyLoadCase.MEd_zz, MaxMEd, PsiZ)
                         If Not lBool_Ncrz Then
                             Cmz0 = 0.79 + 0.21 * PsiZ + 0.36 * (PsiZ - 0.33) * NEd / NcrZ(0)
                         End If
@@ -1384,6 +1384,9 @@ Partial Module Mod_Calculation
                     ' Continuous members reuse the index 0 values from the member-level buckling
                     ' block.
                     ChiMin(iSeg) = Math.Min(ChiY(0), ChiZ(0))
+                    LambdaBarY(0) = LambdaBarY0
+                    LambdaBarYTheta(0) = LambdaBarYTheta0
+                    LambdaBarZTheta(0) = LambdaBarZTheta0
                 End If
 
                 ' RatioNb divides NEd by the member-level NbFiRd, so every segment gets the same
@@ -1392,18 +1395,18 @@ Partial Module Mod_Calculation
                     RatioNb(iSeg) = NEd / NbFiRd
                 End If
 
-                ' Lateral-torsional buckling and the combined checks below run only if three
-                ' conditions hold. The segment must carry major-axis moment above 0.00001, the
-                ' restraint must not be continuous, and MySection.IsDeversement() must be True.
-                ' Otherwise RatioLT and both interaction ratios of the segment stay -1. ChiLT
+                ' Lateral-torsional buckling runs only if three conditions hold. The segment must
+                ' carry major-axis moment above 0.00001, the restraint must not be continuous, and
+                ' MySection.IsDeversement() must be True. Otherwise RatioLT of the segment stays
+                ' -1, and the combined checks below run on their own conditions. ChiLT
                 ' starts at 1, so the interaction formulas have a value even if the critical
                 ' moment fails.
-                If MyEdMax > 0.00001 AndAlso Not lBool_Continuous AndAlso MySection.IsDeversement() Then
+                If (MyEdMax > 0.00001 AndAlso Not lBool_Continuous AndAlso MySection.IsDeversement()) OrElse (NEd > 0.00001 AndAlso (MyEdMax > 0.00001 Or MzEdMax > 0.00001)) Then
                     ChiLT(iSeg) = 1
 
 #Region "Lateral torsional buckling"
 
-                    If Not lBool_Continuous Then
+                    If MyEdMax > 0.00001 AndAlso Not lBool_Continuous AndAlso MySection.IsDeversement() Then
                         ErrLTBeam = 0
                         MsgLTBeam = String.Empty
                         ' The modulus follows the section class: plastic for classes 1 to 2,
@@ -1515,7 +1518,9 @@ Partial Module Mod_Calculation
                                 Else
                                     DeltaMY = Math.Abs(MSpanY)
                                 End If
-                                If DeltaMY > 0.00001 Then
+                                If qY < 0.00001 Then
+                                    BetaMY(iSeg) = BetaMPsiY
+                                ElseIf DeltaMY > 0.00001 Then
                                     BetaMY(iSeg) = BetaMPsiY + MQY * (BetaMQY - BetaMPsiY) / DeltaMY
                                 ElseIf PsiY < 0.00001 Then
                                     BetaMY(iSeg) = BetaMQY
@@ -1763,12 +1768,12 @@ Partial Module Mod_Calculation
                                 NcrTSeg(iSeg) = NcrT
                                 If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                     NcrZ(iSeg) = PiSquareE * MySection.Izz() / LcrZ(iSeg) ^ 2
-                                    ' For zz bending the yy critical-force test is also stored in
-                                    ' lBool_Ncrz, so a single flag covers the restrained axis.
+                                    ' For zz bending the yy critical-force test is stored in
+                                    ' lBool_Ncry, so the member-level lBool_Ncrz is kept.
                                     lBool_Ncrz = NEd > NcrZ(iSeg)
                                 Else
                                     NcrY(iSeg) = PiSquareE * MySection.Iyy() / LcrY(iSeg) ^ 2
-                                    lBool_Ncrz = NEd > NcrY(iSeg)
+                                    lBool_Ncry = NEd > NcrY(iSeg)
                                 End If
                             End If
 
