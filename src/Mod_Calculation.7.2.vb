@@ -191,7 +191,7 @@ Partial Module Mod_Calculation
 
             'Shear load levels
             GammaFLS_Vy(iSection) = VEd_y / Vy_Rd_M0
-            GammaFLS_Vz(iSection) = VEd_z / Vy_Rd_M0
+            GammaFLS_Vz(iSection) = VEd_z / Vz_Rd_M0
 
             'Resistances under axial and shear forces
             If GammaFLS_N(iSection) <= 1 AndAlso GammaFLS_Vy(iSection) <= 1 Then
@@ -495,6 +495,11 @@ Partial Module Mod_Calculation
                 End If
             End If
         End If
+
+        For iGamma As Integer = 0 To upBound
+            xSection(iGamma) = X_sec_GammaFLS_NMy_max(iGamma)
+            indCombFLS(iGamma) = I_comb
+        Next
 
     End Sub
 
