@@ -221,10 +221,9 @@ Partial Module Mod_Calculation
                     AddLigneNDC(TABW2 & Bloc("LOADLEVEL") & " (" & Bloc("COMBINATION") & " " & .CombinaisonsELF(k_critique).Name & ")\T60\I\Sh\s\i\-fi,t\=\T68" & CritMaxFireInNDC(MaxNiveauFeu, "0.000", Tab_min(k_critique, 1), "0.00", ""))
                     If Tab_min(k_critique, 0) <= Tab_min(k_critique, 1) Then
                         AddLigneNDC(TABW2 & Bloc("THICKNESSRATIO") & "\T60\It\i\-w\= / \It\i\-f\=\T68" & CritMinFireInNDC(MySection.Tw / MySection.Tf, "0.0", Tab_min(k_critique, 4), "0.0", ""))
-                        ' Column 1 holds firereq, and only the 0.66 limit (period below 90)
-                        ' reaches 0.5. The synthesis therefore lists minimum sizes only for
-                        ' periods below 90.
-                        If Tab_min(k_critique, 1) >= 0.5 Then
+                        ' Columns 5 to 7 hold the minimum sizes once the level is accepted, so
+                        ' the synthesis lists them for every period.
+                        If Tab_min(k_critique, 5) > 0 Then
                             AddLigneNDC(TABW2 & Bloc("DEPTH") & "\T60\Ih\i\=\T68" & CritMinFireInNDC(MySection.Ht * 1000, "0.0", Tab_min(k_critique, 5) * 1000, "0.0", " mm"))
                             AddLigneNDC(TABW2 & Bloc("WIDTH") & "\T60\Ib\i\=\T68" & CritMinFireInNDC(MySection.Bf * 1000, "0.0", Tab_min(k_critique, 5) * 1000, "0.0", " mm"))
                             ' The axis distances come from this call's section, which is the same
