@@ -47,7 +47,7 @@ Partial Module Mod_Calculation
         Dim verif_rebar As Boolean = (MySection.As_Ac >= minipercA And MySection.As_Ac <= maxipercA)
 
         'condition on global section
-        Section_verif = Verif_length And verif_hb And verif_rebar
+        Section_verif = Verif_length And verif_hb And verif_bf And verif_rebar
 
         '____________________________________________________________________________________________________
         'Vérification pour seuil 90
@@ -126,7 +126,7 @@ Partial Module Mod_Calculation
                     AddLigneNDC(TABW2 & Bloc("MAXILENGTH") & TAB01 & "\Il\i\-\Sq\s\=\T68<= " & Format(buckling_length_90, "0.0") & " m")
                 End If
             End If
-            If period >= 30 Then
+            If Not (period = 90 Or period = 120) Then
                 AddLigneNDC(TABW2 & Bloc("MINIDEPTH") & TAB01 & "\Ih\i\=\T68>= " & Format(minidepth * 1000, "0.0") & " mm")
             Else
                 AddLigneNDC(TABW2 & Bloc("MINIDEPTH") & TAB01 & "\Ih\i\=\T68>= " & Format(minhb_90 * 1000, "0.0") & " mm")
