@@ -318,6 +318,7 @@ Partial Module Mod_Calculation
         Else
             lLambdaOK = False
             lLimiteLambdaComb = False
+            Array.Copy(xSectionTemp, xSection, nComb + 1)
             Exit Sub
         End If
 
@@ -472,6 +473,10 @@ Partial Module Mod_Calculation
 
             End If
         End If
+        Array.Copy(xSectionTemp, xSection, nComb + 1)
+        indCombFLS(8) = indTemp(0)
+        indCombFLS(9) = indTemp(1)
+        indCombFLS(10) = indTemp(2)
 
     End Sub
 
