@@ -84,8 +84,8 @@ Partial Module Mod_Calculation
     Private Sub SectionEfficace_Cisaillement(ByVal MySection As cls_Section, ByRef Aeff As Double, ByRef Weffy As Double)
 
         ' The width is capped at the flange width Bf by Math.Min, so the subtracted term is zero
-        ' or negative and Aeff is never below Area; e.g. Bf 0.3, Tf 0.01, Tw 0.006, epsilon 0.814
-        ' gives width 0.250 and Aeff = Area + 0.0005.
+        ' or positive and Aeff is never above Area; e.g. Bf 0.3, Tf 0.01, Tw 0.006, epsilon 0.814
+        ' gives width 0.250 and Aeff = Area - 0.0005.
         Dim _bEff_Cis As Double
         Dim _epsilon_Cis As Double
 
@@ -97,7 +97,7 @@ Partial Module Mod_Calculation
         _bEff_Cis = Math.Min(MySection.Bf, 30 * _epsilon_Cis * MySection.Tf + MySection.Tw)
 
         '' Aire de cisaillement.
-        Aeff = MySection.Area() - MySection.Tf * (_bEff_Cis - MySection.Bf)
+        Aeff = MySection.Area() - MySection.Tf * (MySection.Bf - _bEff_Cis)
 
     End Sub
 
