@@ -131,9 +131,10 @@ Partial Module Mod_CalculationSheet
                         MaVariable = MyMember.CombinaisonsELF.Item(i).Name & " = " & MyCombinaison
                         AddTitre(2, MaVariable)
                         ' A combination flagged with no forces gets a single line. It is not
-                        ' analysed and gets no table, and f is not advanced for it.
+                        ' analysed and gets no table, but f is still advanced for it.
                         If (MyMember.CombinaisonsELF.Item(i).CheckIfNoForces = True) Then
                             AddLigneNDC(TABW2 & Bloc.Item("NOFORCE"))
+                            f += 1
                         Else
                             ' The sections are defined before the forces are computed, and the
                             ' table below indexes VEd and MEd by xSections.
@@ -379,9 +380,9 @@ Partial Module Mod_CalculationSheet
 
                                 SauteLigne() 'saute de ligne après le tableau
 
-                                ' f is advanced only when a table was written, so combinations
-                                ' with no forces, and reports below detail level 1, do not reach
-                                ' the f < k page-break test.
+                                ' f is advanced here when a table was written, and also for
+                                ' combinations with no forces; reports below detail level 1 do
+                                ' not reach the f < k page-break test.
                                 f += 1
 
                                 ' Page break between tables, suppressed once f reaches k.
