@@ -358,7 +358,7 @@ Partial Module Mod_CalculationSheet
         AddImageNdC("SECTION", 33.0#, 25.0#, True, Bloc.Item("SECTION"), "")
         AddLigneNDC(TABW2 & Bloc.Item("PROPERTIES") & " :")
 
-        OldindDimensionUnit = indDimensionUnit
+        Dim SavedDimensionUnit = indDimensionUnit
         indDimensionUnit = 1
 
         'Edition des caractéristiques de la section
@@ -382,6 +382,8 @@ Partial Module Mod_CalculationSheet
         AddLigneNDC("\T20  \Sr\s\T25 = " & Format(RHOACIER, "0") & " kg/m\+3\=\T60 f\-y\=\T25 = " &
                     Format(MySection.LimiteFy(MyMember.ECFactors.SteelStandard, Max(MySection.Tf, MySection.Tw)) / 1000, "0") & " MPa")
         SauteLigne()
+
+        indDimensionUnit = SavedDimensionUnit
 
     End Sub
 
