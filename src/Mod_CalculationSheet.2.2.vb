@@ -78,7 +78,7 @@ Partial Module Mod_CalculationSheet
         If MyMember.ElementType = Enum_ElementTypes.PartiallyEncased Then
             ' fy is taken for the thicker of flange and web, the same call used for the f_y line
             ' further down.
-            Dim Eps As Double = Math.Sqrt(235 / MyMember.CompositeSection.Section.LimiteFy(MyMember.ECFactors.SteelStandard, Math.Max(MyMember.CompositeSection.Section.Tf, MyMember.CompositeSection.Section.Tw)))
+            Dim Eps As Double = Math.Sqrt(235 / (MyMember.CompositeSection.Section.LimiteFy(MyMember.ECFactors.SteelStandard, Math.Max(MyMember.CompositeSection.Section.Tf, MyMember.CompositeSection.Section.Tw)) / 1000))
 
             ' check class 3
             If Math.Abs(MyMember.CompositeSection.Section.Bf / MyMember.CompositeSection.Section.Tf - 44 * Eps) <= 0.000001 Then
@@ -274,7 +274,7 @@ Partial Module Mod_CalculationSheet
                 If nbLignes + 4 > 54 Then
                     SautePage()
                 End If
-                AddLegendeTableau(50, myLabels.Item("YI") & ".", False)
+                AddLegendeTableau(50, myLabels.Item("YI") & ".", True)
 
                 AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTableau / 2), "00"))
                 InitialiseLigne(3, HLIGNEENTETE)
