@@ -93,8 +93,8 @@ Partial Module Mod_CalculationSheet
             ' lines are hard-coded text written next to values formatted under that setting.
             indDimensionUnit = 1
             ' The area column reads CHS_Exterior.Area. The mass per metre on the same line is
-            ' RHOACIER multiplied by Section.Area, formatted to three decimals.
-            AddLigneNDC(BSL + "T20" + " A" + BSL + "T25 = " & GetStringInUnit(MyMember.CompositeSection.CHS_Exterior.Area, Enum_TypeOfVariable.Surface, False) & " cm" & BSL + "+2" & BSL + "=" & BSL + "T60 m" & BSL + "T65 = " & Format(RHOACIER * MyMember.CompositeSection.Section.Area, "0.000") & " kg/m")
+            ' RHOACIER multiplied by CHS_Exterior.Area, formatted to three decimals.
+            AddLigneNDC(BSL + "T20" + " A" + BSL + "T25 = " & GetStringInUnit(MyMember.CompositeSection.CHS_Exterior.Area, Enum_TypeOfVariable.Surface, False) & " cm" & BSL + "+2" & BSL + "=" & BSL + "T60 m" & BSL + "T65 = " & Format(RHOACIER * MyMember.CompositeSection.CHS_Exterior.Area, "0.000") & " kg/m")
             ' For a circular tube the y and z values are equal, so one y-axis figure is printed
             ' for both axes. The same holds for the inertia and section moduli lines that follow.
             AddLigneNDC(BSL + "T20" + " A" + BSL + "-v,y" + BSL + "= = A" & BSL & "-v,z" & BSL & "=" & BSL & "T25 = " & GetStringInUnit(MyMember.CompositeSection.CHS_Exterior.Avy, Enum_TypeOfVariable.Surface, False) & " cm" & BSL & "+2" & BSL & "=")
@@ -307,10 +307,10 @@ Partial Module Mod_CalculationSheet
 
                         ' m_cay is max(40, Bf·kLengthUnits(2)/6). For example, a scaled flange
                         ' width of 300 gives max(40, 50) = 50. cay() is scaled before the equality
-                        ' test but passed unscaled to IsGreater against m_cay.
+                        ' test and before IsGreater against m_cay.
                         If Math.Abs(MyMember.CompositeSection.cay() * kLengthUnits(2) - m_cay) <= 0.00001 Then
                             AddLigneNDC(BSL + "T40" + "c" & BSL & "-a,y" & BSL & "= = " & Format(MyMember.CompositeSection.cay() * kLengthUnits(2), "0") & " mm = max(40mm; b/6)")
-                        ElseIf IsGreater(MyMember.CompositeSection.cay(), m_cay) Then
+                        ElseIf IsGreater(MyMember.CompositeSection.cay() * kLengthUnits(2), m_cay) Then
                             AddLigneNDC(BSL + "T40" + "c" & BSL & "-a,y" & BSL & "= = " & Format(MyMember.CompositeSection.cay() * kLengthUnits(2), "0") & " mm > max(40mm; b/6) = " & Format(m_cay, "0.0") & " mm")
                         End If
 
@@ -318,7 +318,7 @@ Partial Module Mod_CalculationSheet
                         ' flange width Bf, not from a separate z-direction value.
                         If Math.Abs(MyMember.CompositeSection.caz() * kLengthUnits(2) - m_cay) <= 0.00001 Then
                             AddLigneNDC(BSL + "T40" + "c" & BSL & "-a,z" & BSL & "= = " & Format(MyMember.CompositeSection.caz() * kLengthUnits(2), "0") & " mm = max(40mm; b/6)")
-                        ElseIf IsGreater(MyMember.CompositeSection.caz(), m_cay) Then
+                        ElseIf IsGreater(MyMember.CompositeSection.caz() * kLengthUnits(2), m_cay) Then
                             AddLigneNDC(BSL + "T40" + "c" & BSL & "-a,z" & BSL & "= = " & Format(MyMember.CompositeSection.caz() * kLengthUnits(2), "0") & " mm > max(40mm; b/6) = " & Format(m_cay, "0.0") & " mm ")
                         End If
 
@@ -491,13 +491,13 @@ Partial Module Mod_CalculationSheet
                         'Saut de page
                         If nbLignes > 52 AndAlso I < MyMember.CompositeSection.nbBars - 1 Then
                             ' The same overflow rule as the z table applies. Here the continuation
-                            ' legend passes False.
+                            ' legend passes True.
                             FinTableau()
                             SautePage()
                             If nbLignes + 4 > 52 Then
                                 SautePage()
                             End If
-                            AddLegendeTableau(50, Dico("YI") + ".", False)
+                            AddLegendeTableau(50, Dico("YI") + ".", True)
                             AddLigneNDC(BSL + "TABLEAU " + Format(50 - CInt(LargeurTotale / 2), "00"))
                             InitialiseLigne(3, HLIGNEENTETE)
                             AddCelluleFond(m_LargeursTableau(0), 15, PositionTexteInCell.Centre, Dico("NO"))
