@@ -259,11 +259,13 @@ Partial Module Mod_CalculationSheet
                             Call AddCelluleFond(tabLargeurColumns(6), 15, PositionTexteInCell.Centre, "x (" + tabLengthUnits(indLengthUnit) + ")")
                             Call AddCelluleFond(tabLargeurColumns(7), 15, PositionTexteInCell.Centre, "<= L/" + CStr(MyMember.ECFactors.W3Lim))
 
+                            Dim nbLignesEcrites As Integer = 0
                             For i = 0 To MyMember.CombinaisonsELS.Count - 1
 
                                 If MyMember.CombinaisonsELS(i).IsChecked Then
 
                                     Call InitialiseLigne(8, HLIGNE)
+                                    nbLignesEcrites += 1
 
                                     Call AddCellule(tabLargeurColumns(0), 15, PositionTexteInCell.Centre, MyMember.CombinaisonsELS(i).Name)
                                     Dim strCaseName As String = String.Empty
@@ -323,7 +325,7 @@ Partial Module Mod_CalculationSheet
                                     End If
                                     ' S'il nous reste moins de 5 lignes et 
                                     ' que l'on doit écrire le tableau sur deux pages on affiche l'entête du tableau
-                                    If nbLignes > 54 AndAlso i < nbCombiVerified Then
+                                    If nbLignes > 54 AndAlso nbLignesEcrites < nbCombiVerified Then
                                         Call FinTableau()
                                         Call SautePage()
                                         Call AddLigneNDC("\TABLEAU " + Format(50 - CInt(LargeurColumns / 2), "00"))
@@ -358,9 +360,11 @@ Partial Module Mod_CalculationSheet
 
                     End If
 
-                    ' The flag follows only the total-load deflection W3max against L/WmaxLim. It
+                    ' The flag follows the total-load deflection W3max against L/WmaxLim and the
+                    ' deflection without permanent load W3maxwithoutG against L/W3Lim. It
                     ' replaces the value set before the report lines.
-                    IsSatisfied = W3max <= MyMember.Length / MyMember.ECFactors.WmaxLim
+                    IsSatisfied = W3max <= MyMember.Length / MyMember.ECFactors.WmaxLim _
+                                  AndAlso W3maxwithoutG <= MyMember.Length / MyMember.ECFactors.W3Lim
 
                 End If
 
@@ -407,7 +411,7 @@ Partial Module Mod_CalculationSheet
                                 ' Larger deflections give lower frequencies.
                                 myf(i) = 15.81 / (Math.Sqrt(myMmax(i) * 1000))
                                 ' recherche de la frequence la plus petite
-                                If i = 1 OrElse myf(i) < minf Then
+                                If minf = 0 OrElse myf(i) < minf Then
                                     minf = myf(i)
                                     indcasef = i
                                 End If
