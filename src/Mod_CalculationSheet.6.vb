@@ -144,18 +144,18 @@ Partial Module Mod_CalculationSheet
         Dim Coef As Double
         Dim Titre As String
 
-        ' The section heading is printed once, by the first branch whose list is non-empty and
-        ' whose report option is on. If none qualifies, no heading is written.
+        ' The section heading is printed once, by the first branch whose table is printed below,
+        ' using the same conditions. If none qualifies, no heading is written.
         If MyMember.CombinaisonsELU.Count > 0 AndAlso MyMember.NDCperso.lParam_Combinations_ULS Then
 
             AddTitre(2, MyLibelles("COMBINATIONS"))
 
-        ElseIf MyMember.CombinaisonsELS.Count > 0 AndAlso MyMember.NDCperso.lParam_Combinations_SLS Then
+        ElseIf MyMember.CombinaisonsELS.Count > 0 AndAlso MyMember.ElementType = Enum_ElementTypes.Steel AndAlso MyMember.NDCperso.lParam_Combinations_SLS Then
 
             AddTitre(2, MyLibelles("COMBINATIONS"))
 
 
-        ElseIf MyMember.CombinaisonsELF.Count > 0 AndAlso MyMember.NDCperso.lParam_Combinations_FIRE Then
+        ElseIf MyMember.Fire.lCalculation AndAlso MyMember.CombinaisonsELF.Count > 0 AndAlso MyMember.NDCperso.lParam_Combinations_FIRE Then
 
             AddTitre(2, MyLibelles("COMBINATIONS"))
 
