@@ -496,11 +496,13 @@ Partial Module Mod_CalculationSheet
 
                                             'Mise à jour du surlignage des lignes de valeurs
                                             '=====================================================
+                                            Dim nbLignesEcrites As Integer = 0
                                             For I = 0 To MyMember.CombinaisonsELS.Count - 1
                                                 ' Same filter as the search loop, so the rows match
                                                 ' exactly the combinations whose slots were filled.
                                                 If MyMember.CombinaisonsELS(I).IsChecked AndAlso Not MyMember.CombinaisonsELS(I).CheckIfNoForces Then
                                                     InitialiseLigne(8, HLIGNE)
+                                                    nbLignesEcrites += 1
                                                     AddCellule(Largeur(0), 15, PositionTexteInCell.Centre, MyMember.CombinaisonsELS(I).Name)
 
                                                     ' Builds the combination formula text. G appears
@@ -571,7 +573,7 @@ Partial Module Mod_CalculationSheet
 
                                                     'Paginer si le nombre maximum de lignes est dépassé
                                                     '========================================================
-                                                    If nbLignes > 52 AndAlso I < NbCombELS_Flèche Then
+                                                    If nbLignes > 52 AndAlso nbLignesEcrites < NbCombELS_Flèche Then
                                                         ' Past 52 lines the table is closed, a page is
                                                         ' started and both header rows are repeated, so
                                                         ' every page of the table has its own headings.
@@ -643,6 +645,7 @@ Partial Module Mod_CalculationSheet
 
                                             'Mise à jour du surlignage des lignes de valeurs
                                             '=====================================================
+                                            Dim nbLignesEcrites As Integer = 0
                                             For I = 0 To MyMember.CombinaisonsELS.Count - 1
                                                 ' Rows are filtered and the combination text is
                                                 ' built as in the z table; only the value arrays
@@ -650,6 +653,7 @@ Partial Module Mod_CalculationSheet
                                                 If MyMember.CombinaisonsELS(I).IsChecked AndAlso Not MyMember.CombinaisonsELS(I).CheckIfNoForces Then
 
                                                     InitialiseLigne(8, HLIGNE)
+                                                    nbLignesEcrites += 1
                                                     AddCellule(Largeur(0), 15, PositionTexteInCell.Centre, MyMember.CombinaisonsELS(I).Name)
 
                                                     Dim Co As String = String.Empty
@@ -705,7 +709,7 @@ Partial Module Mod_CalculationSheet
 
                                                     'Paginer si le nombre maximum de lignes est dépassé
                                                     '========================================================
-                                                    If nbLignes > 52 AndAlso I < NbCombELS_Flèche Then
+                                                    If nbLignes > 52 AndAlso nbLignesEcrites < NbCombELS_Flèche Then
                                                         FinTableau()
                                                         SautePage()
 
@@ -862,10 +866,10 @@ Partial Module Mod_CalculationSheet
 
 
                                             ' Keeps the lowest frequency and its load case index
-                                            ' in lc_Max. At I = 1 the value is taken
+                                            ' in lc_Max. The first frequency found is taken
                                             ' unconditionally; later combinations replace it only
                                             ' if strictly lower.
-                                            If I = 1 OrElse FreqMin_Combi(I) < FreqMin_LC Then
+                                            If FreqMin_LC <= 0 OrElse FreqMin_Combi(I) < FreqMin_LC Then
                                                 FreqMin_LC = FreqMin_Combi(I)
                                                 lc_Max = I
                                             End If
