@@ -36,7 +36,7 @@ Partial Friend Module Mod_CalculationSheet
     ''' block, so it holds no entries between builds; the section methods read their own local
     ''' dictionaries instead.
     ''' </summary>
-    Private Bloc As Dictionary(Of String, String)
+    Private Bloc As New Dictionary(Of String, String)
 
     ''' <summary>
     ''' These keep the user's unit indices while the sheet is written with fixed indices;
