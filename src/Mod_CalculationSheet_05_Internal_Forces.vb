@@ -125,9 +125,10 @@ Partial Module Mod_CalculationSheet
                     End If
 
                     ' A combination without forces prints a single line. It gets no reactions and
-                    ' no table, and it is not counted in NIEd.
+                    ' no table, but it is still counted in NIEd.
                     If MyMember.CombinaisonsELU(i).CheckIfNoForces Then
                         AddLigneNDC(TABW2 & Bloc("NOFORCE"))
+                        NIEd += 1
                     Else
                         AddLigneNDC(TABW2 & Bloc("NORMALFORCE") & " :" & TAB01 & "N\-Ed\=\T45 = " & GetStringInUnit(MyMember.CombinaisonsELU(i).LoadCase.AxialForce, Enum_TypeOfVariable.Force, True))
 
@@ -320,9 +321,9 @@ Partial Module Mod_CalculationSheet
                             End If
                             FinTableau()
                             SauteLigne()
-                            ' NIEd counts only combinations whose table was printed. A page break
-                            ' follows each one until NIEd reaches iCombi, the count of all checked
-                            ' combinations.
+                            ' NIEd counts combinations whose table was printed and combinations
+                            ' without forces. A page break follows each table until NIEd reaches
+                            ' iCombi, the count of all checked combinations.
                             NIEd += 1
                             If NIEd < iCombi Then SautePage()
                         End If
