@@ -380,6 +380,7 @@ Module Mod_GraphicalTools
             Tmp = xQ2 : xQ2 = xQ1 : xQ1 = Tmp
             Tmp = yQ2 : yQ2 = yQ1 : yQ1 = Tmp
             Tmp = hFleche2 : hFleche2 = hFleche1 : hFleche1 = Tmp
+            Tmp = qQ2 : qQ2 = qQ1 : qQ1 = Tmp
         End If
         xp1Fleche = xQ1 - hFleche1 * SinQ : xp2Fleche = xQ2 - hFleche2 * SinQ
         yp1Fleche = yQ1 + hFleche1 * CosQ : yp2Fleche = yQ2 + hFleche2 * CosQ
@@ -412,6 +413,7 @@ Module Mod_GraphicalTools
         ' end intensity decides which way that arrow points.
         AddFlecheForce(MyGr, MyParAff, FlecheEchelle, xQ1, yQ1, dCarac, hFleche1, RatioF1 * Alpha, Couleur, True, lRemplissage, qQ1 >= 0, Enum_TypeOfVariable.LineForce)
         AddFlecheForce(MyGr, MyParAff, FlecheEchelle, xQ2, yQ2, dCarac, hFleche2, RatioF2 * Alpha, Couleur, True, lRemplissage, qQ2 >= 0, Enum_TypeOfVariable.LineForce)
+        MyForcePen.Dispose()
 
     End Sub
 
@@ -452,7 +454,7 @@ Module Mod_GraphicalTools
                     PointFleche1 = New PointF(xEcran(MyParAff, xCentre), yEcran(MyParAff, yRef - dCarac / 2 - dCarac / 3))
                     LGradBr = New Drawing2D.LinearGradientBrush(PointFleche2, PointFleche1, BkgColor, BkgColor)
                 End If
-                AddTexte(MyGr, Brushes.Black, GetStringInUnit(Moment, Enum_TypeOfVariable.Moment, False), MyFontCotation, xCentre + (3 * dCarac / 3) * Cos(beta1), yRef + (3 * dCarac / 4) * Sin(beta1), 0, MyParAff, HorizontalAlignment.Right, VerticalAlignement.Bottom)
+                AddTexte(MyGr, Brushes.Black, GetStringInUnit(Moment, Enum_TypeOfVariable.Moment, False), MyFontCotation, xCentre + (3 * dCarac / 4) * Cos(beta1), yRef + (3 * dCarac / 4) * Sin(beta1), 0, MyParAff, HorizontalAlignment.Right, VerticalAlignement.Bottom)
             Else
                 beta1 = 5 * PI / 4
                 beta2 = 3 * PI / 4
@@ -494,7 +496,7 @@ Module Mod_GraphicalTools
                     PointFleche1 = New PointF(xEcran(MyParAff, xCentre), yEcran(MyParAff, yRef + dCarac / 2))
                     LGradBr = New Drawing2D.LinearGradientBrush(PointFleche2, PointFleche1, BkgColor, BkgColor)
                 End If
-                AddTexte(MyGr, Brushes.Black, GetStringInUnit(Moment, Enum_TypeOfVariable.Moment, False), MyFontCotation, xCentre + (3 * dCarac / 3) * Cos(beta1), yRef + (3 * dCarac / 4) * Sin(beta1), 0, MyParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
+                AddTexte(MyGr, Brushes.Black, GetStringInUnit(Moment, Enum_TypeOfVariable.Moment, False), MyFontCotation, xCentre + (3 * dCarac / 4) * Cos(beta1), yRef + (3 * dCarac / 4) * Sin(beta1), 0, MyParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
             End If
         End If
         ' The arc is always both filled and outlined. The inner radius is dCarac/2, the band
@@ -650,7 +652,7 @@ Module Mod_GraphicalTools
             If xExt = xOri Then
                 alpha = -90
             Else
-                alpha = -((yExt - yOri) / (xExt - xOri)) / PI * 180 ' Angle en degré
+                alpha = -Atan((yExt - yOri) / (xExt - xOri)) / PI * 180 ' Angle en degré
             End If
             If yExt = yOri Then
                 xDJ = xOri : xFJ = xExt
