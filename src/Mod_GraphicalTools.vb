@@ -519,6 +519,9 @@ Module Mod_GraphicalTools
             tmp = Q2
             Q2 = Q1
             Q1 = tmp
+            tmp = qQ2
+            qQ2 = qQ1
+            qQ1 = tmp
         End If
 
         ' The top line adds the raw load values to y, so qQ1 and qQ2 are used directly as world
@@ -555,6 +558,7 @@ Module Mod_GraphicalTools
         AddFlecheForce(MyGr, MyParAff, FlecheEchelle, xQ1, yQ1, dCarac, Q1, CoefQ1 * Alpha, Couleur, True, lRemplissage, qQ1 >= 0, Unit:=Enum_TypeOfVariable.LineForce)
         ' Fleche Avant Droite
         AddFlecheForce(MyGr, MyParAff, FlecheEchelle, xQ2, yQ2, dCarac, Q2, CoefQ2 * Alpha, Couleur, True, lRemplissage, qQ2 >= 0, Unit:=Enum_TypeOfVariable.LineForce)
+        PenLine.Dispose()
 
     End Sub
 
@@ -603,7 +607,7 @@ Module Mod_GraphicalTools
                 End If
                 ' The label is anchored off the alphaD end of the arc and right-aligned, so it
                 ' extends away from the span.
-                AddTexte(MyGr, Brushes.Black, GetStringInUnit(Moment, Enum_TypeOfVariable.Moment, False), MyFontCotation, xF + 3 * dCarac / 3 * Math.Cos(alphaD), yRef + 3 * dCarac / 4 * Math.Sin(alphaD), 0, MyParAff, HorizontalAlignment.Right, VerticalAlignement.Bottom)
+                AddTexte(MyGr, Brushes.Black, GetStringInUnit(Moment, Enum_TypeOfVariable.Moment, False), MyFontCotation, xF + 3 * dCarac / 4 * Math.Cos(alphaD), yRef + 3 * dCarac / 4 * Math.Sin(alphaD), 0, MyParAff, HorizontalAlignment.Right, VerticalAlignement.Bottom)
             Else
                 ' si le moment est negatif
                 alphaD = 5 * Math.PI / 4
@@ -654,7 +658,7 @@ Module Mod_GraphicalTools
                     MyPointMin = New PointF(xEcran(MyParAff, xF), yEcran(MyParAff, yRef - dCarac / 2 - dCarac / 3))
                     colorF = New Drawing2D.LinearGradientBrush(MyPointMin, MyPointMax, MyColor, MyColor)
                 End If
-                AddTexte(MyGr, Brushes.Black, GetStringInUnit(Moment, Enum_TypeOfVariable.Moment, False), MyFontCotation, xF + 3 * dCarac / 3 * Math.Cos(alphaD), yRef + 3 * dCarac / 4 * Math.Sin(alphaD), 0, MyParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
+                AddTexte(MyGr, Brushes.Black, GetStringInUnit(Moment, Enum_TypeOfVariable.Moment, False), MyFontCotation, xF + 3 * dCarac / 4 * Math.Cos(alphaD), yRef + 3 * dCarac / 4 * Math.Sin(alphaD), 0, MyParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
             End If
         End If
         ' Every size is a fraction of dCarac: inner radius dCarac/2, band dCarac/4, head length
@@ -853,7 +857,7 @@ Module Mod_GraphicalTools
             If xExt = xOri Then
                 Angle = -90
             Else
-                Angle = -(yExt - yOri) / (xExt - xOri) / Math.PI * 180
+                Angle = -Math.Atan((yExt - yOri) / (xExt - xOri)) / Math.PI * 180
             End If
             ' A level pair is set off straight up by vCote, which also avoids the division by yExt
             ' - yOri below.
