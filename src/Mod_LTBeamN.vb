@@ -421,9 +421,8 @@ Module Mod_LTBeamN
         End With
 
         Lignes.Add("#ENDBLOC")
-        ' The file extension is replaced by "ltbx". With no "." in FileName, LastIndexOf returns
-        ' -1 and the path collapses to just "ltbx".
-        WriteToTextFile(FileName.Substring(0, FileName.LastIndexOf(".") + 1) & "ltbx", Lignes)
+        ' The file extension is replaced by "ltbx", or added when the file name has none.
+        WriteToTextFile(System.IO.Path.ChangeExtension(FileName, "ltbx"), Lignes)
     End Sub
 
     ' Les valeurs du modele sont deja en daN et cm : ecrites sans conversion ni unite.
