@@ -1161,7 +1161,7 @@ Module Mod_NewDatabase
             For nj = 0 To nbStandard - 1
                 Gamme.Profiles(Label).IStandard(nj) = IndStandard(nj)
             Next nj
-            If IndSoft(ThisSoftIndex) = 1 Then ' Strategic decision to force the software to appear as not compatible if IndSoft == 0; Even if the BD can change
+            If ThisSoftIndex >= 0 AndAlso ThisSoftIndex < IndSoft.Length AndAlso IndSoft(ThisSoftIndex) = 1 Then ' Strategic decision to force the software to appear as not compatible if IndSoft == 0; Even if the BD can change
                 Gamme.Profiles(Label).lSoftCompatible = True
             Else
                 Gamme.Profiles(Label).lSoftCompatible = False
@@ -1288,7 +1288,7 @@ Module Mod_NewDatabase
             For nj = 0 To nbStandard - 1
                 Gamme.Profiles(Label).IStandard(nj) = IndStandard(nj)
             Next nj
-            If IndSoft(ThisSoftIndex) = 1 Then
+            If ThisSoftIndex >= 0 AndAlso ThisSoftIndex < IndSoft.Length AndAlso IndSoft(ThisSoftIndex) = 1 Then
                 Gamme.Profiles(Label).lSoftCompatible = True
             Else
                 Gamme.Profiles(Label).lSoftCompatible = False
@@ -1398,7 +1398,7 @@ Module Mod_NewDatabase
             For nj = 0 To nbStandard - 1
                 Gamme.Profiles(Label).IStandard(nj) = IndStandard(nj)
             Next nj
-            If IndSoft(ThisSoftIndex) = 1 Then
+            If ThisSoftIndex >= 0 AndAlso ThisSoftIndex < IndSoft.Length AndAlso IndSoft(ThisSoftIndex) = 1 Then
                 Gamme.Profiles(Label).lSoftCompatible = True
             Else
                 Gamme.Profiles(Label).lSoftCompatible = False
@@ -1505,7 +1505,7 @@ Module Mod_NewDatabase
             For nj = 0 To nbStandard - 1
                 Gamme.Profiles(Label).IStandard(nj) = IndStandard(nj)
             Next nj
-            If IndSoft(ThisSoftIndex) = 1 Then
+            If ThisSoftIndex >= 0 AndAlso ThisSoftIndex < IndSoft.Length AndAlso IndSoft(ThisSoftIndex) = 1 Then
                 Gamme.Profiles(Label).lSoftCompatible = True
             Else
                 Gamme.Profiles(Label).lSoftCompatible = False
