@@ -653,7 +653,7 @@ Module Mod_StartUp
       ' flag is swapped into position Ordre so that the flag order follows the order of the
       ' language list.
       If Drapeaux(i).Substring(0, 2).ToUpper = Langue.Substring(0, 2).ToUpper Then
-        If i <> Ordre Then
+        If i <> Ordre AndAlso Ordre < IL.Images.Count Then
           Dim BG As System.Drawing.Image = IL.Images.Item(i)
           IL.Images.Item(i) = IL.Images.Item(Ordre)
           IL.Images.Item(Ordre) = BG
@@ -675,8 +675,9 @@ Module Mod_StartUp
   End Sub
 
   Private Sub WriteVersionPriroNorToFile(ByVal lPriroNor As Boolean)
-    Dim F As New IO.StreamWriter(DirectoryMEMBER.Installation + "\" + FileMEMBER.CommonName + ".bin", False)
+    Dim F As IO.StreamWriter = Nothing
     Try
+      F = New IO.StreamWriter(DirectoryMEMBER.Installation + "\" + FileMEMBER.CommonName + ".bin", False)
       If lPriroNor Then
         ' No newline is written; ReadLine still returns "1000" or "1001".
         F.Write(CStr(1000))
@@ -685,7 +686,7 @@ Module Mod_StartUp
       End If
     Catch ex As Exception
     Finally
-      F.Close()
+      If F IsNot Nothing Then F.Close()
     End Try
   End Sub
 
@@ -745,7 +746,7 @@ Module Mod_StartUp
         ' C:\d\Beam.a3c after trimming spaces and quotes. This replaces the value read at 685.
         FichierDefaut = entreeString.Substring(deb + 5).Trim.Trim(CChar(""""))
 
-        lOK = IO.File.Exists(FichierDefaut)
+        lOuvrirFichier = IO.File.Exists(FichierDefaut)
 
       End If
 
