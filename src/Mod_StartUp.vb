@@ -95,13 +95,13 @@ Module Mod_StartUp
                             Dim Lines As New List(Of String)
                             MyNote.EcrireNote(Lines)
 
-                            WriteToTextFile(MyMember.FileName.Substring(0, MyMember.FileName.LastIndexOf(".")) & ".txt", Lines)
+                            WriteToTextFile(System.IO.Path.ChangeExtension(MyMember.FileName, "txt"), Lines)
                         Else
                             Dim NiveauNDC As Enum_NiveauDetailNDC
                             NiveauNDC = InformationMEMBER.NiveauNDC
                             InformationMEMBER.NiveauNDC = Enum_NiveauDetailNDC.Synthese
                             CreateCalculationSheet(MyMember, True)
-                            WriteToTextFile(MyMember.FileName.Substring(0, MyMember.FileName.LastIndexOf(".")) & ".a3cr", LinesA3CR)
+                            WriteToTextFile(System.IO.Path.ChangeExtension(MyMember.FileName, "a3cr"), LinesA3CR)
                             InformationMEMBER.NiveauNDC = NiveauNDC
                         End If
 
@@ -489,7 +489,7 @@ Module Mod_StartUp
             If InformationMEMBER.LangueHelp = String.Empty And tabLangueHelp.Count > 0 Then
                 Dim LanguageHelpExists As Boolean = False
                 For K As Integer = 0 To tabLangueHelp.Count - 1
-                    If tabLangueHelp(K).Substring(0, 2).ToUpper = tabLangue(indLangueWarning).Substring(0, 2).Trim.ToUpper Then
+                    If tabLangueHelp(K).Substring(0, 2).ToUpper = InformationMEMBER.Langue.Substring(0, 2).Trim.ToUpper Then
                         LanguageHelpExists = True
                         indLangueHelp = K
                         Exit For
@@ -780,7 +780,14 @@ Module Mod_StartUp
                                 lUpdateProfils = ExisteVersionPlusRecenteMemeFormat(OptionsDataBase.VersionBaseProfiles, strucVersionDtB_Candidat_profiles)
                             End If
                         End If
-                        If lUpdateVersion OrElse lUpdateProfils Then
+                        Dim lUpdateAciers As Boolean = False
+                        If lWebSectionsControl OrElse lOuvertureForcee Then
+                            If dicMAJ.ContainsKey("BASESTE") AndAlso dicMAJ.ContainsKey("FORMSTE") Then
+                                AnalyseInfoVersion(dicMAJ("BASESTE"), CInt(dicMAJ("FORMSTE")), strucVersionDtB_Candidat_steel)
+                                lUpdateAciers = ExisteVersionPlusRecenteMemeFormat(OptionsDataBase.VersionBaseAciers, strucVersionDtB_Candidat_steel)
+                            End If
+                        End If
+                        If lUpdateVersion OrElse lUpdateProfils OrElse lUpdateAciers Then
                             ' Création du formulaire
                             frm_NewVersion.btn_Exit.Visible = Not lOuvertureForcee
 
@@ -872,8 +879,9 @@ Module Mod_StartUp
     End Sub
 
     Private Sub WriteVersionPriroNorToFile(ByVal lPriroNor As Boolean)
-        Dim bw As New StreamWriter(DirectoryMEMBER.Installation & "\" & FileMEMBER.CommonName & ".bin", False)
+        Dim bw As StreamWriter = Nothing
         Try
+            bw = New StreamWriter(DirectoryMEMBER.Installation & "\" & FileMEMBER.CommonName & ".bin", False)
             If lPriroNor Then
                 bw.Write("1000")
             Else
@@ -882,7 +890,7 @@ Module Mod_StartUp
         Catch ex As Exception
 
         Finally
-            bw.Close()
+            If bw IsNot Nothing Then bw.Close()
         End Try
     End Sub
 
@@ -918,7 +926,7 @@ Module Mod_StartUp
                         ind = Commande.ToUpper.IndexOf("/BATCH")
                     End If
 
-                    FichierDefaut = Commande.Substring(ind + 7).Trim
+                    FichierDefaut = Commande.Substring(ind + 7).Trim.Trim(New Char() {""""})
                     lOK = File.Exists(FichierDefaut)
                     lOuvrirFichier = True
 
@@ -949,7 +957,7 @@ Module Mod_StartUp
                         ind = Commande.ToUpper.IndexOf("/SYNTHESIS")
                     End If
 
-                    FichierDefaut = Commande.Substring(ind + 11).Trim
+                    FichierDefaut = Commande.Substring(ind + 11).Trim.Trim(New Char() {""""})
                     lOK = File.Exists(FichierDefaut)
                     lOuvrirFichier = True
 
@@ -979,7 +987,7 @@ Module Mod_StartUp
                         ind = Commande.ToUpper.IndexOf("/TABLE")
                     End If
 
-                    FichierDefaut = Commande.Substring(ind + 7).Trim
+                    FichierDefaut = Commande.Substring(ind + 7).Trim.Trim(New Char() {""""})
                     lOK = File.Exists(FichierDefaut)
                     lOuvrirFichier = True
 
@@ -1000,7 +1008,7 @@ Module Mod_StartUp
         Dim iPos As Integer = strCommand.ToUpper.IndexOf(".EXE")
         FichierDefaut = strCommand.Substring(iPos + 5).Trim.Trim(New Char() {""""})
 
-        lOK = File.Exists(FichierDefaut)
+        lOuvrirFichier = File.Exists(FichierDefaut)
     End Sub
 
     Private Sub CheckLNG()
