@@ -944,7 +944,7 @@ Module Mod_Tools
 
                     Case "LANG" ' _________________________________________     LANGUE PROGRAMME
                         InformationMEMBER.Langue = strValeur
-                        indLangue = 0
+                        indLangue = tabLangue.Count
                         For iLangue As Integer = 0 To tabLangue.Count - 1
                             ' Only the first two letters are compared, case-insensitively, because
                             ' Write_INIFile stores just that upper-case code.
@@ -966,7 +966,7 @@ Module Mod_Tools
 
                     Case "HELP" ' _________________________________________     LANGUE DU Help
                         InformationMEMBER.LangueHelp = strValeur
-                        indLangueHelp = 0
+                        indLangueHelp = tabLangueHelp.Count
                         For iLangue As Integer = 0 To tabLangueHelp.Count - 1
                             If tabLangueHelp.Item(iLangue).Substring(0, 2).ToUpper = InformationMEMBER.LangueHelp.Trim.ToUpper Then
                                 indLangueHelp = iLangue
@@ -1240,6 +1240,7 @@ Module Mod_Tools
         ' again before each new cls_Combinaison is built.
         Dim tabIncrementation() As Double = New Double(tabMembers.Item(indMemberEnCours).LoadCases.Count - 1) {}
         Dim tabPsi() As Double = New Double(tabMembers.Item(indMemberEnCours).LoadCases.Count - 1) {}
+        Dim lCompanion() As Boolean = New Boolean(tabMembers.Item(indMemberEnCours).LoadCases.Count - 1) {}
         Dim tit As New cls_LinesOfFile(FileMEMBER.Langue, "#FRMCOMBINAISONS")
         Dim tabMessage As New Dictionary(Of String, String)
         Dim strDescription As String
@@ -1310,6 +1311,7 @@ Module Mod_Tools
             ' the While loop starts from the set with no companions.
             For iCas As Integer = 1 To tabMembers.Item(indMemberEnCours).LoadCases.Count - 1
                 tabIncrementation(iCas) = 0
+                lCompanion(iCas) = False
             Next iCas
             '----------------------------------
             ' Ajout de la combinaison naturelle
@@ -1341,10 +1343,10 @@ Module Mod_Tools
             While EtendreCombiNat
                 EtendreCombiNat = False
                 ' This scans the companion cases from the highest index down and stops at the
-                ' first one whose factor is still 0, skipping the leading case j. A zero factor is
-                ' the only marker that a case is absent from the current combination.
+                ' first one not yet included, skipping the leading case j. lCompanion marks which
+                ' cases are present in the current combination.
                 For kf = tabMembers.Item(indMemberEnCours).LoadCases.Count - 1 To 1 Step -1
-                    If kf <> j And tabIncrementation(kf) = 0 Then
+                    If kf <> j And Not lCompanion(kf) Then
                         EtendreCombiNat = True
                         Exit For
                     End If
@@ -1358,8 +1360,10 @@ Module Mod_Tools
                     For iRaz As Integer = kf + 1 To tabMembers.Item(indMemberEnCours).LoadCases.Count - 1
                         If iRaz <> j Then
                             tabIncrementation(iRaz) = 0
+                            lCompanion(iRaz) = False
                         End If
                     Next iRaz
+                    lCompanion(kf) = True
                     No_ComboNat_ELU += 1
                     tabIncrementation(0) = tabMembers.Item(indMemberEnCours).Gamma.GammaGSup
                     tabIncrementation(j) = tabMembers.Item(indMemberEnCours).Gamma.GammaQ
@@ -1418,6 +1422,7 @@ Module Mod_Tools
         For j As Integer = 1 To tabMembers.Item(indMemberEnCours).LoadCases.Count - 1
             For iCas As Integer = 1 To tabMembers.Item(indMemberEnCours).LoadCases.Count - 1
                 tabIncrementation(iCas) = 0
+                lCompanion(iCas) = False
             Next iCas
             No_ComboNat_ELS += 1
             tabIncrementation(0) = 1
@@ -1434,12 +1439,20 @@ Module Mod_Tools
             While EtendreCombiNat
                 EtendreCombiNat = False
                 For kf = tabMembers.Item(indMemberEnCours).LoadCases.Count - 1 To 1 Step -1
-                    If kf <> j And tabIncrementation(kf) = 0 Then
+                    If kf <> j And Not lCompanion(kf) Then
                         EtendreCombiNat = True
                         Exit For
                     End If
                 Next kf
                 If EtendreCombiNat Then
+                    ' The slots above kf are cleared before kf is set, as in the ULS loop.
+                    For iRaz As Integer = kf + 1 To tabMembers.Item(indMemberEnCours).LoadCases.Count - 1
+                        If iRaz <> j Then
+                            tabIncrementation(iRaz) = 0
+                            lCompanion(iRaz) = False
+                        End If
+                    Next iRaz
+                    lCompanion(kf) = True
                     No_ComboNat_ELS += 1
                     tabIncrementation(0) = 1
                     tabIncrementation(j) = 1
@@ -1454,14 +1467,6 @@ Module Mod_Tools
                         MyCombinaison = New cls_Combinaison(strDescription, String.Empty, Enum_TypeOfG.G, j, True, tabIncrementation, True, Enum_FirePsi.None)
                     End If
                     MyCombinaisonsELS.Add(MyCombinaison)
-                    ' Here the slots above kf are cleared after the combination is added, not
-                    ' before as in the ULS loop. The sequence of companion sets is the same
-                    ' because the next search starts from the top again.
-                    For iRaz As Integer = kf + 1 To tabMembers.Item(indMemberEnCours).LoadCases.Count - 1
-                        If iRaz <> j Then
-                            tabIncrementation(iRaz) = 0
-                        End If
-                    Next iRaz
                 End If
             End While
         Next j
@@ -1488,6 +1493,7 @@ Module Mod_Tools
         For j As Integer = 1 To tabMembers.Item(indMemberEnCours).LoadCases.Count - 1
             For iCas As Integer = 1 To tabMembers.Item(indMemberEnCours).LoadCases.Count - 1
                 tabIncrementation(iCas) = 0
+                lCompanion(iCas) = False
             Next iCas
             No_ComboNat_FIRE += 1
             tabIncrementation(0) = 1
@@ -1518,16 +1524,24 @@ Module Mod_Tools
             While EtendreCombiNat
                 EtendreCombiNat = False
                 For kf = tabMembers.Item(indMemberEnCours).LoadCases.Count - 1 To 1 Step -1
-                    If kf <> j And tabIncrementation(kf) = 0 Then
+                    If kf <> j And Not lCompanion(kf) Then
                         EtendreCombiNat = True
                         Exit For
                     End If
                 Next kf
                 If EtendreCombiNat Then
+                    ' The slots above kf are cleared before kf is set, as in the ULS loop.
+                    For iRaz As Integer = kf + 1 To tabMembers.Item(indMemberEnCours).LoadCases.Count - 1
+                        If iRaz <> j Then
+                            tabIncrementation(iRaz) = 0
+                            lCompanion(iRaz) = False
+                        End If
+                    Next iRaz
+                    lCompanion(kf) = True
                     No_ComboNat_FIRE += 1
                     tabIncrementation(0) = 1
-                    ' A companion whose Psi2 is 0 still reads as 0 to the search above, which
-                    ' treats 0 as "not included".
+                    ' A companion whose Psi2 is 0 is still marked as included in lCompanion,
+                    ' so the search above moves on to the next case.
                     tabIncrementation(kf) = tabMembers.Item(indMemberEnCours).LoadCases.Item(kf).Psi2
                     ' The leading factor is put back to Psi1 here because the Psi21 combination
                     ' just before left Psi2 in slot j.
@@ -1551,13 +1565,6 @@ Module Mod_Tools
                         MyCombinaison = New cls_Combinaison(strDescription, String.Empty, Enum_TypeOfG.G, j, True, tabIncrementation, True, Enum_FirePsi.Psi21)
                     End If
                     MyCombinaisonsELF.Add(MyCombinaison)
-                    ' Clearing above kf after both fire combinations keeps the same countdown
-                    ' order as in the ULS and SLS loops.
-                    For iRaz As Integer = kf + 1 To tabMembers.Item(indMemberEnCours).LoadCases.Count - 1
-                        If iRaz <> j Then
-                            tabIncrementation(iRaz) = 0
-                        End If
-                    Next iRaz
                 End If
             End While
         Next j
