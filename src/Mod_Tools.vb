@@ -1068,7 +1068,7 @@ Module Mod_Tools
 
                     Case "LANG"
                         InformationMEMBER.Langue = txtSep
-                        indLangue = 0
+                        indLangue = tabLangue.Count
                         For j As Integer = 0 To tabLangue.Count - 1
                             If tabLangue(j).Substring(0, 2).ToUpper = InformationMEMBER.Langue.Trim.ToUpper Then
                                 indLangue = j
@@ -1098,7 +1098,7 @@ Module Mod_Tools
 
                     Case "HELP"
                         InformationMEMBER.LangueHelp = txtSep
-                        indLangueHelp = 0
+                        indLangueHelp = tabLangueHelp.Count
                         For j As Integer = 0 To tabLangueHelp.Count - 1
                             If tabLangueHelp(j).Substring(0, 2).ToUpper = InformationMEMBER.LangueHelp.Trim.ToUpper Then
                                 indLangueHelp = j
