@@ -114,7 +114,13 @@ Public Class frm_PRSCatalogue
     Const ROWHEIGH As Integer = 21
     Dim MyParAff As strucAffichage
 
-    Dim DecalLabel As Double = CreateGraphics.MeasureString("1000", New Font("Arial", 8)).Width
+    Dim DecalLabel As Double = MeasureDecalLabel()
+
+    Private Function MeasureDecalLabel() As Double
+        Using g As Graphics = CreateGraphics(), f As New Font("Arial", 8)
+            Return g.MeasureString("1000", f).Width
+        End Using
+    End Function
 
     Private Sub InitialiseWindow()
 
@@ -709,6 +715,9 @@ Public Class frm_PRSCatalogue
         If SerieVide Then
             MsgBox(str_NoProfile & " " & strErr & "." & str_Delete, MsgBoxStyle.Critical, Text)
             CataloguePRS.Remove(strErr)
+            For i As Integer = grid_Series.RowCount - 1 To 0 Step -1
+                If CStr(grid_Series.Item(1, i).Value) = strErr Then grid_Series.Rows.RemoveAt(i)
+            Next
         End If
 
         'WE VERIFY IF MODIFICATION ON THE DATA HAVE BEEN DONE
