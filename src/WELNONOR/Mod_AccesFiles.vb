@@ -10,7 +10,7 @@ Imports System.Security.AccessControl
 Module Mod_AccesFiles
 
     Public Sub WriteToTextFile(ByVal Filename As String, ByVal Lines As List(Of String))
-        Dim StreamToWrite As StreamWriter
+        Dim StreamToWrite As StreamWriter = Nothing
         Dim Key As Integer
         Try
             ' False overwrites the file instead of appending.
@@ -27,6 +27,11 @@ Module Mod_AccesFiles
             Voc.CreationBloc(Messages) 'Lit & remplit le dictionaire
             MsgBox(Messages("WRITE"), MsgBoxStyle.Critical, frm_MAIN.Text)
         Finally
+            ' After a failed write the buffer still holds data, so closing may throw again; it
+            ' still releases the file, and the error has already been reported above.
+            If StreamToWrite IsNot Nothing Then
+                Try : StreamToWrite.Close() : Catch : End Try
+            End If
         End Try
     End Sub
 
