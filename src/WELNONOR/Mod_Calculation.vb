@@ -185,8 +185,8 @@ Imports Microsoft.VisualBasic.FileIO
                 ReDim lambdaBarZSeg(MyMember.LateralRestraints.xSections.Count - 2)
                 ReDim lambdaBarZThetaSeg(MyMember.LateralRestraints.xSections.Count - 2)
                 ReDim Ncrz(MyMember.LateralRestraints.xSections.Count - 2)
-                LfySeg(0) = MyMember.Length * MyFire.BucklingLengthCoef
-                LfzSeg(0) = MyMember.Length * MyFire.BucklingLengthCoef
+                LfySeg(0) = LcMem
+                LfzSeg(0) = LcMem
                 Lfy = LfySeg(0)
                 Lfz = LfzSeg(0)
                 Ncry(0) = 2072616924.2287652 * MySection.Iyy() / LfySeg(0) ^ 2
@@ -810,7 +810,11 @@ Imports Microsoft.VisualBasic.FileIO
                     VEdMax = Max(Abs(LCase.VEd(j, 0)), Abs(LCase.VEd(j, 1)))
                     ' Recomputed for every section so that both tension and compression use the
                     ' NplRd chosen above.
-                    NplfiRd = kyTheta * NplRd * gammafi.GammaM0 / gammafi.GammaMfi_steel
+                    If N_Ed >= 0.0 AndAlso I_case >= 4 Then
+                        NplfiRd = kp02Theta * NplRd * gammafi.GammaM0 / gammafi.GammaMfi_steel
+                    Else
+                        NplfiRd = kyTheta * NplRd * gammafi.GammaM0 / gammafi.GammaMfi_steel
+                    End If
                     ratioN(j) = Abs(N_Ed) / NplfiRd
                     ratioV(j) = VEdMax / Vpl_fi_Rd
                     ratioM(j) = Abs(Me_Ed) / McfiRd
@@ -1118,7 +1122,7 @@ Imports Microsoft.VisualBasic.FileIO
                                             Else
                                                 MEdA = LCase.MEd(Lindex2) : MEdB = LCase.MEd(lindex)
                                             End If
-                                            Dim MQSeg As Double = MEdEQ * (LCase.xSections(Lindex2) - LCase.xSections(lindex)) ^ 2 / 8
+                                            Dim MQSeg As Double = EQ * (LCase.xSections(Lindex2) - LCase.xSections(lindex)) ^ 2 / 8
                                             Dim BetaMQSeg As Double = 1.3
                                             Dim xMaxSeg As Double = ((MEdB - MEdA) / (LCase.xSections(Lindex2) - LCase.xSections(lindex)) + EQ * (LCase.xSections(Lindex2) - LCase.xSections(lindex)) / 2) / EQ
                                             Dim ResMaxSeg As Double = -0.5 * EQ * xMaxSeg ^ 2 + ((MEdB - MEdA) / (LCase.xSections(Lindex2) - LCase.xSections(lindex)) + 0.5 * EQ * (LCase.xSections(Lindex2) - LCase.xSections(lindex))) * xMaxSeg + MEdA
@@ -1224,7 +1228,8 @@ Imports Microsoft.VisualBasic.FileIO
                                         Else
                                             NcrT = MySection.Area() * (GSHEAR * MySection.It() + 2072616924.2287652 * MySection.Iw() / LfySeg(n_res) ^ 2) / (MySection.Iyy() + MySection.Izz())
                                         End If
-                                        ' NTInstable and NzInstable are reassigned for each
+                                        ' NTInstable and the out-of-plane flag (NzInstable for yy,
+                                        ' NyInstable for zz) are reassigned for each
                                         ' segment, so the note and synthesis see the result of the
                                         ' last segment evaluated.
                                         NTInstable = N_Ed > NcrT
@@ -1234,7 +1239,7 @@ Imports Microsoft.VisualBasic.FileIO
                                             NzInstable = N_Ed > Ncrz(n_res)
                                         Else
                                             Ncry(n_res) = 2072616924.2287652 * MySection.Iyy() / LfySeg(n_res) ^ 2
-                                            NzInstable = N_Ed > Ncry(n_res)
+                                            NyInstable = N_Ed > Ncry(n_res)
                                         End If
                                     End If
                                     ' If any Euler force is exceeded, the Cm and k factors of this
@@ -1677,7 +1682,7 @@ Imports Microsoft.VisualBasic.FileIO
                             End If
                         ElseIf NyInstable Or NzInstable Or NTInstable Then
                             Dim StrInstable As String = TABW2 & Bloc("INSTABLE") & " " & Bloc("BECAUSE") & TAB01
-                            If NyInstable Then StrInstable &= " N\-fi,Ed\= > N\-cr,z\="
+                            If NyInstable Then StrInstable &= " N\-fi,Ed\= > N\-cr,y\="
                             If NzInstable Then
                                 If NyInstable Then
                                     StrInstable &= ", \IN\i\-fi,Ed\= > \IN\i\-cr,z\="
@@ -1804,7 +1809,7 @@ Imports Microsoft.VisualBasic.FileIO
                                                 End If
                                             End If
                                             SauteLigne()
-                                            AddLigneNDC(TABW2 & Bloc("FACTOR") & "\T60\I\Sm\s\i\-z\= \T68= " & GetStringInUnit(muY(n_res), Enum_TypeOfVariable.None, False))
+                                            AddLigneNDC(TABW2 & Bloc("FACTOR") & "\T60\I\Sm\s\i\-z\= \T68= " & GetStringInUnit(If(I_case < 4 OrElse i_RV = 0, muZ(n_res), muY(n_res)), Enum_TypeOfVariable.None, False))
                                             SauteLigne()
 
                                             If I_case < 4 OrElse i_RV = 0 Then
