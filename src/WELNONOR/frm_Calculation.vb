@@ -236,8 +236,7 @@ Partial Public Class frm_Calculation
       MySection.indNuance = cmb_PRSDimensions_SteelGrade.SelectedIndex
       MySection.IsHiStar = False
       If grid_Properties.Rows.Count > 0 Then
-         If lst_PRSCatalogue_Profile.Items.Count > 0 _
-         Then grid_Properties.Item(1, 2).Value = ListeNuance(MySection.indNuance)
+         grid_Properties.Item(1, 2).Value = ListeNuance(MySection.indNuance)
       End If
    End Sub
 
