@@ -301,11 +301,12 @@ Public Class cls_CompositeSection
     End Sub
 
     ''' <summary>
-    ''' Count of layers whose centres fit at DistanceMin2Bars apart between the two outer layers,
-    ''' capped by Limits.NBLAYERSMAX. Example: (300 − 100)/20 = 10, plus 1 gives 11.
+    ''' Count of layers whose centres fit at DistanceMin2Bars plus one bar diameter apart between
+    ''' the two outer layers, capped by Limits.NBLAYERSMAX. Example: (300 − 100)/(20 + 20) = 5,
+    ''' plus 1 gives 6.
     ''' </summary>
     Public Function nbLayersMax() As Integer
-        Return Math.Min(Math.Floor(((h() - (2 * z1())) / (DistanceMin2Bars()))) + 1, Limits.NBLAYERSMAX)
+        Return Math.Min(Math.Floor(((h() - (2 * z1()) - If(ElementType = Enum_ElementTypes.PartiallyEncased, 2 * Section.Tf, 0)) / (DistanceMin2Bars() + LongDiameters(ind_dLongBars)))) + 1, Limits.NBLAYERSMAX)
     End Function
 
     ''' <summary>
@@ -367,9 +368,9 @@ Public Class cls_CompositeSection
     Public Function nbBarsMax()
         Select Case ElementType
             Case Enum_ElementTypes.FullyEncased
-                Return Math.Min(Math.Floor(((b() - 2 * y1()) / (DistanceMin2Bars()))) + 1, Limits.NBLAYERSMAX)
+                Return Math.Min(Math.Floor(((b() - 2 * y1()) / (DistanceMin2Bars() + LongDiameters(ind_dLongBars)))) + 1, Limits.NBLAYERSMAX)
             Case Enum_ElementTypes.PartiallyEncased
-                Return Math.Min((Math.Floor(((Section.Bf / 2 - Section.Tw / 2 - y1() - TransDiameters(ind_dTransBars) - LongDiameters(ind_dLongBars) / 2) / (DistanceMin2Bars()))) + 1) * 2, Limits.NBLAYERSMAX)
+                Return Math.Min((Math.Floor(((Section.Bf / 2 - Section.Tw / 2 - y1() - TransDiameters(ind_dTransBars) - LongDiameters(ind_dLongBars) / 2) / (DistanceMin2Bars() + LongDiameters(ind_dLongBars)))) + 1) * 2, Limits.NBLAYERSMAX)
             Case Else
                 Return 2
         End Select
@@ -675,6 +676,7 @@ Public Class cls_CompositeSection
 
         MyPenRed.Dispose()
         MyBrBlack.Dispose()
+        MyBrRed.Dispose()
         MyPenTransverseBars.Dispose()
         MyPen.Dispose()
         MyLGrBr.Dispose()
@@ -792,7 +794,7 @@ Public Class cls_CompositeSection
             'Brins d'acier longitudinaux
             'Dimensions de béton
 
-            If Not (Section.IsTheSameSection(.Section) AndAlso ind_dTransBars = .ind_dTransBars AndAlso ind_dLongBars = .ind_dLongBars AndAlso hc = .hc AndAlso bc = .bc AndAlso csy = .csy AndAlso ((ElementType = Enum_ElementTypes.FullyEncased AndAlso csz = .csz) OrElse (ElementType = Enum_ElementTypes.PartiallyEncased AndAlso ef = .ef)) AndAlso nbLayers = .nbLayers AndAlso nbBars = .nbBars AndAlso StructuralClass = .StructuralClass AndAlso ExposureClass = .ExposureClass AndAlso ConcreteClass = .ConcreteClass AndAlso BarsSteelGrade = .BarsSteelGrade AndAlso t0 = .t0 AndAlso RH = .RH) Then
+            If Not (ElementType = .ElementType AndAlso Section.IsTheSameSection(.Section) AndAlso ind_dTransBars = .ind_dTransBars AndAlso ind_dLongBars = .ind_dLongBars AndAlso hc = .hc AndAlso bc = .bc AndAlso csy = .csy AndAlso ((ElementType = Enum_ElementTypes.FullyEncased AndAlso csz = .csz) OrElse (ElementType = Enum_ElementTypes.PartiallyEncased AndAlso ef = .ef)) AndAlso nbLayers = .nbLayers AndAlso nbBars = .nbBars AndAlso StructuralClass = .StructuralClass AndAlso ExposureClass = .ExposureClass AndAlso ConcreteClass = .ConcreteClass AndAlso BarsSteelGrade = .BarsSteelGrade AndAlso t0 = .t0 AndAlso RH = .RH) Then
                 bRes = False
             Else
                 'Position des nappes d'acier longitudinales
@@ -894,10 +896,10 @@ Public Class cls_CompositeSection
     ''' Converts y0 to the trimmed outline; it equals y0 when Trueb = b.
     ''' </summary>
     Public Function y(ByVal I As Integer) As Double
-        Return y0(I) - Trueb() / 2 + b() / 2
+        Return y0(I) + Trueb() / 2 - b() / 2
     End Function
     Public Function z(ByVal I As Integer) As Double
-        Return z0(I) - Trueh() / 2 + h() / 2
+        Return z0(I) + Trueh() / 2 - h() / 2
     End Function
 
     ''' <summary>
