@@ -443,12 +443,15 @@ Public Class cls_CompositeSection
 
     ''' <summary>
     ''' This is how many layers fit in the depth between the two outer layers. For example, if h −
-    ''' 2z1 is 0.22 and DistanceMin2Bars is 0.02, Floor(11) + 1 gives 12 layers, then capped at
-    ''' Limits.NBLAYERSMAX. The check uses the distance between bar centres, not the clear gap.
+    ''' 2z1 (less 2Tf for partially encased sections) is 0.22 and DistanceMin2Bars plus one
+    ''' diameter is 0.022, Floor(10) + 1 gives 11 layers, then capped at Limits.NBLAYERSMAX. The
+    ''' spacing used is between bar centres: the clear gap plus one diameter.
     ''' </summary>
     Public Function nbLayersMax() As Integer
 
-        Return Min(Floor((h() - 2 * z1()) / DistanceMin2Bars()) + 1, Limits.NBLAYERSMAX)
+        Dim dDepth As Double = h() - 2 * z1()
+        If Me.ElementType = Enum_ElementTypes.PartiallyEncased Then dDepth -= 2 * Me.Section.Tf
+        Return Min(Floor(dDepth / (DistanceMin2Bars() + LongDiameters(Me.ind_dLongBars))) + 1, Limits.NBLAYERSMAX)
 
     End Function
 
@@ -536,11 +539,11 @@ Public Class cls_CompositeSection
 
         Select Case Me.ElementType
             Case Enum_ElementTypes.FullyEncased
-                Return Min(Floor((Me.b - 2 * Me.y1) / (DistanceMin2Bars())) + 1, Limits.NBLAYERSMAX)
+                Return Min(Floor((Me.b - 2 * Me.y1) / (DistanceMin2Bars() + LongDiameters(Me.ind_dLongBars))) + 1, Limits.NBLAYERSMAX)
             Case Enum_ElementTypes.PartiallyEncased
                 ' The usable run in one half ends at the web less a stirrup and half a bar. This
                 ' matches Distance2DefaultBars, so the maximum and the default layout agree.
-                Return Min((Floor((Me.Section.Bf / 2 - Me.Section.Tw / 2 - Me.y1 - TransDiameters(Me.ind_dTransBars) - LongDiameters(Me.ind_dLongBars) / 2) / (DistanceMin2Bars())) + 1) * 2, Limits.NBLAYERSMAX)
+                Return Min((Floor((Me.Section.Bf / 2 - Me.Section.Tw / 2 - Me.y1 - TransDiameters(Me.ind_dTransBars) - LongDiameters(Me.ind_dLongBars) / 2) / (DistanceMin2Bars() + LongDiameters(Me.ind_dLongBars))) + 1) * 2, Limits.NBLAYERSMAX)
             Case Enum_ElementTypes.Circular_I
                 ' Asin of half the minimum centre distance over the bar-ring radius gives half the
                 ' angle between neighbouring bars, and PI divided by that gives the count. For
@@ -885,6 +888,8 @@ Public Class cls_CompositeSection
         SB_InactiveText = New SolidBrush(Drawing.Color.Red)
         Pen_CotationMark = New Pen(Color.Red)
         Pen_CotationMark.DashStyle = Drawing2D.DashStyle.Dash
+
+        Try
 
         Select Case ElementType
             ' Two frames are drawn: a dashed one at Trueb × Trueh (the capped zone used in
@@ -1231,14 +1236,18 @@ Public Class cls_CompositeSection
         'dessine la section métallique
         Section.DrawSectionNue(MyGr, SB_Noir, ParAff, True)
 
+        Finally
+
         'libére les objets
         Pen_CotationMark.Dispose()
         ' The pens and brushes created at the start of this method are released here, after the
         ' profile has been drawn.
         SB_ActiveText.Dispose()
+        SB_InactiveText.Dispose()
         Pen_GrisEpais.Dispose()
         Pen_Noir.Dispose()
         SB_Noir.Dispose()
+        End Try
     End Sub
 
     'Dessine les armatures transverses
@@ -1357,7 +1366,8 @@ Public Class cls_CompositeSection
         With MyCompositeSection
             ' t0 and RH are integers but are compared through IsEqual like the other numeric
             ' fields.
-            If Not (Section.IsTheSameSection(.Section) _
+            If Not (ElementType = .ElementType _
+            AndAlso Section.IsTheSameSection(.Section) _
             AndAlso ind_dTransBars = .ind_dTransBars _
             AndAlso ind_dLongBars = .ind_dLongBars _
             AndAlso StructuralClass = .StructuralClass _
@@ -1688,9 +1698,10 @@ Public Class cls_CompositeSection
 
             Case Enum_ElementTypes.PartiallyEncased, Enum_ElementTypes.FullyEncased
                 For i = 1 To Me.nbLayers
-                    ' z(i) is measured from the face of the Trueh frame, so subtracting Trueh/2
-                    ' gives the signed lever arm. Squaring removes the sign.
-                    Inertia = Inertia + Me.Nz(i - 1) * PI * TrueLongDiameter() ^ 2 / 4 * (Me.z(i - 1) - Trueh() / 2) ^ 2
+                    ' z(i) is measured from the face of the Trueh frame (from the inner flange
+                    ' face for partially encased sections, hence the added Tf), so subtracting
+                    ' Trueh/2 gives the signed lever arm. Squaring removes the sign.
+                    Inertia = Inertia + Me.Nz(i - 1) * PI * TrueLongDiameter() ^ 2 / 4 * (Me.z(i - 1) + If(ElementType = Enum_ElementTypes.PartiallyEncased, Me.Section.Tf, 0) - Trueh() / 2) ^ 2
                 Next
             Case Enum_ElementTypes.Circular_I
                 ' Circular bars start with the own inertia of every bar (πd⁴/64), then add the
@@ -2602,7 +2613,7 @@ Public Class cls_CompositeSection
                     If dz1 + dtr > z Then
                         dhs = z - dz1
                         S = armi.Count * dtr * dhs
-                        Ssten_inf += S * (Dext() / 2 - dhs / 2 - dz1)
+                        Ssten_inf += S * (Dext() / 2 + dhs / 2 + dz1)
                         Ssten_axe += S * (-dhs / 2 - dz1)
                     Else
                         ' A bar lying wholly below the cut counts its full circular area. Its
@@ -2659,7 +2670,7 @@ Public Class cls_CompositeSection
                     If dz1 + dtr > y Then
                         dhs = y - dz1
                         S = armi.Count * dtr * dhs
-                        Ssten_inf += S * (Dext() / 2 - dhs / 2 - dz1)
+                        Ssten_inf += S * (Dext() / 2 + dhs / 2 + dz1)
                         Ssten_axe += S * (-dhs / 2 - dz1)
                     Else
                         S = armi.Count * PI * TrueLongDiameter() ^ 2 / 4
