@@ -1061,8 +1061,8 @@ Public Class cls_LoadCase
 
             ' c0 is the clamping moment and c2 the total load, the same values Deflections passes
             ' as Fct_Moment0 and Fct_Shear.
-            w = c * x ^ 5 / 120 + (q1 - c * x1) * x ^ 4 / 24 - (c * x1 ^ 2 / 2 + c2 - x1 * q1) * x ^ 3 / 6 + ((q1 / 2 - c * x1 / 6) * x1 ^ 2 - c0) * x ^ 2 / 2
-            dw = c * 5 * x ^ 4 / 120 + (q1 - c * x1) * 4 * x ^ 3 / 24 - (c * x1 ^ 2 / 2 + c2 - x1 * q1) * 3 * x ^ 2 / 6 + ((q1 / 2 - c * x1 / 6) * x1 ^ 2 - c0) * 2 * x / 2
+            w = c * x ^ 5 / 120 + (q1 - c * x1) * x ^ 4 / 24 + (c * x1 ^ 2 / 2 - c2 - x1 * q1) * x ^ 3 / 6 + ((q1 / 2 - c * x1 / 6) * x1 ^ 2 - c0) * x ^ 2 / 2
+            dw = c * 5 * x ^ 4 / 120 + (q1 - c * x1) * 4 * x ^ 3 / 24 + (c * x1 ^ 2 / 2 - c2 - x1 * q1) * 3 * x ^ 2 / 6 + ((q1 / 2 - c * x1 / 6) * x1 ^ 2 - c0) * 2 * x / 2
 
         End If
 
@@ -1190,8 +1190,8 @@ Public Class cls_LoadCase
                     wDistributed(MyMember, q1, x1, q2, x2, x1, wq, dwq)
 
                     ' Constants of integration of the loaded part
-                    Fct_Moment1 = (Fct_Shear * x1 ^ 2 - Fct_Moment0 * 2 * x1) / 2 - dwq
-                    c2 = (Fct_Shear * x1 ^ 3 / 3 - Fct_Moment0 * x1 ^ 2) / 2 - (wq + Fct_Moment1 * x1)
+                    Fct_Moment1 = (-Fct_Shear * x1 ^ 2 - Fct_Moment0 * 2 * x1) / 2 - dwq
+                    c2 = (-Fct_Shear * x1 ^ 3 / 3 - Fct_Moment0 * x1 ^ 2) / 2 - (wq + Fct_Moment1 * x1)
 
                     ' Constants of integration of the right part
                     wDistributed(MyMember, q1, x1, q2, x2, x2, wq, dwq)
@@ -1237,7 +1237,7 @@ Public Class cls_LoadCase
 
                                 ' Before the load, a cantilever bends under the clamp shear and
                                 ' moment only.
-                                w(iPnt) += (Fct_Shear * x ^ 3 / 3 - Fct_Moment0 * x ^ 2) / 2 / EI
+                                w(iPnt) += (-Fct_Shear * x ^ 3 / 3 - Fct_Moment0 * x ^ 2) / 2 / EI
 
                             ElseIf x1 < x And x < x2 Then
 
@@ -1535,8 +1535,8 @@ Public Class cls_LoadCase
                     wDistributed(MyMember, q1, x1, q2, x2, x1, wq, dwq)
 
                     ' Constants of integration of the loaded part
-                    Fct_Moment1 = (Fct_Shear * x1 ^ 2 - Fct_Moment0 * 2 * x1) / 2 - dwq
-                    c2 = (Fct_Shear * x1 ^ 3 / 3 - Fct_Moment0 * x1 ^ 2) / 2 - (wq + Fct_Moment1 * x1)
+                    Fct_Moment1 = (-Fct_Shear * x1 ^ 2 - Fct_Moment0 * 2 * x1) / 2 - dwq
+                    c2 = (-Fct_Shear * x1 ^ 3 / 3 - Fct_Moment0 * x1 ^ 2) / 2 - (wq + Fct_Moment1 * x1)
 
                     ' Constants of integration of the right part
                     wDistributed(MyMember, q1, x1, q2, x2, x2, wq, dwq)
@@ -1573,7 +1573,7 @@ Public Class cls_LoadCase
 
                             If x <= x1 Then
 
-                                w_zz(iPnt) += (Fct_Shear * x ^ 3 / 3 - Fct_Moment0 * x ^ 2) / 2 / EI
+                                w_zz(iPnt) += (-Fct_Shear * x ^ 3 / 3 - Fct_Moment0 * x ^ 2) / 2 / EI
 
                             ElseIf x1 < x And x < x2 Then
 
