@@ -214,7 +214,9 @@ Partial Public Class cls_Member
                     If Me.BendingAxis <> Enum_BendingAxis.zz Then
                         DrawFlanges(MyGr, restraintBrush, MyParAff, yReference)
                     Else
-                        AddRectanglePlein(MyGr, restraintBrush, New Pen(Color.Black), 0, yReference + Section.Ht / 2 + Section.Tf / 2, Length, yReference + Section.Ht / 2 - Section.Tf / 2, MyParAff, True, True)
+                        Using restraintPen As New Pen(Color.Black)
+                            AddRectanglePlein(MyGr, restraintBrush, restraintPen, 0, yReference + Section.Ht / 2 + Section.Tf / 2, Length, yReference + Section.Ht / 2 - Section.Tf / 2, MyParAff, True, True)
+                        End Using
 
                     End If
                 Else
@@ -455,6 +457,7 @@ Partial Public Class cls_Member
 
         ' The gradient brush was created here, so it is disposed here, after its last use.
         MyBrushContour.Dispose()
+        MyBrush.Dispose()
     End Sub
 
 #End Region
