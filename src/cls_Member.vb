@@ -1213,7 +1213,7 @@ Partial Public Class cls_Member
 
                                     If lDataIsValid Then
                                         aSection.TypeOfProfile = enu_TypeOfProfile.Welded_Dimensions
-                                        CataloguePRSDimensions.Add(aSection.Etiquette, New cls_Section(aSection))
+                                        If Not CataloguePRSDimensions.ContainsKey(aSection.Etiquette) Then CataloguePRSDimensions.Add(aSection.Etiquette, New cls_Section(aSection))
                                         lProfilesInCatalogue = False
                                     End If
                                 End If
