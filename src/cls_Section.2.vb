@@ -809,9 +809,9 @@ LoadData:
 
             'Libération des crayons/pinceaux
             fPen.Dispose()
-            BrushSection.Dispose()
             fBrush.Dispose()
         End If
+        BrushSection.Dispose()
     End Sub
 
     ''' <summary>
@@ -1409,8 +1409,8 @@ STOP1:
             Mpl -= (Ht - 2 * Tf) * Tw * fyw * (Ht / 2)
             ' Each of these terms is a pair of fillets with its centroid 0.2233·Rc from the flange
             ' face.
-            Mpl -= 0.42920367320510344 * Rc ^ 2 * fyw * (Ht - Tf - 0.2233 * Rc)
-            Mpl -= 0.42920367320510344 * Rc ^ 2 * fyw * (Tf + 0.2233 * Rc)
+            Mpl -= 0.42920367320510344 * ZTot ^ 2 * fyw * (Ht - Tf - 0.2233 * ZTot)
+            Mpl -= 0.42920367320510344 * ZTot ^ 2 * fyw * (Tf + 0.2233 * ZTot)
 
             Mpl -= Bf * Tf * fyf * Tf / 2
 
