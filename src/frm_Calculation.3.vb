@@ -334,9 +334,6 @@ Partial Public Class frm_Calculation
                 MsgBox(ExistSectionMsg, vbInformation, Me.Text)
             End If
 
-            'On sélectionne le premier profil de la sélection pour le NDCProfil :
-            If grid_SelectedProfiles.SelectedRows.Count > 0 Then MyindNDCProfile = grid_SelectedProfiles.SelectedRows(0).Index
-
             'en cas de tri avant ajout de la section :
             If grid_SelectedProfiles.SortOrder <> SortOrder.None AndAlso grid_SelectedProfiles.Rows.Count > 0 Then
                 ' SortOrder.Ascending (1) and Descending (2) minus 1 give
@@ -344,6 +341,9 @@ Partial Public Class frm_Calculation
                 ' appended at the end take their sorted place.
                 grid_SelectedProfiles.Sort(grid_SelectedProfiles.Columns(grid_SelectedProfiles.SortedColumn.Index), grid_SelectedProfiles.SortOrder - 1)
             End If
+
+            'On sélectionne le premier profil de la sélection pour le NDCProfil :
+            If grid_SelectedProfiles.SelectedRows.Count > 0 Then MyindNDCProfile = CInt(grid_SelectedProfiles(4, grid_SelectedProfiles.SelectedRows(0).Index).Value)
 
             ' Enabled unconditionally, since the add leaves at least one row in the grid.
             btn_CalculationSheet.Enabled = True         'Le bouton pour afficher la note de calcul est activé
@@ -380,6 +380,7 @@ Partial Public Class frm_Calculation
 
                     'Si c'est le NDCProfile, il doit être réinitialisé
                     If iLineIndex = MyindNDCProfile Then MyindNDCProfile = -1
+                    If iLineIndex < MyindNDCProfile Then MyindNDCProfile -= 1
 
                     iIndSelectedProfile = CType(grid_SelectedProfiles(4, iLineIndex).Value, Integer)
 
@@ -427,8 +428,10 @@ Partial Public Class frm_Calculation
             'Tout effacer
             grid_SelectedProfiles.Rows.Clear()
             MySelectedProfiles.Clear()
+            MyindNDCProfile = -1
             btn_Remove.Enabled = False
             btn_RemoveAll.Enabled = False
+            btn_CalculationSheet.Enabled = False
 
         End If
 
@@ -458,12 +461,9 @@ Partial Public Class frm_Calculation
             'Vérifier les sections du CataloguePRSDimensions:
             If Not isModified Then
                 For Each myNewCat As KeyValuePair(Of String, cls_Section) In tabMembers(indMemberEnCours).CataloguePRSDimensions
-                    For Each myCat As KeyValuePair(Of String, cls_Section) In MyCataloguePRSDimensions
-                        If myNewCat.Key <> myCat.Key OrElse Not myNewCat.Value.IsTheSameSection(myCat.Value) Then
-                            isModified = True
-                            Exit For
-                        End If
-                    Next
+                    If Not MyCataloguePRSDimensions.ContainsKey(myNewCat.Key) OrElse Not myNewCat.Value.IsTheSameSection(MyCataloguePRSDimensions(myNewCat.Key)) Then
+                        isModified = True
+                    End If
                     If isModified Then Exit For
                 Next
             End If
