@@ -61,6 +61,10 @@ Partial Public Class frm_CalculationNew
         ' Without a selected steel cell, nothing is drawn. The section values above have already
         ' been read by then.
         If grid_Steel.SelectedCells.Count <= 0 Then
+            FontDimension.Dispose()
+            PenDimension.Dispose()
+            BrushColorDimension.Dispose()
+            indDimensionUnit = indDimensionUnit_Root
             Exit Sub
         End If
         iref = grid_Steel.SelectedCells(0).RowIndex
@@ -198,6 +202,8 @@ Partial Public Class frm_CalculationNew
 
         MyPen = New Pen(MyColor, iEp)
         MyPen2 = New Pen(Color.Black, 3 / 4)
+        Dim MyBrush As New SolidBrush(MyColor)
+        Dim MyBrush2 As New SolidBrush(Color.Black)
         '
         'paliers de la courbe
         '
@@ -224,19 +230,23 @@ Partial Public Class frm_CalculationNew
             ' on the axis at the plateau start.
             For j = 0 To nb - 2
                 MyTexte = Format(Plages(j).Fy, "0")
-                AddTexte(MyGr, New SolidBrush(MyColor), MyTexte, MyFontCotation, (Plages(j).Ep + Plages(j + 1).Ep) / 2, kFact * Plages(j).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+                AddTexte(MyGr, MyBrush, MyTexte, MyFontCotation, (Plages(j).Ep + Plages(j + 1).Ep) / 2, kFact * Plages(j).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
             Next j
             MyTexte = Format(Plages(nb - 1).Fy, "0")
-            AddTexte(MyGr, New SolidBrush(MyColor), MyTexte, MyFontCotation, (EpMax + Plages(nb - 1).Ep) / 2, kFact * Plages(nb - 1).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+            AddTexte(MyGr, MyBrush, MyTexte, MyFontCotation, (EpMax + Plages(nb - 1).Ep) / 2, kFact * Plages(nb - 1).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
             For k = 0 To nb - 1
                 MyTexte = GetStringInUnit(Plages(k).Ep, Enum_TypeOfVariable.Dimension, False)
 
-                AddTexte(MyGr, New SolidBrush(Color.Black), MyTexte, MyFontCotation, Plages(k).Ep, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
+                AddTexte(MyGr, MyBrush2, MyTexte, MyFontCotation, Plages(k).Ep, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
             Next k
             MyTexte = GetStringInUnit(EpMax, Enum_TypeOfVariable.Dimension, False)
-            AddTexte(MyGr, New SolidBrush(Color.Black), MyTexte, MyFontCotation, EpMax, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
+            AddTexte(MyGr, MyBrush2, MyTexte, MyFontCotation, EpMax, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
 
         End If
+        MyBrush.Dispose()
+        MyBrush2.Dispose()
+        MyPen.Dispose()
+        MyPen2.Dispose()
 
 
     End Sub
@@ -249,6 +259,7 @@ Partial Public Class frm_CalculationNew
         Dim MyPen As Pen, t As String, MyPen2 As Pen
         Dim Couleur As Color
         Couleur = Color.DarkOrchid
+        Dim MyBrush As New SolidBrush(Couleur)
         MyPen2 = New Pen(Couleur, 2)
         MyPen = New Pen(Couleur, 2)
         If IsGreater(EpProf, EpPlagesMax) Then
@@ -257,7 +268,7 @@ Partial Public Class frm_CalculationNew
         End If
 
         t = GetStringInUnit(EpProf, Enum_TypeOfVariable.Dimension, False)
-        AddTexte(MyGr, New SolidBrush(Couleur), t, MyFont, EpProf, 0, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+        AddTexte(MyGr, MyBrush, t, MyFont, EpProf, 0, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
         AddLigne(MyGr, MyPen, EpProf, 0, EpProf, kFact * FyCalcul, RcParAff)
         ' Beyond the covered range, a horizontal segment from EpPlagesMax to EpProf shows that fy
         ' is carried past the last plateau.
@@ -268,10 +279,11 @@ Partial Public Class frm_CalculationNew
 
 
 
-        AddTexte(MyGr, New SolidBrush(Couleur), t, MyFont, xBoni, zBoni, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Bottom)
+        AddTexte(MyGr, MyBrush, t, MyFont, xBoni, zBoni, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Bottom)
 
         MyPen2.Dispose()
         MyPen.Dispose()
+        MyBrush.Dispose()
     End Sub
 
     ''' <summary>
@@ -282,6 +294,7 @@ Partial Public Class frm_CalculationNew
     Private Sub ExtraitValeursEnveloppeAciers(Nuance As String, Variable As EnuDrawProperty, ByRef EpMin As Double, ByRef EpMax As Double, ByRef VMax As Double)
         'kNuance, kNormeLocal, kCourbeLocal
         EpMin = 0
+        Dim lPremiereCourbe As Boolean = True
         ' EpMax and VMax start at 0 and only grow through Max. A Variable other than Fu or Fy
         ' leaves VMax at 0.
         EpMax = 0
@@ -294,10 +307,11 @@ Partial Public Class frm_CalculationNew
                         For Each kNormeLocal As KeyValuePair(Of String, strucNorme) In .Normes
                             With kNormeLocal.Value
                                 For Each kCourbeLocal As KeyValuePair(Of String, strucReduction) In .ReductionCurv
-                                    ' An EpMin of 0 means no curve has been seen yet. The first
+                                    ' lPremiereCourbe means no curve has been seen yet. The first
                                     ' curve sets it, and later curves can only lower it.
-                                    If EpMin = 0 Then
+                                    If lPremiereCourbe Then
                                         EpMin = kCourbeLocal.Value.Plages(0).Ep
+                                        lPremiereCourbe = False
                                     Else
                                         EpMin = Min(EpMin, kCourbeLocal.Value.Plages(0).Ep)
                                     End If
@@ -328,8 +342,9 @@ Partial Public Class frm_CalculationNew
                         For Each kNormeLocal As KeyValuePair(Of String, strucNorme) In .Normes 'kNormeLocal
                             With kNormeLocal.Value
                                 For Each kCourbeLocal As KeyValuePair(Of String, strucReduction) In .ReductionCurv
-                                    If EpMin = 0 Then
+                                    If lPremiereCourbe Then
                                         EpMin = kCourbeLocal.Value.Plages(0).Ep
+                                        lPremiereCourbe = False
                                     Else
                                         EpMin = Min(EpMin, kCourbeLocal.Value.Plages(0).Ep)
                                     End If
