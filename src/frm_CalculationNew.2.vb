@@ -455,7 +455,7 @@ Partial Public Class frm_CalculationNew
 #Region " Langue MESSAGEERREUR "
         FonctionLines = New cls_LinesOfFile(FileMEMBER.Langue, "#MESSAGEERREURS")
         FonctionLines.CreationBloc(lCollectionLines)
-        ' Any failure here is swallowed without a message, leaving the remaining error strings as
+        ' Any failure here shows an error box and leaves the remaining error strings as
         ' they were.
         Try
             str_ERRVALEUR = lCollectionLines.Item("ERRVALEUR")
@@ -463,7 +463,7 @@ Partial Public Class frm_CalculationNew
             str_ERRVALHLIM = lCollectionLines.Item("ERRVALHLIM")
 
         Catch ex As Exception
-
+            MsgBox("Error in reading the language file " & FileMEMBER.Langue, MsgBoxStyle.Critical, Me.Text)
         Finally
             lCollectionLines.Clear()
         End Try
