@@ -198,6 +198,7 @@ Partial Public Class frm_CalculationNew
             If lFound Then
 
                 'Ajouter le profil à la liste du contrôleur local
+                If i = tabMembers(indMemberEnCours).indNDCProfile Then MyindNDCProfile = MySelectedProfiles.Count
                 MySelectedProfiles.Add(New cls_Section(tabMembers(indMemberEnCours).SelectedProfiles(i)))
 
             Else
@@ -229,7 +230,7 @@ Partial Public Class frm_CalculationNew
                     End If
 
                     'Vérifier l'indice du profil NDC
-                    If i = MyindNDCProfile Then MyindNDCProfile = -1
+                    If i = tabMembers(indMemberEnCours).indNDCProfile Then MyindNDCProfile = -1
 
                 End With
 
@@ -239,10 +240,9 @@ Partial Public Class frm_CalculationNew
 
         'Avertir du changement à l'utilisateur
         If MyindNDCProfile > -1 AndAlso MySelectedProfiles.Count <= MyindNDCProfile Then
-            ' MyindNDCProfile indexes the member's list, but it is later used as a row index in
-            ' the kept list. This reset guarantees Rows(Indice) stays in range: with 3 profiles,
-            ' an NDC index of 2 and one profile dropped, the count is 2, which is <= 2, so it
-            ' becomes -1.
+            ' MyindNDCProfile has been mapped to the kept list and is later used as a row index.
+            ' This reset guarantees Rows(Indice) stays in range: an NDC index that lies beyond
+            ' the member's list becomes -1.
             MyindNDCProfile = -1
         End If
         If Etiquette <> String.Empty Then
@@ -279,12 +279,12 @@ Partial Public Class frm_CalculationNew
         If IsRHS() Then InitialiseCatalogue_RHS(FileMEMBER.RHSections, MyCatalogueRHS)
 
         If IsProfileI() Then
-            ' This keeps only a match beyond the first entry of Langues. Langue must hold at least
-            ' two characters or Substring throws; "fr-FR" gives "FR". The fallbacks are "D" for
+            ' Any entry of Langues matches, the first one included. Langue must hold at least two
+            ' characters or Substring throws; "fr-FR" gives "FR". The fallbacks are "D" for
             ' German, then "EN", then index 0.
-            If MyCatalogueAM.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper) > 0 Then
+            If MyCatalogueAM.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper) >= 0 Then
                 ILangueDeliveryAM = MyCatalogueAM.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper)
-            ElseIf InformationMEMBER.Langue.Substring(0, 2).ToUpper = "DE" AndAlso MyCatalogueAM.Langues.IndexOf("D") > 0 Then
+            ElseIf InformationMEMBER.Langue.Substring(0, 2).ToUpper = "DE" AndAlso MyCatalogueAM.Langues.IndexOf("D") >= 0 Then
                 ILangueDeliveryAM = MyCatalogueAM.Langues.IndexOf("D")
             ElseIf MyCatalogueAM.Langues.IndexOf("EN") >= 0 Then
                 ILangueDeliveryAM = MyCatalogueAM.Langues.IndexOf("EN")
@@ -366,7 +366,7 @@ Partial Public Class frm_CalculationNew
         Else
             Select Case lst_TypeOfProfile.SelectedIndex
 
-                Case 3, 4, 5
+                Case 0, 1
                     With lbl_VersionSteels
                         .Visible = True
                         .Text = "v " & OptionsDataBase.VersionBaseAciersHS.Year & "_" & Format(OptionsDataBase.VersionBaseAciersHS.Indice, "00")
@@ -422,7 +422,7 @@ Partial Public Class frm_CalculationNew
 
         Next
 
-        If MyCatalogueAM.Series.Count > 0 Then
+        If lst_Rolled_Serie.Items.Count > 0 Then
             lst_Rolled_Serie.SelectedIndex = 0
         End If
 
