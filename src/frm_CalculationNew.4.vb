@@ -267,6 +267,7 @@ Partial Public Class frm_CalculationNew
                     MySection.TransfertFromCataloguePRS()
                     MySection.AcierNew.lUser = chk_FyImposed.Checked
                     VerifyProfile(Exist, lst_SelectedIndices)
+                    MAJ_Avancement((-i + lst_PRSCatalogue_Profile.SelectedIndices.Count) / lst_PRSCatalogue_Profile.SelectedIndices.Count)
                 Next i
 
             Case enu_TypeOfProfile.Welded_Dimensions
@@ -474,19 +475,20 @@ Partial Public Class frm_CalculationNew
             MsgBox(FilterString, MsgBoxStyle.Information, Me.Text)
         End If
 
-        If grid_SelectedProfiles.SelectedRows.Count > 0 Then
-            MyindNDCProfile = grid_SelectedProfiles.SelectedRows(0).Index
-        End If
-
         ' New rows are appended at the end, so an existing sort is reapplied. SortOrder Ascending
         ' = 1 and Descending = 2 become ListSortDirection 0 and 1 through the -1.
         If grid_SelectedProfiles.SortOrder <> Windows.Forms.SortOrder.None AndAlso grid_SelectedProfiles.Rows.Count > 0 Then
             grid_SelectedProfiles.Sort(grid_SelectedProfiles.Columns(grid_SelectedProfiles.SortedColumn.Index), CType(grid_SelectedProfiles.SortOrder - 1, System.ComponentModel.ListSortDirection))
         End If
 
+        ' Column 4 gives the list index, which the member and the calculation sheet use.
+        If grid_SelectedProfiles.SelectedRows.Count > 0 Then
+            MyindNDCProfile = CInt(grid_SelectedProfiles.Item(4, grid_SelectedProfiles.SelectedRows(0).Index).Value)
+        End If
+
         btn_CalculationSheet.Enabled = grid_SelectedProfiles.SelectedRows.Count > 0
         btn_Remove.Enabled = grid_SelectedProfiles.SelectedRows.Count > 0
-        btn_RemoveAll.Enabled = grid_SelectedProfiles.SelectedRows.Count > 0
+        btn_RemoveAll.Enabled = grid_SelectedProfiles.Rows.Count > 0
 
         MsgBox(str_Finished, MsgBoxStyle.Information, Me.Text)
 
@@ -563,6 +565,7 @@ Partial Public Class frm_CalculationNew
             ' past the list.
             grid_SelectedProfiles.Rows.Clear()
             MySelectedProfiles.Clear()
+            MyindNDCProfile = -1
             btn_Remove.Enabled = False
             btn_RemoveAll.Enabled = False
         End If
@@ -581,6 +584,7 @@ Partial Public Class frm_CalculationNew
         Dim i As Integer
         Dim section As KeyValuePair(Of String, cls_Section)
         Dim section2 As KeyValuePair(Of String, cls_Section)
+        Dim lFound As Boolean
 
         lChanged = False
 
@@ -604,15 +608,18 @@ Partial Public Class frm_CalculationNew
         If lChanged = False Then
             'Voir si 1 différence apparait dans le catalogue :
             For Each section In tabMembers(indMemberEnCours).CataloguePRSDimensions
+                lFound = False
                 For Each section2 In MyCatalogueDimensions
-                    If section.Key <> section2.Key OrElse section.Value.IsTheSameSection(section2.Value) = False Then
+                    If section.Key = section2.Key Then
 
-                        lChanged = True
+                        lFound = True
+                        If section.Value.IsTheSameSection(section2.Value) = False Then lChanged = True
                         Exit For
 
                     End If
                 Next section2
 
+                If lFound = False Then lChanged = True
                 If lChanged = True Then Exit For
             Next section
         End If
