@@ -59,7 +59,7 @@ Partial Public Class frm_CalculationNew
             img_ReductionCurve.Visible = (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) = False
             grid_Properties.Visible = True
             img_Profile.Visible = True
-            btn_PRSDimensions_Remove.Enabled = True
+            btn_CHSDimensions_Remove.Enabled = True
 
             chk_FyImposed.Visible = InformationMEMBER.lExpertMode
             rtxt_fy.Visible = InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked
@@ -79,7 +79,7 @@ Partial Public Class frm_CalculationNew
             img_ReductionCurve.Visible = False
             grid_Properties.Visible = False
             img_Profile.Visible = False
-            btn_PRSDimensions_Remove.Enabled = False
+            btn_CHSDimensions_Remove.Enabled = False
 
             chk_FyImposed.Visible = False
             rtxt_fy.Visible = False
@@ -281,9 +281,9 @@ Partial Public Class frm_CalculationNew
         ' The section already exists ?
         Dim lExist As Boolean
         lExist = False
-        ' Only an entry with the same label and the same geometry counts as already present.
+        ' An entry with the same label counts as already present, since the label is the key.
         For Each pair As KeyValuePair(Of String, cls_Section) In MyCatalogueDimensions
-            If pair.Key = MySection.Etiquette AndAlso pair.Value.IsTheSameGeometrySection(MySection) Then
+            If pair.Key = MySection.Etiquette Then
                 lExist = True
                 Exit For
             End If
@@ -353,9 +353,9 @@ Partial Public Class frm_CalculationNew
                     End If
                 End If
 
-                ' The OK-side add button follows whether any SHS profile remains, not the fy
+                ' The OK-side add button follows whether any SHS profile remains and the fy
                 ' state.
-                btn_Add.Enabled = lst_SHSDimensions_Profiles.Items.Count > 0
+                btn_Add.Enabled = lst_SHSDimensions_Profiles.Items.Count > 0 AndAlso ((InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) = False OrElse (txt_fy.Tag = String.Empty))
 
             End If
         End If
@@ -397,7 +397,7 @@ Partial Public Class frm_CalculationNew
             img_ReductionCurve.Visible = (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) = False
             grid_Properties.Visible = True
             img_Profile.Visible = True
-            btn_PRSDimensions_Remove.Enabled = True
+            btn_SHSDimensions_Remove.Enabled = True
 
             chk_FyImposed.Visible = InformationMEMBER.lExpertMode
             rtxt_fy.Visible = InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked
@@ -416,7 +416,7 @@ Partial Public Class frm_CalculationNew
             img_ReductionCurve.Visible = False
             grid_Properties.Visible = False
             img_Profile.Visible = False
-            btn_PRSDimensions_Remove.Enabled = False
+            btn_SHSDimensions_Remove.Enabled = False
 
             chk_FyImposed.Visible = False
             rtxt_fy.Visible = False
