@@ -189,10 +189,10 @@ Partial Public Class frm_CalculationNew
 
         Dim lKeyFound As Boolean = False
 
-        ' A duplicate needs both the same label and the same geometry.
+        ' A duplicate needs the same label, since the label is the catalogue key.
         For Each lKeyValue As KeyValuePair(Of String, cls_Section) In MyCatalogueDimensions
 
-            If lKeyValue.Key = MySection.Etiquette AndAlso lKeyValue.Value.IsTheSameGeometrySection(MySection) Then
+            If lKeyValue.Key = MySection.Etiquette Then
 
                 lKeyFound = True
                 Exit For
@@ -262,8 +262,8 @@ Partial Public Class frm_CalculationNew
 
                 End If
 
-                ' Add is enabled only while the list has entries.
-                btn_Add.Enabled = (lst_RHSDimensions_Profiles.Items.Count > 0)
+                ' Add is enabled only while the list has entries and the imposed fy, if any, is valid.
+                btn_Add.Enabled = (lst_RHSDimensions_Profiles.Items.Count > 0) AndAlso (Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) OrElse txt_fy.Tag = String.Empty)
 
             End If
 
@@ -291,7 +291,7 @@ Partial Public Class frm_CalculationNew
             btn_Add.Enabled = Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) OrElse txt_fy.Tag = String.Empty
             grid_Steel.Visible = Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked)
             img_ReductionCurve.Visible = Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked)
-            grid_Properties.Visible = True : img_Profile.Visible = True : btn_PRSDimensions_Remove.Enabled = True
+            grid_Properties.Visible = True : img_Profile.Visible = True : btn_RHSDimensions_Remove.Enabled = True
             chk_FyImposed.Visible = InformationMEMBER.lExpertMode
             rtxt_fy.Visible = InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked
             txt_fy.Visible = InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked
@@ -304,7 +304,7 @@ Partial Public Class frm_CalculationNew
             ' With nothing selected the section panels are hidden, and OK is enabled because no
             ' entry is left to check.
             btn_Add.Enabled = False
-            grid_Steel.Visible = False : img_ReductionCurve.Visible = False : grid_Properties.Visible = False : img_Profile.Visible = False : btn_PRSDimensions_Remove.Enabled = False
+            grid_Steel.Visible = False : img_ReductionCurve.Visible = False : grid_Properties.Visible = False : img_Profile.Visible = False : btn_RHSDimensions_Remove.Enabled = False
             chk_FyImposed.Visible = False : rtxt_fy.Visible = False : txt_fy.Visible = False : lbl_fy_Unit.Visible = False : btn_OK.Enabled = True
 
         End If
