@@ -103,9 +103,9 @@ Partial Public Class frm_Calculation
 
         For Each item As KeyValuePair(Of String, cls_Section) In MyCataloguePRSDimensions
 
-            ' A profile counts as already present only when both its label and its geometry match
-            ' an entry.
-            If item.Key = MySection.Etiquette AndAlso item.Value.IsTheSameGeometrySection(MySection) Then
+            ' A profile counts as already present when its label matches an entry, since the label
+            ' is the library key.
+            If item.Key = MySection.Etiquette Then
 
                 SectionAlreadyExists = True
 
