@@ -366,9 +366,10 @@ Public Class frm_Combinaisons
 
             'Déclaration des fonts pour la construction de la combinaison avec les mots
 
-            Dim ARIAL9 As New Font("Arial", 9, FontStyle.Regular)
-            Dim SYMBOL10 As New Font("Symbol", 10, FontStyle.Regular)
-            Dim CarateristicsG As New Font("Arial", 6, FontStyle.Regular)
+            ' Created once per form and never disposed: the rich text boxes keep drawing with them.
+            Static ARIAL9 As New Font("Arial", 9, FontStyle.Regular)
+            Static SYMBOL10 As New Font("Symbol", 10, FontStyle.Regular)
+            Static CarateristicsG As New Font("Arial", 6, FontStyle.Regular)
             Dim ExistLoadCase1, ExistLoadCase2, ExistLoadCase3 As Boolean
 
             ExistLoadCase1 = False
@@ -617,10 +618,11 @@ Public Class frm_Combinaisons
                 rtxt_Q2.SelectedText = "Y"
                 rtxt_Q2.SelectionFont = CarateristicsG
                 rtxt_Q2.SelectionCharOffset = -3
-                Select Case Me.tab_Combinaisons.SelectedIndex
-                    Case 0, 1 : rtxt_Q2.SelectedText = "0," & LiveLoad1
-                    Case Else : rtxt_Q2.SelectedText = "2," & LiveLoad1
-                End Select
+                If IsFIRECombination() Then
+                    rtxt_Q2.SelectedText = "2," & LiveLoad1
+                Else
+                    rtxt_Q2.SelectedText = "0," & LiveLoad1
+                End If
                 rtxt_Coefficients.SelectionFont = SYMBOL10
                 rtxt_Coefficients.SelectionCharOffset = 0
                 rtxt_Coefficients.SelectedText = "Y"
@@ -823,10 +825,19 @@ Public Class frm_Combinaisons
         Dim ExistCombinaison As Boolean = False
         Dim ExistIsNotSpace As Boolean = False
 
-        For j As Integer = 0 To MyCombinaisonsELU.Count - 1
+        Dim ListeEnCours As List(Of cls_Combinaison) = MyCombinaisonsELU
+        If Me.tab_Combinaisons.SelectedIndex <> 0 Then
+            If IsFIRECombination() Then
+                ListeEnCours = MyCombinaisonsELF
+            Else
+                ListeEnCours = MyCombinaisonsELS
+            End If
+        End If
+
+        For j As Integer = 0 To ListeEnCours.Count - 1
             ' The name is rejected when it equals the name of any entry other than the current
             ' one.
-            If j <> indCombinaisonEnCours AndAlso Me.txt_Name.Text = MyCombinaisonsELU.Item(j).Name Then
+            If j <> indCombinaisonEnCours AndAlso Me.txt_Name.Text = ListeEnCours.Item(j).Name Then
                 ExistCombinaison = True
                 Exit For
             End If
