@@ -126,7 +126,7 @@ Public Class frm_CombinaisonsNDC
         Next
 
         'Est ce que la liste comporte des éléments
-        If MyCombinaisonsELU.Count > 0 Then
+        If lst_Combinaisons.Items.Count > 0 Then
             'Une combinaison au minimum
             AtLeastOneCombination()
         Else
@@ -280,11 +280,11 @@ Public Class frm_CombinaisonsNDC
 
     Private Sub lst_Combinaisons_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lst_Combinaisons.SelectedIndexChanged
         If lst_Combinaisons.Items.Count > 0 Then
-            ' Fonts are rebuilt on every selection change. Symbol is used for the Greek letters
-            ' and the 6-point Arial for the subscripts.
-            Dim FontArial As New Font("Arial", 9, FontStyle.Regular)
-            Dim FontArial6 As New Font("Arial", 6, FontStyle.Regular)
-            Dim FontSymbol As New Font("Symbol", 10, FontStyle.Regular)
+            ' Fonts are created once per form and never disposed, since the rich text boxes keep
+            ' drawing with them. Symbol is used for the Greek letters and the 6-point Arial for the subscripts.
+            Static FontArial As New Font("Arial", 9, FontStyle.Regular)
+            Static FontArial6 As New Font("Arial", 6, FontStyle.Regular)
+            Static FontSymbol As New Font("Symbol", 10, FontStyle.Regular)
 
             'Code retour pour l'activation des charges
             Dim bQ1Active As Boolean = False
@@ -587,8 +587,8 @@ Public Class frm_CombinaisonsNDC
 
                     'Gestion des coefficients des charges annexes pour les combinaisons FIRE
                     Select Case tab_Combinaisons.SelectedIndex
-                        ' On both tab 0 and tab 1 the Q2 row label gets the "0," subscript.
-                        Case 0, 1
+                        ' On tab 0 the Q2 row label gets the "0," subscript.
+                        Case 0
                             rtxt_Q2.SelectedText = "0," & LiveLoad1
                         Case Else
                             rtxt_Q2.SelectedText = "2," & LiveLoad1
