@@ -83,7 +83,7 @@ Partial Public Class frm_Composite_CHS
             ' Only CHS blocks confirmation by class. Class 4 and above disables OK and shows the
             ' class 4 warning.
             If MySection.Classe_CHS < 4 Then
-                btn_OK.Enabled = True
+                btn_OK.Enabled = Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) OrElse txt_fy.Tag = String.Empty
                 lbl_CHS_Class4.Visible = False
             Else
                 btn_OK.Enabled = False
