@@ -366,7 +366,7 @@ Partial Public Class frm_Composite_CHS
 			' The catalogue delivery language uses the first two letters of the user's language,
 			' upper-cased. If that is not found, it falls back to "EN", then to index 0.
 			' Substring(0, 2) requires Langue to have at least two characters.
-			If CInt(MyCatalogueAM.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper)) > 0 Then
+			If CInt(MyCatalogueAM.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper)) >= 0 Then
 				ILangueDeliveryAM = CInt(MyCatalogueAM.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper))
 			ElseIf CInt(MyCatalogueAM.Langues.IndexOf("EN")) >= 0 Then
 				ILangueDeliveryAM = CInt(MyCatalogueAM.Langues.IndexOf("EN"))
@@ -462,7 +462,7 @@ Partial Public Class frm_Composite_CHS
 			End Select
 		Else
 			Select Case lst_TypeOfProfile.SelectedIndex
-				Case 3, 4, 5
+				Case 0, 1
 					lbl_VersionSteels.Visible = True
 					lbl_VersionSteels.Text = "v " & OptionsDataBase.VersionBaseAciersHS.Year & "_" & Format(OptionsDataBase.VersionBaseAciersHS.Indice, "00")
 				Case Else
