@@ -55,6 +55,8 @@ Partial Public Class frm_Composite_CHS
         If InformationMEMBER.lExpertMode Then
             ' The imposed-fy flag is copied from the checkbox here only in expert mode.
             MySection.AcierNew.lUser = chk_FyImposed.Checked
+        Else
+            MySection.AcierNew.lUser = False
         End If
 
         ' The member receives its own copy of MySection, so later edits in this dialog never reach
@@ -72,9 +74,9 @@ Partial Public Class frm_Composite_CHS
             ' In this method True means "still identical", and any difference sets it to False,
             ' which triggers the resave below.
             For Each ProfilTrav As KeyValuePair(Of String, cls_Section) In tabMembers(indMemberEnCours).CataloguePRSDimensions
-                ' ContainsValue searches every value in the dictionary using cls_Section's
-                ' equality. It does not check the value stored under this particular key.
-                If Not MyCatalogueDimensions.ContainsKey(ProfilTrav.Key) OrElse Not MyCatalogueDimensions.ContainsValue(ProfilTrav.Value) Then
+                ' The value stored under this particular key is compared using cls_Section's
+                ' equality.
+                If Not MyCatalogueDimensions.ContainsKey(ProfilTrav.Key) OrElse Not Object.Equals(MyCatalogueDimensions(ProfilTrav.Key), ProfilTrav.Value) Then
                     lChanged = False
                     Exit For
                 End If
@@ -564,7 +566,7 @@ Partial Public Class frm_Composite_CHS
             ' Gamme is set before the selection changes, so it already holds the new series when
             ' the selection change below runs ShowRolledProfile.
             MySection.Gamme = lst_Rolled_Serie.SelectedItems(0)
-            lst_Rolled_Profiles.SelectedIndex = 0
+            If lst_Rolled_Profiles.Items.Count > 0 Then lst_Rolled_Profiles.SelectedIndex = 0
         End If
     End Sub
 
