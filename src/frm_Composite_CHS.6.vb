@@ -149,7 +149,7 @@ Partial Public Class frm_Composite_CHS
 
         Next couple
 
-        If Not lExist Then
+        If Not lExist AndAlso Not MyCatalogueDimensions.ContainsKey(MySection.Etiquette) Then
             MyCatalogueDimensions.Add(MySection.Etiquette, New cls_Section(MySection))
 
             lst_CHSDimensions_Profiles.Items.Add(MySection.Etiquette)
@@ -165,7 +165,7 @@ Partial Public Class frm_Composite_CHS
             img_ReductionCurve.Visible = Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked)
 
             ' Enable button OK
-            btn_OK.Enabled = Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) OrElse txt_fy.Tag = String.Empty
+            btn_OK.Enabled = MySection.Classe_CHS < 4 AndAlso (Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) OrElse txt_fy.Tag = String.Empty)
             btn_CHSDimensions_Add.Enabled = True
 
         Else
@@ -203,7 +203,7 @@ Partial Public Class frm_Composite_CHS
                 End If
 
                 ' Active bouton OK si la liste est rempli
-                btn_OK.Enabled = lst_CHSDimensions_Profiles.Items.Count > 0
+                btn_OK.Enabled = lst_CHSDimensions_Profiles.Items.Count > 0 AndAlso MySection.Classe_CHS < 4 AndAlso (Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) OrElse txt_fy.Tag = String.Empty)
 
             End If
 
@@ -251,7 +251,7 @@ Partial Public Class frm_Composite_CHS
             img_Profile.Visible = True
 
             ' Activer la possibilité de supprimer le profilé
-            btn_PRSDimensions_Remove.Enabled = True
+            btn_CHSDimensions_Remove.Enabled = True
 
             chk_FyImposed.Visible = InformationMEMBER.lExpertMode
 
@@ -270,7 +270,7 @@ Partial Public Class frm_Composite_CHS
             grid_Properties.Visible = False
             img_Profile.Visible = False
 
-            btn_PRSDimensions_Remove.Enabled = False
+            btn_CHSDimensions_Remove.Enabled = False
 
             chk_FyImposed.Visible = False
 
