@@ -23,7 +23,7 @@ Partial Public Class frm_Composite_CHS
             End If
         Next
 
-        If lExist = False Then
+        If lExist = False AndAlso Not MyCatalogueDimensions.ContainsKey(MySection.Etiquette) Then
             ' A new cls_Section object is stored, so the catalogue entry and MySection are
             ' separate objects.
             MyCatalogueDimensions.Add(MySection.Etiquette, New cls_Section(MySection))
@@ -79,7 +79,8 @@ Partial Public Class frm_Composite_CHS
                 End If
 
                 ' OK stays available only while at least one profile remains.
-                btn_OK.Enabled = lst_SHSDimensions_Profiles.Items.Count > 0
+                btn_OK.Enabled = lst_SHSDimensions_Profiles.Items.Count > 0 AndAlso _
+                                 ((Not (InformationMEMBER.lExpertMode And chk_FyImposed.Checked)) OrElse (txt_fy.Tag = String.Empty))
             End If
         End If
 
@@ -105,7 +106,7 @@ Partial Public Class frm_Composite_CHS
 
             grid_Properties.Visible = True
             img_Profile.Visible = True
-            btn_PRSDimensions_Remove.Enabled = True
+            btn_SHSDimensions_Remove.Enabled = True
 
             ' The imposed fy controls appear only in expert mode, and the fy field only once the
             ' box is ticked.
@@ -124,7 +125,7 @@ Partial Public Class frm_Composite_CHS
             img_ReductionCurve.Visible = False
             grid_Properties.Visible = False
             img_Profile.Visible = False
-            btn_PRSDimensions_Remove.Enabled = False
+            btn_SHSDimensions_Remove.Enabled = False
 
             chk_FyImposed.Visible = False
             rtxt_fy.Visible = False
@@ -320,7 +321,7 @@ Partial Public Class frm_Composite_CHS
             End If
         Next
 
-        If lExist = False Then
+        If lExist = False AndAlso Not MyCatalogueDimensions.ContainsKey(MySection.Etiquette) Then
             MyCatalogueDimensions.Add(MySection.Etiquette, New cls_Section(MySection))
             lst_RHSDimensions_Profiles.Items.Add(MySection.Etiquette)
             lst_RHSDimensions_Profiles.ClearSelected()
@@ -364,7 +365,8 @@ Partial Public Class frm_Composite_CHS
                 End If
 
                 ' OK stays available only while at least one RHS profile remains.
-                btn_OK.Enabled = lst_RHSDimensions_Profiles.Items.Count > 0
+                btn_OK.Enabled = lst_RHSDimensions_Profiles.Items.Count > 0 AndAlso _
+                                 ((Not (InformationMEMBER.lExpertMode And chk_FyImposed.Checked)) OrElse (txt_fy.Tag = String.Empty))
             End If
         End If
 
