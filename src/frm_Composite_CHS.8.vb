@@ -29,7 +29,7 @@ Partial Public Class frm_Composite_CHS
             Me.img_ReductionCurve.Visible = Not (InformationMEMBER.lExpertMode AndAlso Me.chk_FyImposed.Checked)
             Me.grid_Properties.Visible = True
             Me.img_Profile.Visible = True
-            Me.btn_PRSDimensions_Remove.Enabled = True
+            Me.btn_RHSDimensions_Remove.Enabled = True
             Me.chk_FyImposed.Visible = InformationMEMBER.lExpertMode
             Me.rtxt_fy.Visible = InformationMEMBER.lExpertMode AndAlso Me.chk_FyImposed.Checked
             Me.txt_fy.Visible = InformationMEMBER.lExpertMode AndAlso Me.chk_FyImposed.Checked
@@ -44,12 +44,12 @@ Partial Public Class frm_Composite_CHS
             Me.img_ReductionCurve.Visible = False
             Me.grid_Properties.Visible = False
             Me.img_Profile.Visible = False
-            Me.btn_PRSDimensions_Remove.Enabled = False
+            Me.btn_RHSDimensions_Remove.Enabled = False
             Me.chk_FyImposed.Visible = False
             Me.rtxt_fy.Visible = False
             Me.txt_fy.Visible = False
             Me.lbl_fy_Unit.Visible = False
-            Me.btn_OK.Enabled = True
+            Me.btn_OK.Enabled = False
 
         End If
 
@@ -249,7 +249,7 @@ Partial Public Class frm_Composite_CHS
 
         Next
 
-        If Not lExist Then
+        If Not lExist AndAlso Not MyCatalogueDimensions.ContainsKey(MySection.Etiquette) Then
 
             ' A new cls_Section built from MySection is stored, not MySection itself.
             MyCatalogueDimensions.Add(MySection.Etiquette, New cls_Section(MySection))
@@ -309,7 +309,7 @@ Partial Public Class frm_Composite_CHS
 
                 End If
 
-                Me.btn_OK.Enabled = Me.lst_PRSDimensions_Profiles.Items.Count > 0
+                Me.btn_OK.Enabled = Me.lst_PRSDimensions_Profiles.Items.Count > 0 AndAlso (Not (InformationMEMBER.lExpertMode AndAlso Me.chk_FyImposed.Checked) OrElse (Me.txt_fy.Tag = String.Empty))
                 Me.btn_PRSDimensions_Remove.Enabled = Me.lst_PRSDimensions_Profiles.Items.Count > 0
 
             End If
@@ -359,7 +359,7 @@ Partial Public Class frm_Composite_CHS
             Me.rtxt_fy.Visible = False
             Me.txt_fy.Visible = False
             Me.lbl_fy_Unit.Visible = False
-            Me.btn_OK.Enabled = True
+            Me.btn_OK.Enabled = False
 
         End If
 
