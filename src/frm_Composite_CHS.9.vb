@@ -44,7 +44,7 @@ Partial Public Class frm_Composite_CHS
 
         Dim Unit As Short
         ' Thickness text and the axis label are built for dimension unit index 2. The caller's
-        ' unit is kept in Unit and written back after the title is drawn.
+        ' unit is kept in Unit and written back before leaving.
         Unit = indDimensionUnit
         indDimensionUnit = 2
 
@@ -71,7 +71,13 @@ Partial Public Class frm_Composite_CHS
 
 
         ' No steel row is selected, so there is no curve to draw.
-        If grid_Steel.SelectedCells.Count <= 0 Then Exit Sub
+        If grid_Steel.SelectedCells.Count <= 0 Then
+            MyFont.Dispose()
+            MyPen.Dispose()
+            MyBrush.Dispose()
+            indDimensionUnit = Unit
+            Exit Sub
+        End If
 
         '-----------------------------------
         '2. Aciers
@@ -196,6 +202,8 @@ Partial Public Class frm_Composite_CHS
 
         MyPen = New Pen(MyColor, iEp)
         MyPen2 = New Pen(Color.Black, 0.75)
+        Dim MyBrush As New SolidBrush(MyColor)
+        Dim MyBrush2 As New SolidBrush(Color.Black)
 
         '--------------------------
         '1. dessin des courbes
@@ -225,19 +233,23 @@ Partial Public Class frm_Composite_CHS
             For j = 0 To (iPlages - 2)
                 ' Fy values are written at the middle of each step, rounded to whole units.
                 Indice = Format(Plages(j).Fy, "0")
-                AddTexte(MyGr, New SolidBrush(MyColor), Indice, MyFontCotation, (Plages(j).Ep + Plages(j + 1).Ep) / 2, kFact * Plages(j).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+                AddTexte(MyGr, MyBrush, Indice, MyFontCotation, (Plages(j).Ep + Plages(j + 1).Ep) / 2, kFact * Plages(j).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
 
             Next
             Indice = Format(Plages(iPlages - 1).Fy, "0")
-            AddTexte(MyGr, New SolidBrush(MyColor), Indice, MyFontCotation, (EpMax + Plages(iPlages - 1).Ep) / 2, kFact * Plages(iPlages - 1).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+            AddTexte(MyGr, MyBrush, Indice, MyFontCotation, (EpMax + Plages(iPlages - 1).Ep) / 2, kFact * Plages(iPlages - 1).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
 
             For j = 0 To (iPlages - 1)
                 Indice = GetStringInUnit(Plages(j).Ep, Enum_TypeOfVariable.Dimension, False)
-                AddTexte(MyGr, New SolidBrush(Color.Black), Indice, MyFontCotation, Plages(j).Ep, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
+                AddTexte(MyGr, MyBrush2, Indice, MyFontCotation, Plages(j).Ep, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
             Next
             Indice = GetStringInUnit(EpMax, Enum_TypeOfVariable.Dimension, False)
-            AddTexte(MyGr, New SolidBrush(Color.Black), Indice, MyFontCotation, EpMax, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
+            AddTexte(MyGr, MyBrush2, Indice, MyFontCotation, EpMax, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
         End If
+        MyPen.Dispose()
+        MyPen2.Dispose()
+        MyBrush.Dispose()
+        MyBrush2.Dispose()
 
     End Sub
 
@@ -252,6 +264,7 @@ Partial Public Class frm_Composite_CHS
         MyColor = Color.DarkOrchid
         MyPen = New Pen(MyColor, 2)
         MyPen2 = New Pen(MyColor, 2)
+        Dim MyBrush As New SolidBrush(MyColor)
 
         ' A thickness beyond the last plage has no tabulated fy. The line becomes dashed and is
         ' carried flat from EpPlagesMax, showing the value as extended.
@@ -261,7 +274,7 @@ Partial Public Class frm_Composite_CHS
 
         '-- Epaisseur de calcul
         Indice = GetStringInUnit(EpProf, Enum_TypeOfVariable.Dimension, False)
-        AddTexte(MyGr, New SolidBrush(MyColor), Indice, MyFont, EpProf, 0, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+        AddTexte(MyGr, MyBrush, Indice, MyFont, EpProf, 0, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
         AddLigne(MyGr, MyPen2, EpProf, 0, EpProf, kFact * FyCalcul, RcParAff)
         If IsGreater(EpProf, EpPlagesMax) Then
             AddLigne(MyGr, MyPen2, EpPlagesMax, kFact * FyCalcul, EpProf, kFact * FyCalcul, RcParAff)
@@ -269,9 +282,10 @@ Partial Public Class frm_Composite_CHS
 
         '-- fy de calcul
         Indice = "t = " & GetStringInUnit(EpProf, Enum_TypeOfVariable.Dimension, True) & "   -  fy = " & Format(FyCalcul, "0") & " MPa"
-        AddTexte(MyGr, New SolidBrush(MyColor), Indice, MyFont, xBoni, zBoni, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Bottom)
+        AddTexte(MyGr, MyBrush, Indice, MyFont, xBoni, zBoni, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Bottom)
         MyPen.Dispose()
         MyPen2.Dispose()
+        MyBrush.Dispose()
 
     End Sub
 
@@ -285,6 +299,7 @@ Partial Public Class frm_Composite_CHS
         EpMin = 0
         EpMax = 0
         VMax = 0
+        Dim bEpMinSet As Boolean = False
 
         Dim Grade As strucGrade
 
@@ -299,10 +314,11 @@ Partial Public Class frm_Composite_CHS
                     For Each Norme In Qualite.Value.Normes
 
                         For Each Cat_ReductionCurve In Norme.Value.ReductionCurv
-                            ' 0 marks EpMin as not yet set. Every other curve's first Ep can then
+                            ' The first curve sets EpMin. Every other curve's first Ep can then
                             ' only lower it.
-                            If EpMin = 0 Then
+                            If Not bEpMinSet Then
                                 EpMin = Cat_ReductionCurve.Value.Plages(0).Ep
+                                bEpMinSet = True
                             Else
                                 EpMin = Math.Min(EpMin, Cat_ReductionCurve.Value.Plages(0).Ep)
                             End If
@@ -325,8 +341,9 @@ Partial Public Class frm_Composite_CHS
                     For Each Norme In Qualite.Value.Normes
 
                         For Each Cat_ReductionCurve In Norme.Value.ReductionCurv
-                            If EpMin = 0 Then
+                            If Not bEpMinSet Then
                                 EpMin = Cat_ReductionCurve.Value.Plages(0).Ep
+                                bEpMinSet = True
                             Else
                                 EpMin = Math.Min(EpMin, Cat_ReductionCurve.Value.Plages(0).Ep)
                             End If
@@ -486,7 +503,9 @@ Partial Public Class frm_Composite_CHS
             ' Gamme is set before index 0 is selected, because that selection raises the profile
             ' list's change event at once.
             MySection.Gamme = lst_CHS_Serie.SelectedItems(0)
-            lst_CHS_Profile.SelectedIndex = 0
+            If lst_CHS_Profile.Items.Count > 0 Then
+                lst_CHS_Profile.SelectedIndex = 0
+            End If
             Update_CHS_HotRolled(MySection.Gamme)
 
         End If
