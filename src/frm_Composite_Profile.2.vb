@@ -255,7 +255,7 @@ Partial Public Class frm_Composite_Profile
         Call InitialiseCatalogue_AM(FileMEMBER.SectionsNew, MyNewCatalogue)
 
         ' InformationMEMBER.Langue needs at least two characters, or Substring throws.
-        If MyNewCatalogue.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper) > 0 Then
+        If MyNewCatalogue.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper) >= 0 Then
             ILangueDelivery = MyNewCatalogue.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper)
         ElseIf MyNewCatalogue.Langues.IndexOf("EN") >= 0 Then
             ILangueDelivery = MyNewCatalogue.Langues.IndexOf("EN")
@@ -311,7 +311,7 @@ Partial Public Class frm_Composite_Profile
             If lSerieOK Then lst_Rolled_Serie.Items.Add(kvp.Key)
         Next
 
-        If MyNewCatalogue.Series.Count > 0 Then
+        If lst_Rolled_Serie.Items.Count > 0 Then
             lst_Rolled_Serie.SelectedIndex = 0
         End If
     End Sub
@@ -356,9 +356,11 @@ Partial Public Class frm_Composite_Profile
 
     Private Sub UpdateData()
 
-        ' Outside expert mode lUser was already forced to False in InitialiseDefault.
+        ' Outside expert mode lUser is forced to False.
         If InformationMEMBER.lExpertMode = True Then
             MyCompositeSection.Section.AcierNew.lUser = chk_FyImposed.Checked
+        Else
+            MyCompositeSection.Section.AcierNew.lUser = False
         End If
 
         ' The section is replaced only when it differs, so an unchanged section keeps its existing
