@@ -301,7 +301,7 @@ EraseProfile:
             End If
         Next
 
-        If Not bAlreadyExist Then
+        If Not bAlreadyExist AndAlso Not MyCataloguePRSDimensions.ContainsKey(MyCompositeSection.Section.Etiquette) Then
 
             MyCataloguePRSDimensions.Add(MyCompositeSection.Section.Etiquette, _
                  New cls_Section(MyCompositeSection.Section))
