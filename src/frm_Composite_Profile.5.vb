@@ -70,6 +70,9 @@ Partial Public Class frm_Composite_Profile
         If grid_Steel.SelectedCells.Count <= 0 Then
             ' With no selected cell nothing is drawn, but the unit index still has to be restored
             ' first.
+            MyFontSize.Dispose()
+            MyPen.Dispose()
+            BrushSize.Dispose()
             indDimensionUnit = indDimensionUnit_Temp
             Exit Sub
         End If
@@ -183,6 +186,8 @@ Partial Public Class frm_Composite_Profile
         nPlages = Plages.Count - 1
         MyPen = New System.Drawing.Pen(MyColor, iEp)   'épaisseur conseil 6
         MyPenDetails = New System.Drawing.Pen(Color.Black, 0.75F)
+        Dim MyBrush As New SolidBrush(MyColor)
+        Dim MyBrushDetails As New SolidBrush(Color.Black)
 
         ' Dessin en détails
         If lSelect Then
@@ -207,18 +212,23 @@ Partial Public Class frm_Composite_Profile
             ' kFact only places the labels vertically; the text shows the unscaled fy.
             For i = 0 To nPlages - 1
                 s = Format(Plages(i).Fy, "0")
-                Call AddTexte(MyGr, New SolidBrush(MyColor), s, MyFontCotation, (Plages(i).Ep + Plages(i + 1).Ep) / 2, kFact * Plages(i).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+                Call AddTexte(MyGr, MyBrush, s, MyFontCotation, (Plages(i).Ep + Plages(i + 1).Ep) / 2, kFact * Plages(i).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
             Next
             s = Format(Plages(nPlages).Fy, "0")
-            Call AddTexte(MyGr, New SolidBrush(MyColor), s, MyFontCotation, (EpMax + Plages(nPlages).Ep) / 2, kFact * Plages(nPlages).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+            Call AddTexte(MyGr, MyBrush, s, MyFontCotation, (EpMax + Plages(nPlages).Ep) / 2, kFact * Plages(nPlages).Fy, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
             'Indications des épaisseurs de seuils Plages(i).Ep
             For i = 0 To nPlages
                 s = GetStringInUnit(Plages(i).Ep, Enum_TypeOfVariable.Dimension, False)
-                Call AddTexte(MyGr, New SolidBrush(Color.Black), s, MyFontCotation, Plages(i).Ep, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
+                Call AddTexte(MyGr, MyBrushDetails, s, MyFontCotation, Plages(i).Ep, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
             Next
             s = GetStringInUnit(EpMax, Enum_TypeOfVariable.Dimension, False)
-            Call AddTexte(MyGr, New SolidBrush(Color.Black), s, MyFontCotation, EpMax, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
+            Call AddTexte(MyGr, MyBrushDetails, s, MyFontCotation, EpMax, 0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
         End If
+
+        MyPen.Dispose()
+        MyPenDetails.Dispose()
+        MyBrush.Dispose()
+        MyBrushDetails.Dispose()
 
     End Sub
 
@@ -237,6 +247,7 @@ Partial Public Class frm_Composite_Profile
         MyPen = New Pen(MyColor, 2)
         Dim MyPenViroleFctEp As Pen
         MyPenViroleFctEp = New Pen(MyColor, 2)
+        Dim MyBrush As New SolidBrush(MyColor)
         ' The profile thickness lies beyond the table's maximum thickness, so its lines are
         ' dashed.
         If IsGreater(EpProf, EpPlagesMax) Then
@@ -245,7 +256,7 @@ Partial Public Class frm_Composite_Profile
 
         '-----Cotes des épaisseur cherchée 
         s = GetStringInUnit(EpProf, Enum_TypeOfVariable.Dimension, False)
-        Call AddTexte(MyGr, New SolidBrush(MyColor), s, MyFont, EpProf, 0, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+        Call AddTexte(MyGr, MyBrush, s, MyFont, EpProf, 0, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
         Call AddLigne(MyGr, MyPenViroleFctEp, EpProf, 0, EpProf, kFact * FyCalcul, RcParAff)
 
         If IsGreater(EpProf, EpPlagesMax) Then
@@ -257,10 +268,11 @@ Partial Public Class frm_Composite_Profile
         '-----Fy limite issus de la sélection : affichage
         s = "t = " & GetStringInUnit(EpProf, Enum_TypeOfVariable.Dimension, True) & _
             "   -  " & "fy = " & Format(FyCalcul, "0") & " MPa"
-        Call AddTexte(MyGr, New SolidBrush(MyColor), s, MyFont, xBoni, zBoni, 0, RcParAff, System.Windows.Forms.HorizontalAlignment.Center, VerticalAlignement.Bottom)
+        Call AddTexte(MyGr, MyBrush, s, MyFont, xBoni, zBoni, 0, RcParAff, System.Windows.Forms.HorizontalAlignment.Center, VerticalAlignement.Bottom)
 
         MyPen.Dispose()
         MyPenViroleFctEp.Dispose()
+        MyBrush.Dispose()
 
     End Sub
 
@@ -276,6 +288,7 @@ Partial Public Class frm_Composite_Profile
         EpMin = 0
         EpMax = 0
         VMax = 0
+        Dim bEpMinSet As Boolean = False
 
         Dim MyPlage As strucPlage
         Dim MyGrd As strucGrade
@@ -289,9 +302,10 @@ Partial Public Class frm_Composite_Profile
                 For Each s In .Normes
                     With s.Value
                         For Each Rc In .ReductionCurv
-                            ' A zero EpMin means that no value has been set yet.
-                            If EpMin = 0 Then
+                            ' The first curve sets EpMin; later curves can only lower it.
+                            If Not bEpMinSet Then
                                 EpMin = Rc.Value.Plages.Item(0).Ep
+                                bEpMinSet = True
                             Else
                                 EpMin = Math.Min(EpMin, Rc.Value.Plages.Item(0).Ep)
                             End If
@@ -370,7 +384,7 @@ Partial Public Class frm_Composite_Profile
             ' StockFy keeps the last valid entry for when the box is ticked again.
             StockFy = aValeur
             MyCompositeSection.Section.AcierNew.FyImpose = aValeur
-            btn_OK.Enabled = True
+            btn_OK.Enabled = (MyCompositeSection.Section.TypeOfProfile <> enu_TypeOfProfile.Welded_Dimensions) OrElse (lst_PRSDimensions_Profiles.SelectedItems.Count > 0)
         End If
 
         Call FillProperties()
