@@ -57,7 +57,13 @@ Public Class frm_Composite_Section
     ''' Pixel width of "1000" in Arial 8, measured once. It is used as the label margin around the
     ''' profile drawing.
     ''' </summary>
-    Private DecalLabel As Double = CreateGraphics().MeasureString("1000", New System.Drawing.Font("Arial", 8)).Width
+    Private DecalLabel As Double = MeasureDecalLabel()
+
+    Private Function MeasureDecalLabel() As Double
+        Using Gr As Graphics = CreateGraphics(), Fnt As New System.Drawing.Font("Arial", 8)
+            Return Gr.MeasureString("1000", Fnt).Width
+        End Using
+    End Function
 
     ''' <summary>
     ''' Builds unit labels, combo lists and subscripted captions for the current element type. It
@@ -389,6 +395,7 @@ Public Class frm_Composite_Section
             MS = e.Graphics.MeasureString("A", MF).Height
             iMaxLg = e.Graphics.MeasureString(Mots(Enum_Mots.InvalidDimension).ToUpper, MF).Width
             e.Graphics.DrawString(Mots(Enum_Mots.InvalidDimension).ToUpper, MF, Brushes.Red, CType((pic_Section.Width - iMaxLg) / 2, Single), CType(pic_Section.Height - 1.5 * MS, Single))
+            MF.Dispose()
         End If
 
         If MyCompositeSection.ElementType = Enum_ElementTypes.FullyEncased Then
@@ -399,6 +406,7 @@ Public Class frm_Composite_Section
                 MS = e.Graphics.MeasureString("A", MF).Height
                 iMaxHt = e.Graphics.MeasureString("- - - " & Mots(Enum_Mots.TrueSection), MF).Width
                 e.Graphics.DrawString("- - - " & Mots(Enum_Mots.TrueSection), MF, Brushes.Red, CType((pic_Section.Width - iMaxHt) / 2, Single), CType(0.5 * MS, Single))
+                MF.Dispose()
             End If
         End If
     End Sub
