@@ -40,9 +40,12 @@ Public Class frm_Composite_SectionCHS
   ''' This is the pixel width of "1000" in Arial 8, measured once when the form is built. It serves
   ''' as the label margin around the profile and CHS drawings.
   ''' </summary>
-  Private DecalLabel As Double = Me.CreateGraphics().MeasureString("1000",
-                                                                   New Font("Arial",
-                                                                            8)).Width
+  Private DecalLabel As Double = MeasureDecalLabel()
+  Private Function MeasureDecalLabel() As Double
+    Using g As Graphics = Me.CreateGraphics(), f As New Font("Arial", 8)
+      Return g.MeasureString("1000", f).Width
+    End Using
+  End Function
 #End Region
 
 #Region "PROCEDURES LIEES AU FORMS"
@@ -310,7 +313,7 @@ Public Class frm_Composite_SectionCHS
     ' When CheckData fails, the message is drawn in red over the section, centred horizontally and
     ' 1.5 text heights above the bottom edge.
     If Not MyCompositeSection.CheckData Then
-      Dim FontMessage As New Font("Arial",
+      Using FontMessage As New Font("Arial",
                                   10,
                                   FontStyle.Bold)
       Dim sW As String
@@ -323,6 +326,7 @@ Public Class frm_Composite_SectionCHS
                             Brushes.Red,
                             (pic_Section.Width - sWidth) / 2,
                             pic_Section.Height - 1.5 * sW)
+      End Using
     End If
   End Sub
   ''' <summary>
