@@ -345,13 +345,14 @@ Public Class frm_Composite_SectionCirculaire
         DrawCompositeSection(Me.MyCompositeSection, e.Graphics, pic_Section.Width, pic_Section.Height, -1, -1, False, True, 0, 0)
         '
         If Not MyCompositeSection.CheckData Then
-            Dim MyFont As New Font("Arial", 10, FontStyle.Bold)
+            Using MyFont As New Font("Arial", 10, FontStyle.Bold)
             'Ecriture sur l'image du message de dimension invalide
             Dim HauteurChaine As String = e.Graphics.MeasureString("A", MyFont).Height
             Dim LargeurChaine As String = e.Graphics.MeasureString(Mots(Enum_Mots.InvalidDimension).ToUpper, MyFont).Width
             ' The warning is centred horizontally and its top sits 1.5 line heights above the
             ' bottom edge of the picture.
             e.Graphics.DrawString(Mots(Enum_Mots.InvalidDimension).ToUpper, MyFont, Brushes.Red, (pic_Section.Width - LargeurChaine) / 2, pic_Section.Height - 1.5 * HauteurChaine)
+            End Using
         End If
         'Mise à jour des variables affichées
         MAJ_Parameters()
@@ -813,7 +814,12 @@ Public Class frm_Composite_SectionCirculaire
     ''' This is the pixel width of a four-digit label in Arial 8. It is reserved as a margin around
     ''' the profile drawing.
     ''' </summary>
-    Dim DecalLabel As Double = Me.CreateGraphics().MeasureString("1000", New Font("Arial", 8)).Width
+    Dim DecalLabel As Double = MeasureDecalLabel()
+    Private Function MeasureDecalLabel() As Double
+        Using gr As Graphics = Me.CreateGraphics(), fnt As New Font("Arial", 8)
+            Return gr.MeasureString("1000", fnt).Width
+        End Using
+    End Function
     Private Sub Update_ParametresAffichage(ByVal sWi As Single, ByVal sHi As Single, ByRef sDecalF As Single)
 
         Dim xminF, yminF As Single
