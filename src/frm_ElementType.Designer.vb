@@ -118,6 +118,7 @@ Partial Class frm_ElementType
         Me.RadioButton1.TabIndex = 6
         Me.RadioButton1.Text = "Steel element (Circulaire hollow section)"
         Me.RadioButton1.UseVisualStyleBackColor = True
+        Me.RadioButton1.Visible = False
         '
         'frm_ElementType
         '
