@@ -81,7 +81,7 @@ Public Class frm_Languages
         ' reported through WordError.
         For i As Integer = 0 To cLangueUser.Lines.Count - 1
             IEqual = cLangueUser.Lines(i).IndexOf("=")
-            IEqualUser = cLangue.Lines(i).IndexOf("=")
+            IEqualUser = If(i < cLangue.Lines.Count, cLangue.Lines(i).IndexOf("="), -1)
 
             If IEqual > 0 Then
                 ' The key stops one character before "=", which drops the space written by the
@@ -89,6 +89,10 @@ Public Class frm_Languages
                 ' "TITLE".
                 KeyUser = cLangueUser.Lines(i).Substring(0, IEqual - 1).Trim
                 LanguageUser = cLangueUser.Lines(i).Substring(IEqual + 1).Trim
+                If IEqualUser <= 0 Then
+                    WordError = "#" & BlocName & " : " & KeyUser & " = " & LanguageUser
+                    Exit For
+                End If
                 Key = cLangue.Lines(i).Substring(0, IEqualUser - 1).Trim
                 Language = cLangue.Lines(i).Substring(IEqualUser + 1).Trim
 
@@ -147,10 +151,14 @@ Public Class frm_Languages
 
         For i As Integer = 0 To cLangueUser.Lines.Count - 1
             IEqual = cLangueUser.Lines(i).IndexOf("=")
-            IEqualUser = cLangue.Lines(i).IndexOf("=")
+            IEqualUser = If(i < cLangue.Lines.Count, cLangue.Lines(i).IndexOf("="), -1)
             If IEqual > 0 Then
                 KeyUser = cLangueUser.Lines(i).Substring(0, IEqual - 1).Trim
                 LanguageUser = cLangueUser.Lines(i).Substring(IEqual + 1).Trim
+                If IEqualUser <= 0 Then
+                    WordError = "#" & BlocName & " : " & KeyUser & " = " & LanguageUser
+                    Exit For
+                End If
                 Key = cLangue.Lines(i).Substring(0, IEqualUser - 1).Trim
                 Language = cLangue.Lines(i).Substring(IEqualUser + 1).Trim
 
@@ -518,8 +526,8 @@ Public Class frm_Languages
                 .lbl_Msgbox_Question.Text = Mots(enu_Mots.Save)
                 Select Case .ShowDialog()
                     Case DialogResult.Yes
-                        SaveLNGInterface()
-                        SaveLNGSheet()
+                        If IO.File.Exists(FileMEMBER.Langue) Then SaveLNGInterface()
+                        If IO.File.Exists(FileMEMBER.LangueNDC) Then SaveLNGSheet()
                         Me.Close()
                     Case DialogResult.No
                         Me.Close()
