@@ -109,7 +109,7 @@ Public Class frm_LateralRestraints
 
         rbtn_ContinuousRestraints.Checked = MyMember.LateralRestraints.IsContinue
         rbtn_DiscretRestraints.Checked = Not (MyMember.LateralRestraints.IsContinue)
-        btn_AddDiscretRestraints.Enabled = rbtn_DiscretRestraints.Checked
+        btn_AddDiscretRestraints.Enabled = rbtn_DiscretRestraints.Checked And MyMember.LateralRestraints.nbRestraints < 11
         ' Uniformising is meaningful only with more than two entries.
         If MyMember.LateralRestraints.nbRestraints > 2 Then
             btn_UniformiseDistance.Enabled = rbtn_DiscretRestraints.Checked
@@ -302,6 +302,7 @@ Public Class frm_LateralRestraints
                         (indCotationFound > -1 AndAlso indCotationActived <> indCotationFound) OrElse
                                 (indCotationSupFound = -1 OrElse
                                     (indCotationSupFound > -1 AndAlso indCotationSupActived <> indCotationSupFound)) Then
+                If indRestraintFound = -1 AndAlso indCotationFound = -1 AndAlso indCotationSupFound = -1 AndAlso (indCotationActived > -1 OrElse indCotationSupActived > -1) Then UpdateCotation()
                 txt_Cotation.Visible = False
                 btn_OK.Enabled = True
             End If
@@ -318,6 +319,8 @@ Public Class frm_LateralRestraints
                 ' Clicking a lower dimension also selects the restraint at its right end.
                 indRestraintActived = indCotationFound
                 indCotationActived = indCotationFound
+                btn_RemoveDiscretRestraints.Text = Bloc.Item("BTNREMOVENO") & " No. " & indRestraintActived
+                btn_RemoveDiscretRestraints.Enabled = True
 
                 'Position du texte de la cotation
                 Dim y As Double = yReference
