@@ -181,7 +181,7 @@ Public Class frm_LateralRestraints
         Me.rbtn_ContinuousRestraints.Checked = MyMember.LateralRestraints.IsContinue
         Me.rbtn_DiscretRestraints.Checked = Not (MyMember.LateralRestraints.IsContinue)
 
-        Me.btn_AddDiscretRestraints.Enabled = Me.rbtn_DiscretRestraints.Checked
+        Me.btn_AddDiscretRestraints.Enabled = Me.rbtn_DiscretRestraints.Checked And MyMember.LateralRestraints.nbRestraints < 11
 
         ' The hit-test loops treat indices 0 and nbRestraints-1 as the ends and only 1 to
         ' nbRestraints-2 as movable restraints. More than 2 therefore means there is at least one
@@ -432,8 +432,8 @@ Public Class frm_LateralRestraints
         If e.Button = Windows.Forms.MouseButtons.Left Then
             MouseEvens = Enum_MouseEvens.MouseDown
 
-            If Me.indCotationFound = -1 OrElse (indCotationFound > -1 AndAlso indCotationActived <> indCotationFound) _
-                    OrElse (indCotationSupFound = -1 OrElse (indCotationSupFound > -1 AndAlso indCotationSupActived <> indCotationSupFound)) Then
+            If (indCotationFound > -1 AndAlso indCotationActived <> indCotationFound) OrElse (indCotationSupFound > -1 AndAlso indCotationSupActived <> indCotationSupFound) _
+                    OrElse indRestraintFound > -1 OrElse indRestraintSupFound > -1 OrElse indRestraintInfFound > -1 Then
                 txt_Cotation.Visible = False
                 btn_OK.Enabled = True
             End If
@@ -449,6 +449,8 @@ Public Class frm_LateralRestraints
                 ' the span length in the current unit, centred over the span on the upper row.
                 indRestraintActived = indCotationFound
                 indCotationActived = indCotationFound
+                Me.btn_RemoveDiscretRestraints.Text = Bloc("BTNREMOVENO") & " No. " & indRestraintActived
+                Me.btn_RemoveDiscretRestraints.Enabled = True
 
                 Dim yValueUp As Double = yReference
                 yValueUp -= hCotation / MyParAff.CRed
