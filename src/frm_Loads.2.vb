@@ -321,7 +321,8 @@ Partial Public Class frm_Loads
         ActiveCase(tpanel_LoadCases, indLoadCaseEnCours)
         ' At most four cases can exist, and at least one must remain.
         btn_LoadCases_Add.Enabled = MyMember.LoadCases.Count < 4
-        btn_LoadCases_Remove.Enabled = MyMember.LoadCases.Count > 1
+        btn_LoadCases_Remove.Enabled = indLoadCaseEnCours > 0
+        chk_Weight.Visible = indLoadCaseEnCours = 0
 
         InitialiseConcentratedLoads()
         InitialiseDistributedLoads()
