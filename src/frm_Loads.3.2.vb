@@ -285,7 +285,7 @@ Partial Public Class frm_Loads
         ActiveCase(tpanel_LoadCases, indLoadCaseEnCours)
         ' At most four load cases are allowed, and the single remaining case cannot be removed.
         btn_LoadCases_Add.Enabled = (MyMember.LoadCases.Count < 4)
-        btn_LoadCases_Remove.Enabled = (MyMember.LoadCases.Count > 1)
+        btn_LoadCases_Remove.Enabled = (MyMember.LoadCases.Count > 1) And (indLoadCaseEnCours > 0)
 
         Call InitialiseConcentratedLoads()
         Call InitialiseDistributedLoads()
@@ -483,7 +483,9 @@ Partial Public Class frm_Loads
                 ' whichever case is removed, and the rebuild below rewrites the remaining rows
                 ' from the list. This loop must run before RemoveAt, or the row index would be one
                 ' too small.
-                tpanel_LoadCases.Controls.Remove(tpanel_LoadCases.GetControlFromPosition(indColumn, MyMember.LoadCases.Count))
+                Dim ctlRemoved As Control = tpanel_LoadCases.GetControlFromPosition(indColumn, MyMember.LoadCases.Count)
+                tpanel_LoadCases.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next indColumn
             MyMember.LoadCases.RemoveAt(indLoadCaseEnCours)
 
