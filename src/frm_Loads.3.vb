@@ -20,7 +20,9 @@ Partial Public Class frm_Loads
             ' The grid loses one data row, so the six cells of the last data row are removed; the
             ' row number equals the case count before removal. With 3 cases, row 3 is cleared.
             For IndRow = 0 To 5
-                Me.tpanel_LoadCases.Controls.Remove(Me.tpanel_LoadCases.GetControlFromPosition(IndRow, MyMember.LoadCases.Count))
+                Dim ctlRemoved As Control = Me.tpanel_LoadCases.GetControlFromPosition(IndRow, MyMember.LoadCases.Count)
+                Me.tpanel_LoadCases.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next
             MyMember.LoadCases.RemoveAt(indLoadCaseEnCours)
             ' If the last case was deleted the selection would point past the end, so it moves to
@@ -173,7 +175,9 @@ Partial Public Class frm_Loads
         ' cell is cleared before the rows of the current case are re-created.
         For IndRow = 1 To 6
             For IndCase = 0 To 3
-                Me.tpanel_ConcentratedLoads.Controls.Remove(Me.tpanel_ConcentratedLoads.GetControlFromPosition(IndCase, IndRow))
+                Dim ctlRemoved As Control = Me.tpanel_ConcentratedLoads.GetControlFromPosition(IndCase, IndRow)
+                Me.tpanel_ConcentratedLoads.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next
         Next
 
@@ -384,7 +388,9 @@ Partial Public Class frm_Loads
             ' before removal. With 4 loads and index 1 selected, row 4 is cleared, load 1 is
             ' removed and rows 1 to 3 are rebuilt.
             For IndRow = 0 To 3
-                Me.tpanel_ConcentratedLoads.Controls.Remove(Me.tpanel_ConcentratedLoads.GetControlFromPosition(IndRow, MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads.Count))
+                Dim ctlRemoved As Control = Me.tpanel_ConcentratedLoads.GetControlFromPosition(IndRow, MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads.Count)
+                Me.tpanel_ConcentratedLoads.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next
             If indConcentratedEnCours > -1 Then
                 MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads.RemoveAt(indConcentratedEnCours)
@@ -437,7 +443,7 @@ Partial Public Class frm_Loads
                 Case 1
                     GestionErreurTextBox(sender, err_LoadCases, ValMin, True, True, ValMax, True, True, kLengthUnits(indLengthUnit), booGestionErreur, "x", BlocError("ERRVALEUR"), BlocError("ERRVALNUM"), BlocError("ERRVALHLIM"), String.Empty)
                 Case 2
-                    GestionErreurTextBox(sender, err_LoadCases, 0, False, False, 0, False, False, kLengthUnits(indLengthUnit), booGestionErreur, "F", BlocError("ERRVALEUR"), BlocError("ERRVALNUM"), BlocError("ERRVALHLIM"), String.Empty)
+                    GestionErreurTextBox(sender, err_LoadCases, 0, False, False, 0, False, False, kForceUnits(indForceUnit), booGestionErreur, "F", BlocError("ERRVALEUR"), BlocError("ERRVALNUM"), BlocError("ERRVALHLIM"), String.Empty)
             End Select
             sender.Tag = "ERROR"
             Me.btn_OK.Enabled = False
@@ -512,7 +518,9 @@ Partial Public Class frm_Loads
 
         For IndRow = 1 To 6
             For IndCase = 0 To 2
-                Me.tpanel_ConcentratedLoads_zz.Controls.Remove(Me.tpanel_ConcentratedLoads_zz.GetControlFromPosition(IndCase, IndRow))
+                Dim ctlRemoved As Control = Me.tpanel_ConcentratedLoads_zz.GetControlFromPosition(IndCase, IndRow)
+                Me.tpanel_ConcentratedLoads_zz.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next
         Next
 
