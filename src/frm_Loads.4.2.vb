@@ -141,7 +141,9 @@ Partial Public Class frm_Loads
 
         For i = 1 To 6
             For j = 0 To 2
-                tpanel_ConcentratedLoads.Controls.Remove(tpanel_ConcentratedLoads.GetControlFromPosition(j, i))
+                Dim ctlRemoved As Control = tpanel_ConcentratedLoads.GetControlFromPosition(j, i)
+                tpanel_ConcentratedLoads.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next
         Next
 
@@ -301,7 +303,9 @@ Partial Public Class frm_Loads
             ' number. For example, with 3 loads row 3 is cleared, and the rebuild then refills
             ' rows 1 and 2 from the shortened list.
             For iKey = 0 To 2
-                tpanel_ConcentratedLoads.Controls.Remove(tpanel_ConcentratedLoads.GetControlFromPosition(iKey, MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads.Count))
+                Dim ctlRemoved As Control = tpanel_ConcentratedLoads.GetControlFromPosition(iKey, MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads.Count)
+                tpanel_ConcentratedLoads.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next
             If indConcentratedEnCours > -1 Then
                 MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads.RemoveAt(indConcentratedEnCours)
@@ -362,7 +366,7 @@ Partial Public Class frm_Loads
                         GestionErreurTextBox(sender, Me.err_LoadCases, CSng(dblMaxLoad), True, True, CSng(dblMaxValue), True, True, kLengthUnits(indLengthUnit), boolErr, "x", BlocError("ERRVALEUR"), BlocError("ERRVALNUM"), BlocError("ERRVALHLIM"), String.Empty)
 
                     Case 2
-                        GestionErreurTextBox(sender, Me.err_LoadCases, 0.0F, False, False, 0.0F, False, False, kLengthUnits(indLengthUnit), boolErr, "F", BlocError("ERRVALEUR"), BlocError("ERRVALNUM"), BlocError("ERRVALHLIM"), String.Empty)
+                        GestionErreurTextBox(sender, Me.err_LoadCases, 0.0F, False, False, 0.0F, False, False, kForceUnits(indForceUnit), boolErr, "F", BlocError("ERRVALEUR"), BlocError("ERRVALNUM"), BlocError("ERRVALHLIM"), String.Empty)
 
                 End Select
                 sender.Tag = "ERROR"
@@ -426,7 +430,9 @@ Partial Public Class frm_Loads
 
         For i = 1 To 6
             For j = 0 To 2
-                tpanel_ConcentratedLoads_zz.Controls.Remove(tpanel_ConcentratedLoads_zz.GetControlFromPosition(j, i))
+                Dim ctlRemoved As Control = tpanel_ConcentratedLoads_zz.GetControlFromPosition(j, i)
+                tpanel_ConcentratedLoads_zz.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next
         Next
 
