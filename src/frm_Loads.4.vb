@@ -219,7 +219,9 @@ Partial Public Class frm_Loads
             ' loads left. The removed load's values therefore vanish even when it was not the last
             ' row.
             For i As Integer = 0 To 2
-                tpanel_ConcentratedLoads_zz.Controls.Remove(tpanel_ConcentratedLoads_zz.GetControlFromPosition(i, MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads_zz.Count))
+                Dim MyCtrl As Control = tpanel_ConcentratedLoads_zz.GetControlFromPosition(i, MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads_zz.Count)
+                tpanel_ConcentratedLoads_zz.Controls.Remove(MyCtrl)
+                If MyCtrl IsNot Nothing Then MyCtrl.Dispose()
             Next
 
             ' Guards RemoveAt against the -1 "no selection" value. The selection is then cleared
@@ -290,7 +292,7 @@ Partial Public Class frm_Loads
                     GestionErreurTextBox(CType(sender, TextBox), err_LoadCases, 0, False, _
                                                                 False, 0, False, _
                                                                False, _
-                                                                 kLengthUnits(indLengthUnit), _
+                                                                 kForceUnits(indForceUnit), _
                                         _ErrorProvider, "F", BlocError("ERRVALEUR"), BlocError("ERRVALNUM"), BlocError("ERRVALHLIM"), String.Empty)
 
             End Select
@@ -415,7 +417,9 @@ Partial Public Class frm_Loads
         ' loads per case.
         For y As Integer = 1 To 3
             For x As Integer = 0 To 6
-                tpanel_DistributedLoads.Controls.Remove(tpanel_DistributedLoads.GetControlFromPosition(x, y))
+                Dim MyCtrl As Control = tpanel_DistributedLoads.GetControlFromPosition(x, y)
+                tpanel_DistributedLoads.Controls.Remove(MyCtrl)
+                If MyCtrl IsNot Nothing Then MyCtrl.Dispose()
             Next
         Next
 
@@ -696,7 +700,9 @@ Partial Public Class frm_Loads
             ' Removes the seven cells of the last row while the count still includes the deleted
             ' load. InitialiseDistributedLoads then clears rows 1 to 3 again before rebuilding.
             For i As Integer = 0 To 6
-                tpanel_DistributedLoads.Controls.Remove(tpanel_DistributedLoads.GetControlFromPosition(i, MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads.Count))
+                Dim MyCtrl As Control = tpanel_DistributedLoads.GetControlFromPosition(i, MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads.Count)
+                tpanel_DistributedLoads.Controls.Remove(MyCtrl)
+                If MyCtrl IsNot Nothing Then MyCtrl.Dispose()
             Next
 
             If indDistributedEnCours > -1 Then
