@@ -59,7 +59,9 @@ Partial Public Class frm_Loads
                 ' Runs before RemoveAt, while Count still equals the last panel row, so it removes
                 ' that row's label, x box and F box. Columns 0 to 2 are the whole row, and the
                 ' remaining rows are rebuilt from the list just below.
-                Me.tpanel_ConcentratedLoads_zz.Controls.Remove(Me.tpanel_ConcentratedLoads_zz.GetControlFromPosition(ind, MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads_zz.Count))
+                Dim ctlRemoved As Control = Me.tpanel_ConcentratedLoads_zz.GetControlFromPosition(ind, MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads_zz.Count)
+                Me.tpanel_ConcentratedLoads_zz.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next
 
             'Suppression de l'objet
@@ -123,7 +125,7 @@ Partial Public Class frm_Loads
                     GestionErreurTextBox(CType(sender, TextBox), _
                                              Me.err_LoadCases, _
                                              0.0!, False, False, 0.0!, False, False, _
-                                             kLengthUnits(indLengthUnit), _
+                                             kForceUnits(indForceUnit), _
                                              bError, "F", _
                                              BlocError("ERRVALEUR"), _
                                              BlocError("ERRVALNUM"), _
@@ -233,7 +235,9 @@ Partial Public Class frm_Loads
         ' limit on distributed loads.
         For ind = 1 To 3
             For indCol = 0 To 5
-                Me.tpanel_DistributedLoads.Controls.Remove(Me.tpanel_DistributedLoads.GetControlFromPosition(indCol, ind))
+                Dim ctlRemoved As Control = Me.tpanel_DistributedLoads.GetControlFromPosition(indCol, ind)
+                Me.tpanel_DistributedLoads.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next
         Next
         For ind = 1 To MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads.Count
@@ -429,7 +433,9 @@ Partial Public Class frm_Loads
             For ind = 0 To 4
                 ' Runs before RemoveAt, while Count still names the last panel row. Columns 0 to 4
                 ' take out its label and the four boxes x1, q1, x2 and q2.
-                Me.tpanel_DistributedLoads.Controls.Remove(Me.tpanel_DistributedLoads.GetControlFromPosition(ind, MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads.Count))
+                Dim ctrlRemoved As Control = Me.tpanel_DistributedLoads.GetControlFromPosition(ind, MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads.Count)
+                Me.tpanel_DistributedLoads.Controls.Remove(ctrlRemoved)
+                If ctrlRemoved IsNot Nothing Then ctrlRemoved.Dispose()
             Next
 
             'Suppression de l'objet
@@ -625,7 +631,9 @@ Partial Public Class frm_Loads
         ' Rows 1 to 3 hold the zz distributed loads. Header row 0 is kept.
         For ind = 1 To 3
             For indCol = 0 To 5
-                Me.tpanel_DistributedLoads_zz.Controls.Remove(Me.tpanel_DistributedLoads_zz.GetControlFromPosition(indCol, ind))
+                Dim ctlRemoved As Control = Me.tpanel_DistributedLoads_zz.GetControlFromPosition(indCol, ind)
+                Me.tpanel_DistributedLoads_zz.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next
         Next
         For ind = 1 To MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads_zz.Count
