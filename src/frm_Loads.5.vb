@@ -38,10 +38,10 @@ Partial Public Class frm_Loads
         ' and x2 takes the stored x1 as its lower bound, and the flag for that bound is cleared.
         Select Case Ind.Column
             Case 1
-                BorneSup = MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads(Ind.Row - 1).x2
+                BorneSup = MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads(Ind.Row - 1).x2 * kLengthUnits(indLengthUnit)
                 booMax = False
             Case 3
-                BorneInf = MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads(Ind.Row - 1).x1
+                BorneInf = MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads(Ind.Row - 1).x1 * kLengthUnits(indLengthUnit)
                 booMin = False
         End Select
 
@@ -159,7 +159,9 @@ Partial Public Class frm_Loads
             ' Clears columns 0 to 5 of rows 1 to 3, the most rows the zz grid can hold, before the
             ' rows are rebuilt from the current load case.
             For k As Integer = 0 To 5
-                Me.tpanel_DistributedLoads_zz.Controls.Remove(Me.tpanel_DistributedLoads_zz.GetControlFromPosition(k, kk))
+                Dim ctlOld As Control = Me.tpanel_DistributedLoads_zz.GetControlFromPosition(k, kk)
+                Me.tpanel_DistributedLoads_zz.Controls.Remove(ctlOld)
+                If ctlOld IsNot Nothing Then ctlOld.Dispose()
             Next
         Next
         ' Generate the rows:
@@ -350,7 +352,9 @@ Partial Public Class frm_Loads
             ' row 3 is cleared, item 1 is removed, and rows 1 and 2 are refilled with former items
             ' 0 and 2.
             For i = 0 To 4
-                Me.tpanel_DistributedLoads_zz.Controls.Remove(Me.tpanel_DistributedLoads_zz.GetControlFromPosition(i, MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads_zz.Count))
+                Dim ctlOld As Control = Me.tpanel_DistributedLoads_zz.GetControlFromPosition(i, MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads_zz.Count)
+                Me.tpanel_DistributedLoads_zz.Controls.Remove(ctlOld)
+                If ctlOld IsNot Nothing Then ctlOld.Dispose()
             Next
             ' The list item is removed only when a row is selected; the selection is then cleared
             ' and Remove is disabled.
