@@ -207,8 +207,8 @@ Partial Public Class frm_Loads
 
     ''' <summary>
     ''' The item text is split at its last space: the part before must equal ConcentratedLoadsText
-    ''' to select a concentrated load, otherwise a distributed load is selected. Exactly one
-    ''' character after the space is read as a 1-based number, so "&lt;ConcentratedLoadsText&gt; 3"
+    ''' to select a concentrated load, otherwise a distributed load is selected. The text after
+    ''' the space is read as a 1-based number, so "&lt;ConcentratedLoadsText&gt; 3"
     ''' selects index 2.
     ''' </summary>
     Private Sub MultipleSelection_SelectedItem(ByVal txt As String)
@@ -219,13 +219,13 @@ Partial Public Class frm_Loads
             DesactiveCase(tpanel_DistributedLoads, indDistributedEnCours)
 
             If txt.Substring(0, txt.LastIndexOf(" ")) = ConcentratedLoadsText Then
-                indConcentratedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1, 1)) - 1
+                indConcentratedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1)) - 1
                 ActiveCase(tpanel_ConcentratedLoads, indConcentratedEnCours)
                 ' The focused control sits in column 1, one row below the load index, so index 2
                 ' focuses row 3 of the table.
                 tpanel_ConcentratedLoads.GetControlFromPosition(1, indConcentratedEnCours + 1).Focus()
             Else
-                indDistributedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1, 1)) - 1
+                indDistributedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1)) - 1
                 ActiveCase(tpanel_DistributedLoads, indDistributedEnCours)
                 tpanel_DistributedLoads.GetControlFromPosition(1, indDistributedEnCours + 1).Focus()
             End If
@@ -234,11 +234,11 @@ Partial Public Class frm_Loads
             DesactiveCase(tpanel_DistributedLoads_zz, indDistributedEnCours)
 
             If txt.Substring(0, txt.LastIndexOf(" ")) = ConcentratedLoadsText Then
-                indConcentratedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1, 1)) - 1
+                indConcentratedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1)) - 1
                 ActiveCase(tpanel_ConcentratedLoads_zz, indConcentratedEnCours)
                 tpanel_ConcentratedLoads_zz.GetControlFromPosition(1, indConcentratedEnCours + 1).Focus()
             Else
-                indDistributedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1, 1)) - 1
+                indDistributedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1)) - 1
                 ActiveCase(tpanel_DistributedLoads_zz, indDistributedEnCours)
                 tpanel_DistributedLoads_zz.GetControlFromPosition(1, indDistributedEnCours + 1).Focus()
             End If
@@ -361,8 +361,9 @@ Partial Public Class frm_Loads
     Private Sub Toolbar_Loads_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Toolbar_Loads.Paint
         ' Fills the whole toolbar with a horizontal gradient from white to the system ControlLight
         ' colour.
-        Dim MyBrush As New Drawing2D.LinearGradientBrush(Toolbar_Loads.ClientRectangle, Color.White, SystemColors.ControlLight, Drawing2D.LinearGradientMode.Horizontal)
-        e.Graphics.FillRectangle(MyBrush, 0, 0, Toolbar_Loads.Width, Toolbar_Loads.Height)
+        Using MyBrush As New Drawing2D.LinearGradientBrush(Toolbar_Loads.ClientRectangle, Color.White, SystemColors.ControlLight, Drawing2D.LinearGradientMode.Horizontal)
+            e.Graphics.FillRectangle(MyBrush, 0, 0, Toolbar_Loads.Width, Toolbar_Loads.Height)
+        End Using
     End Sub
 
 #Region "Boutons Toolbar & Titre"
