@@ -135,13 +135,13 @@ Partial Public Class frm_Loads
       ' Anything whose prefix is not the concentrated-load text is treated as a distributed load.
       ' The number after the last space is 1-based, hence the - 1.
       If txt.Substring(0, txt.LastIndexOf(" ")) = ConcentratedLoadsText Then
-        indConcentratedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1, 1)) - 1
+        indConcentratedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1)) - 1
         ActiveCase(tpanel_ConcentratedLoads, indConcentratedEnCours)
         ' Table rows are the load index + 1, so load 0 sits in row 1. Column 1 is the control that
         ' takes focus.
         tpanel_ConcentratedLoads.GetControlFromPosition(1, indConcentratedEnCours + 1).Focus()
       Else
-        indDistributedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1, 1)) - 1
+        indDistributedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1)) - 1
         ActiveCase(tpanel_DistributedLoads, indDistributedEnCours)
         tpanel_DistributedLoads.GetControlFromPosition(1, indDistributedEnCours + 1).Focus()
       End If
@@ -151,11 +151,11 @@ Partial Public Class frm_Loads
       DesactiveCase(tpanel_DistributedLoads_zz, indDistributedEnCours)
 
       If txt.Substring(0, txt.LastIndexOf(" ")) = ConcentratedLoadsText Then
-        indConcentratedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1, 1)) - 1
+        indConcentratedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1)) - 1
         ActiveCase(tpanel_ConcentratedLoads_zz, indConcentratedEnCours)
         tpanel_ConcentratedLoads_zz.GetControlFromPosition(1, indConcentratedEnCours + 1).Focus()
       Else
-        indDistributedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1, 1)) - 1
+        indDistributedEnCours = CInt(txt.Substring(txt.LastIndexOf(" ") + 1)) - 1
         ActiveCase(tpanel_DistributedLoads_zz, indDistributedEnCours)
         tpanel_DistributedLoads_zz.GetControlFromPosition(1, indDistributedEnCours + 1).Focus()
       End If
@@ -227,6 +227,7 @@ Partial Public Class frm_Loads
     ' The gradient runs horizontally from white to ControlLight across the whole toolbar.
     Dim MyGradientBrush As New Drawing2D.LinearGradientBrush(Toolbar_Loads.ClientRectangle, Color.White, SystemColors.ControlLight, Drawing2D.LinearGradientMode.Horizontal)
     e.Graphics.FillRectangle(MyGradientBrush, 0, 0, Toolbar_Loads.Width, Toolbar_Loads.Height)
+    MyGradientBrush.Dispose()
   End Sub
 
   ''' <summary>
