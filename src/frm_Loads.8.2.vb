@@ -64,8 +64,10 @@ Partial Public Class frm_Loads
 
                         Dim x10, x20, q10, q20 As Double
 
-                        ' Off the beam only one end is pinned: below 0 x1 becomes 0, beyond the
-                        ' length x2 becomes the length. No crossing test is made in either case.
+                        ' The position is clamped onto the beam first, so the dragged end is the
+                        ' one moved, whichever end it is.
+                        If d < 0 Then d = 0
+                        If d > MyMember.Length Then d = MyMember.Length
                         If d < 0 Then
                             MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads(indDistributedEnCours).x1 = 0
 
@@ -166,8 +168,9 @@ Partial Public Class frm_Loads
 
                         Dim x10, x20, q10, q20 As Double
 
-                        ' Same one-end pinning as on the strong axis when the pointer is off the
-                        ' beam.
+                        ' Same clamping as on the strong axis when the pointer is off the beam.
+                        If d < 0 Then d = 0
+                        If d > MyMember.Length Then d = MyMember.Length
                         If d < 0 Then
                             MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads_zz(indDistributedEnCours).x1 = 0
 
@@ -336,7 +339,7 @@ Partial Public Class frm_Loads
                 MyMember.LoadCases(i).AxialForce = 0 AndAlso _
                 MyMember.LoadCases(i).EndMoments(0) = 0 AndAlso _
                 MyMember.LoadCases(i).EndMoments(1) = 0 AndAlso _
-                MyMember.LoadCases(i)(MyMember) = 0 Then
+                MyMember.LoadCases(i).UniformLoad(MyMember) = 0 Then
 
                 If MyMember.LoadCases(i).ConcentratedLoads.Count > 0 Then
 
@@ -349,7 +352,9 @@ Partial Public Class frm_Loads
                         End If
                     Next j
 
-                ElseIf MyMember.LoadCases(i).DistributedLoads.Count > 0 Then
+                End If
+
+                If MyMember.LoadCases(i).DistributedLoads.Count > 0 Then
 
                     'Vérification des charges réparties
                     For j = 0 To MyMember.LoadCases(i).DistributedLoads.Count - 1
@@ -387,7 +392,9 @@ Partial Public Class frm_Loads
                             End If
                         Next j
 
-                    ElseIf MyMember.LoadCases(i).DistributedLoads_zz.Count > 0 Then
+                    End If
+
+                    If MyMember.LoadCases(i).DistributedLoads_zz.Count > 0 Then
 
                         'Vérification des charges réparties
                         For j = 0 To MyMember.LoadCases(i).DistributedLoads_zz.Count - 1
