@@ -37,8 +37,10 @@ Partial Public Class frm_Loads
                         ' refreshed on every move.
                         tpanel_ConcentratedLoads.GetControlFromPosition(1, indConcentratedEnCours + 1).Text = GetStringInUnit(MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads(indConcentratedEnCours).x, Enum_TypeOfVariable.Length, False)
                     ElseIf indDistributedEnCours > -1 Then
-                        ' Past the start the code sets x1 to 0, and past the end it sets x2 to
-                        ' Length, whichever end is being dragged.
+                        ' The position is clamped onto the member first, so the dragged end is
+                        ' the one moved, whichever end it is.
+                        If PosX < 0.0 Then PosX = 0.0
+                        If PosX > MyMember.Length Then PosX = MyMember.Length
                         If PosX < 0.0 Then
                             MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads(indDistributedEnCours).x1 = 0.0
                         ElseIf PosX > MyMember.Length Then
@@ -102,6 +104,8 @@ Partial Public Class frm_Loads
                         End If
                         tpanel_ConcentratedLoads_zz.GetControlFromPosition(1, indConcentratedEnCours + 1).Text = GetStringInUnit(MyMember.LoadCases(indLoadCaseEnCours).ConcentratedLoads_zz(indConcentratedEnCours).x, Enum_TypeOfVariable.Length, False)
                     ElseIf indDistributedEnCours > -1 Then
+                        If PosX < 0.0 Then PosX = 0.0
+                        If PosX > MyMember.Length Then PosX = MyMember.Length
                         If PosX < 0.0 Then
                             MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads_zz(indDistributedEnCours).x1 = 0.0
                         ElseIf PosX > MyMember.Length Then
@@ -217,8 +221,8 @@ Partial Public Class frm_Loads
                     MyMember.LoadCases(i).EndMoments(0) = 0 AndAlso _
                     MyMember.LoadCases(i).EndMoments(1) = 0 AndAlso _
                     MyMember.LoadCases(i).UniformLoad(MyMember) = 0.0 Then
-                    ' The distributed loads are examined only when the case has no concentrated
-                    ' loads at all.
+                    ' The distributed loads are examined when no nonzero concentrated load was
+                    ' found.
                     If MyMember.LoadCases(i).ConcentratedLoads.Count > 0 Then
                         For j As Integer = 0 To MyMember.LoadCases(i).ConcentratedLoads.Count - 1 Step 1
                             If Math.Abs(MyMember.LoadCases(i).ConcentratedLoads(j).f) > 0.0 Then
@@ -226,7 +230,8 @@ Partial Public Class frm_Loads
                                 Exit For
                             End If
                         Next
-                    ElseIf MyMember.LoadCases(i).DistributedLoads.Count > 0 Then
+                    End If
+                    If booOK AndAlso MyMember.LoadCases(i).DistributedLoads.Count > 0 Then
                         For j As Integer = 0 To MyMember.LoadCases(i).DistributedLoads.Count - 1 Step 1
                             If Math.Abs(MyMember.LoadCases(i).DistributedLoads(j).q1) > 0.0 Or _
                                 Math.Abs(MyMember.LoadCases(i).DistributedLoads(j).q2) > 0.0 Then
@@ -254,7 +259,8 @@ Partial Public Class frm_Loads
                                     Exit For
                                 End If
                             Next
-                        ElseIf MyMember.LoadCases(i).DistributedLoads_zz.Count > 0 Then
+                        End If
+                        If booOK AndAlso MyMember.LoadCases(i).DistributedLoads_zz.Count > 0 Then
                             For j As Integer = 0 To MyMember.LoadCases(i).DistributedLoads_zz.Count - 1 Step 1
                                 If Math.Abs(MyMember.LoadCases(i).DistributedLoads_zz(j).q1) > 0.0 Or _
                                     Math.Abs(MyMember.LoadCases(i).DistributedLoads_zz(j).q2) > 0.0 Then
