@@ -211,6 +211,8 @@ Partial Public Class frm_MAIN
         Next i
         ' If there is no file open, we can close the software
         If tabMembers.Count = 0 Then
+            ' Write INI
+            Write_INIFile()
             End
         End If
 
@@ -501,7 +503,7 @@ Partial Public Class frm_MAIN
 
     End Sub
 
-    Private Sub Split_frmMAIN_Panel1_ControlRemoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Split_frmMAIN_h.ControlRemoved
+    Private Sub Split_frmMAIN_Panel1_ControlRemoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Split_frmMAIN_h.Panel1.ControlRemoved
 
         ' Panel1 collapses once its last control is removed so no empty space remains. Adding a
         ' control reopens it.
@@ -511,7 +513,7 @@ Partial Public Class frm_MAIN
 
     End Sub
 
-    Private Sub Split_frmMAIN_Panel1_ControlAdded(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Split_frmMAIN_h.ControlAdded
+    Private Sub Split_frmMAIN_Panel1_ControlAdded(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Split_frmMAIN_h.Panel1.ControlAdded
 
         Split_frmMAIN_h.Panel1Collapsed = False
 
