@@ -157,7 +157,7 @@ Partial Public Class frm_MAIN
         If indMemberEnCours > -1 Then objFileDialog.InitialDirectory = tabMembers(indMemberEnCours).DirectoryName
         objDirInfo = New System.IO.DirectoryInfo(DirectoryMEMBER.Working)
         objFile = objDirInfo.GetFiles("*." & FileMEMBER.Extension)
-        If objFile.GetUpperBound(0) > 0 Then objFileDialog.FileName = objFile(0).Name
+        If objFile.GetUpperBound(0) >= 0 Then objFileDialog.FileName = objFile(0).Name
 
         Try
             ' Any exception raised while the dialog is shown or the file is opened is discarded,
@@ -291,6 +291,9 @@ Partial Public Class frm_MAIN
                             If ibcle <> indMemberEnCours And tabMembers.Item(ibcle).FileName = objFileDialog.FileName Then
                                 TabPage_Member.TabPages.RemoveAt(ibcle)
                                 tabMembers.RemoveAt(ibcle)
+                                ' The tab control keeps the current tab selected (under Mono its
+                                ' SelectedIndexChanged has already moved indMemberEnCours).
+                                indMemberEnCours = TabPage_Member.SelectedIndex
                                 Exit For
                             End If
                         Next
