@@ -171,6 +171,7 @@ Partial Public Class frm_MAIN
         ' Vertical gradient from ControlLight at the top to white at the bottom.
         Dim G As Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush(AboveStatusbar.ClientRectangle, SystemColors.ControlLight, Color.White, Drawing2D.LinearGradientMode.Vertical)
         e.Graphics.FillRectangle(G, 0, 0, AboveStatusbar.Width, AboveStatusbar.Height)
+        G.Dispose()
     End Sub
 
     Private Sub AboveStatusbar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboveStatusbar_Dimension.Click, AboveStatusbar_Diagram.Click, _
