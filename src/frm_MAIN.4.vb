@@ -90,7 +90,6 @@ Partial Public Class frm_MAIN
         mnu_Project_CompositeCirculaire.Visible = (tabMembers(indMemberEnCours).ElementType = Enum_ElementTypes.Circular_I)
 
         StandardToolbar_btn_Fire.Visible = Not ElementIsHollow
-        StandardToolbar_btn_Fire.Visible = True
         StandardToolbar_btn_CompositeCHS.Visible = (tabMembers(indMemberEnCours).ElementType = Enum_ElementTypes.CHS_I)
         StandardToolbar_btn_CompositeCirculaire.Visible = (tabMembers(indMemberEnCours).ElementType = Enum_ElementTypes.Circular_I)
 
@@ -345,7 +344,7 @@ Partial Public Class frm_MAIN
             Dim TestDirectoryMember As New System.IO.DirectoryInfo(DirectoryMEMBER.Working)
             Dim FilesList() As System.IO.FileInfo = TestDirectoryMember.GetFiles("*." + FileMEMBER.Extension)
 
-            If FilesList.GetUpperBound(0) > 0 Then
+            If FilesList.GetUpperBound(0) >= 0 Then
                 .FileName = FilesList(0).Name
             End If
 
@@ -524,6 +523,10 @@ Partial Public Class frm_MAIN
                                 If myindMember <> indMemberEnCours And .FileName = tabMembers(myindMember).FileName Then
                                     TabPage_Member.TabPages.RemoveAt(myindMember)
                                     tabMembers.RemoveAt(myindMember)
+                                    ' The tab control keeps the current tab selected (under Mono its
+                                    ' SelectedIndexChanged has already moved indMemberEnCours), so the
+                                    ' index is read back from it.
+                                    indMemberEnCours = TabPage_Member.SelectedIndex
                                     Exit For
                                 End If
                             Next
