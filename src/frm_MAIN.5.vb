@@ -323,6 +323,7 @@ Partial Public Class frm_MAIN
         ' bottom, covering its whole client area.
         Dim MyDegrade As New LinearGradientBrush(AboveStatusbar.ClientRectangle, SystemColors.ControlLight, Color.White, LinearGradientMode.Vertical)
         e.Graphics.FillRectangle(MyDegrade, 0, 0, AboveStatusbar.Width, AboveStatusbar.Height)
+        MyDegrade.Dispose()
 
     End Sub
 
