@@ -309,8 +309,8 @@ Public Class frm_MemberData
     ''' yy and zz form one radio pair, so this event fires on every switch between the two axes.
     ''' </summary>
     Private Sub rbtn_zz_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbtn_zz.CheckedChanged
-        panel_BendingAxes.Invalidate()
-        panel_3I.Invalidate()
+        panel_BendingAxes.Invalidate(True)
+        panel_3I.Invalidate(True)
     End Sub
     Private Sub DrawI(ByVal pic As PictureBox, ByVal MyGr As Graphics, ByVal MyBrush As Brush)
         Dim Ht As Single = pic.Height
