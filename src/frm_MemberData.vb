@@ -303,7 +303,7 @@ Public Class frm_MemberData
     End Sub
     Private Sub ShowTextBox(ByVal sender As Object)
 
-        If sender.Tag = "OK" Then 'affiche
+        If sender.Tag = String.Empty Then 'affiche
             Select Case sender.name
 
                 Case txt_Length.Name
@@ -577,8 +577,8 @@ Public Class frm_MemberData
             lbl_Lcr.Text = "Lcr,y ="
         End If
 
-        panel_BendingAxes.Invalidate()
-        panel_3I.Invalidate()
+        panel_BendingAxes.Invalidate(True)
+        panel_3I.Invalidate(True)
     End Sub
 #End Region
 #Region "picture panel 3I"
