@@ -794,7 +794,7 @@ Module Mod_Analyse2D
 
     End If
     'ecriture du fichier ...
-    Mod_AccesFiles.WriteToTextFile(FileName.Substring(0, FileName.LastIndexOf(".") + 1) & "a3cm", _listText)
+    Mod_AccesFiles.WriteToTextFile(System.IO.Path.ChangeExtension(FileName, "a3cm"), _listText)
 
   End Sub
 
