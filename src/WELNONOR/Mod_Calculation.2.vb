@@ -243,18 +243,15 @@ Partial Module Mod_Calculation
                     Wpl_A += MyPSAC.Section.Bf * MyPSAC.Section.Tf * FydRd
 
                     If zA > MyPSAC.Section.Ht - MyPSAC.Section.Tf - MyPSAC.Section.Rc Then
-                        ' When zA lies past Ht - Tf - Rc, the web and fillets are left out of both
-                        ' sums for this layer.
+                        ' zA past Ht - Tf - Rc only beeps; the web and fillets are still counted.
                         Beep()
-                    Else
-                        'Âme de l'acier
-                        Wpl_Ac += 0.42920367320510344 * MyPSAC.Section.Rc ^ 2 * (1 - Alpha) * FydRd
-                        Wpl_Ac += (MyPSAC.Section.Ht - MyPSAC.Section.Tf - zA) * MyPSAC.Section.Tw * (1 - Alpha) * FydRd
-
-                        Wpl_A += 0.42920367320510344 * MyPSAC.Section.Rc ^ 2 * (1 - Alpha) * FydRd
-                        Wpl_A += (zA - MyPSAC.Section.Tf) * MyPSAC.Section.Tw * (1 - Alpha) * FydRd
-
                     End If
+                    'Âme de l'acier
+                    Wpl_Ac += 0.42920367320510344 * MyPSAC.Section.Rc ^ 2 * (1 - Alpha) * FydRd
+                    Wpl_Ac += (MyPSAC.Section.Ht - MyPSAC.Section.Tf - zA) * MyPSAC.Section.Tw * (1 - Alpha) * FydRd
+
+                    Wpl_A += 0.42920367320510344 * MyPSAC.Section.Rc ^ 2 * (1 - Alpha) * FydRd
+                    Wpl_A += (zA - MyPSAC.Section.Tf) * MyPSAC.Section.Tw * (1 - Alpha) * FydRd
 
                     'Compression dans la bordure en béton
                     TempAire = (MyPSAC.Section.Bf - MyPSAC.Section.Tw) * (MyPSAC.Section.Ht - MyPSAC.Section.Tf - zA) - 0.42920367320510344 * MyPSAC.Section.Rc ^ 2
