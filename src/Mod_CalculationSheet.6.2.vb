@@ -106,9 +106,10 @@ Partial Module Mod_CalculationSheet
                         End If
                     End If
                     ' A combination with no forces prints only this line. It gets no reactions and
-                    ' no table, and it does not advance k.
+                    ' no table, but it still advances k.
                     If MyMember.CombinaisonsELF.Item(i).CheckIfNoForces Then
                         AddLigneNDC(TABW2 & Bloc("NOFORCE"))
+                        k += 1
                     Else
                         AddLigneNDC(TABW2 & Bloc("NORMALFORCE") & " :\T40N\-fi,Ed\=\T45 = " & GetStringInUnit(MyMember.CombinaisonsELF.Item(i).LoadCase.AxialForce, Enum_TypeOfVariable.Force, True))
                         ' For bending about yy the main results are labelled V_z and M_y.
@@ -271,7 +272,7 @@ Partial Module Mod_CalculationSheet
                                 FinTableau()
                             End If
                             SauteLigne()
-                            ' k counts only combinations whose detail table was printed. A page
+                            ' k counts combinations whose detail table was printed, and those without forces. A page
                             ' break follows each one until k reaches nbCheck, the number of
                             ' checked combinations.
                             k += 1
