@@ -123,10 +123,11 @@ Partial Module Mod_CalculationSheet
                     AddTitre(2, f)
 
                     ' When the combination carries no forces, a single line is printed, no
-                    ' analysis runs, and no table or page break follows.
+                    ' analysis runs, and no table or page break follows; it is still counted in nCmb.
                     If MyMember.CombinaisonsELU(j).CheckIfNoForces Then
 
                         AddLigneNDC(TABW2 & Bloc("NOFORCE"))
+                        nCmb += 1
 
                     Else
 
@@ -437,7 +438,7 @@ Partial Module Mod_CalculationSheet
                             ' A blank line follows the table before any page break.
                             SauteLigne()
 
-                            ' nCmb counts only combinations that reached this table. A page break
+                            ' nCmb counts combinations that reached this table, and those without forces. A page break
                             ' separates them from the next one until the count reaches nCmbP, so
                             ' no break follows the last counted combination.
                             nCmb += 1
