@@ -22,7 +22,7 @@ Partial Module Mod_CalculationSheet
         Dim rh As New cls_LinesOfFile(Mod_Tools.GetLanguageNDCFileName(), "#NDCCOMBINATION")
         'Titels output
         rh.CreationBloc(TitelArrayStrings)
-        AddTitre(2, TitelArrayStrings.Item("COMBINATIONS"))
+        If MyMember.CombinaisonsELU.Count > 0 OrElse (MyMember.CombinaisonsELS.Count > 0 AndAlso MyMember.ElementType = Enum_ElementTypes.Steel) OrElse (MyMember.Fire.lCalculation AndAlso MyMember.CombinaisonsELF.Count > 0) Then AddTitre(2, TitelArrayStrings.Item("COMBINATIONS"))
 
         'ELU
         Dim Largeur() As Integer = {8, 15, 30, 25, 10}
