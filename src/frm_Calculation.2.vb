@@ -156,13 +156,14 @@ Partial Public Class frm_Calculation
         '
         MyReader = New cls_LinesOfFile(FileMEMBER.Langue, "#MESSAGEERREURS")
         MyReader.CreationBloc(MyDico)
-        ' Failures here are swallowed without a message. A missing key leaves that string and the
-        ' ones after it unchanged.
+        ' A failure here shows an error box. A missing key leaves that string and the ones after it
+        ' unchanged.
         Try
             str_ERRVALEUR = MyDico("ERRVALEUR")
             str_ERRVALNUM = MyDico("ERRVALNUM")
             str_ERRVALHLIM = MyDico("ERRVALHLIM")
         Catch ex As Exception
+            MsgBox("Error in reading the language file " & FileMEMBER.Langue, MsgBoxStyle.Critical, Me.Text)
         Finally
             MyDico.Clear()
         End Try
