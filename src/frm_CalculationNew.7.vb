@@ -444,19 +444,16 @@ Partial Public Class frm_CalculationNew
 
     Private Sub btn_CHSDimensions_Add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_CHSDimensions_Add.Click
         Dim bCheck As Boolean = False
-        Dim tmpSection As cls_Section
 
         MySection.Gamme = "CHS"
         MySection.TypeOfProfile = enu_TypeOfProfile.CHS_Dimensions
 
         'Test if the section is a new one...
         For Each KeySection As KeyValuePair(Of String, cls_Section) In MyCatalogueDimensions
+            ' The label is the catalogue key, so an equal label is an existing section.
             If KeySection.Key = MySection.Etiquette Then
-                tmpSection = KeySection.Value
-                If tmpSection.IsTheSameGeometrySection(MySection) Then
-                    bCheck = True
-                    GoTo Label_Result
-                End If
+                bCheck = True
+                GoTo Label_Result
             End If
         Next
 
@@ -511,8 +508,9 @@ Label_Result:
                 ElseIf lst_CHSDimensions_Profiles.Items.Count > 0 Then
                     lst_CHSDimensions_Profiles.SelectedIndex = lst_CHSDimensions_Profiles.Items.Count - 1
                 End If
-                ' Add stays enabled only while at least one dimensioned section remains.
-                btn_Add.Enabled = (lst_CHSDimensions_Profiles.Items.Count > 0)
+                ' Add stays enabled only while at least one dimensioned section remains, and keeps
+                ' the class 4 and imposed fy state set by ShowCHSDimensions.
+                btn_Add.Enabled = (lst_CHSDimensions_Profiles.Items.Count > 0) AndAlso btn_Add.Enabled
 
             End If
 
