@@ -309,9 +309,9 @@ Partial Public Class frm_CalculationNew
 
         bExistAlready = False
 
-        ' A section counts as present only when both the label and the geometry match.
+        ' A section counts as present when its label matches, since the label is the catalogue key.
         For Each MyProfile In MyCatalogueDimensions
-            If (MyProfile.Key = MySection.Etiquette AndAlso MyProfile.Value.IsTheSameGeometrySection(MySection)) Then
+            If MyProfile.Key = MySection.Etiquette Then
                 bExistAlready = True
                 Exit For
             End If
@@ -384,7 +384,7 @@ Partial Public Class frm_CalculationNew
 
                 End If
 
-                btn_Add.Enabled = (lst_PRSDimensions_Profiles.Items.Count > 0)
+                btn_Add.Enabled = (lst_PRSDimensions_Profiles.Items.Count > 0) AndAlso (Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) OrElse txt_fy.Tag = String.Empty)
                 btn_PRSDimensions_Remove.Enabled = (lst_PRSDimensions_Profiles.Items.Count > 0)
 
             End If
