@@ -191,8 +191,8 @@ Partial Public Class frm_CalculationNew
             Me.MySection.Gamme = lst_CHS_Serie.SelectedItems.Item(0)
             ' Setting index 0 raises lst_CHS_Profile_SelectedIndexChanged, so ShowCHS loads the
             ' first profile before the hot/cold label is updated. If the filter above listed no
-            ' profile, this assignment throws.
-            lst_CHS_Profile.SelectedIndex = 0
+            ' profile, nothing is selected.
+            If lst_CHS_Profile.Items.Count > 0 Then lst_CHS_Profile.SelectedIndex = 0
 
             ' Update the cold-formed information
             Update_CHS_HotRolled(Me.MySection.Gamme)
@@ -305,9 +305,9 @@ Partial Public Class frm_CalculationNew
             Next Profile
 
             Me.MySection.Gamme = lst_SHS_Serie.SelectedItems.Item(0)
-            ' Raises lst_SHS_Profile_SelectedIndexChanged, so ShowSHS runs first. It throws if no
-            ' profile passed the filter.
-            lst_SHS_Profile.SelectedIndex = 0
+            ' Raises lst_SHS_Profile_SelectedIndexChanged, so ShowSHS runs first. Nothing is
+            ' selected if no profile passed the filter.
+            If lst_SHS_Profile.Items.Count > 0 Then lst_SHS_Profile.SelectedIndex = 0
 
             ' Update the cold-formed for SHS - information
             Update_SHS_HotRolled(Me.MySection.Gamme)
@@ -399,9 +399,9 @@ Partial Public Class frm_CalculationNew
             Next Profile
 
             Me.MySection.Gamme = lst_RHS_Serie.SelectedItems.Item(0)
-            ' Raises lst_RHS_Profile_SelectedIndexChanged, so ShowRHS runs first. It throws if no
-            ' profile passed the filter.
-            lst_RHS_Profile.SelectedIndex = 0
+            ' Raises lst_RHS_Profile_SelectedIndexChanged, so ShowRHS runs first. Nothing is
+            ' selected if no profile passed the filter.
+            If lst_RHS_Profile.Items.Count > 0 Then lst_RHS_Profile.SelectedIndex = 0
 
             ' Update the cold-formed for RHS - information
             Update_RHS_HotRolled(Me.MySection.Gamme)
