@@ -46,7 +46,7 @@ Partial Public Class frm_Composite_CHS
 			txt_fy.Visible = False
 			lbl_fy_Unit.Visible = False
 
-			btn_OK.Enabled = True
+			btn_OK.Enabled = False
 		End If
 	End Sub
 
@@ -424,7 +424,7 @@ AfficheCourbe:
 			txt_fy.Visible = False
 			lbl_fy_Unit.Visible = False
 
-			btn_OK.Enabled = True
+			btn_OK.Enabled = False
 		End If
 	End Sub
 
