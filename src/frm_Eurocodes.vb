@@ -916,6 +916,10 @@ Public Class frm_Eurocodes
         'application du facteur de correction
         Me.chk_CorrectionFactor.Checked = MyECFactors.CorrectionFactor
 
+        Me.cmb_BucklingM.SelectedIndex = CInt(MyECFactors.BucklingM)
+        Me.cmb_BucklingMN.SelectedIndex = CInt(MyECFactors.BucklingMN)
+        Me.cmb_RecommendedValues.SelectedIndex = CInt(MyECFactors.RecommendedValues)
+
         ' lBuild is clear now, so each assignment that changes a control fires its handler, which
         ' writes the same value back into MyECFactors and updates dependent controls.
         Me.cmb_Mpl.SelectedIndex = CInt(MyECFactors.PlasticMoment)
@@ -1015,6 +1019,8 @@ Public Class frm_Eurocodes
                         Me.Close()
                     Case Windows.Forms.DialogResult.Cancel
                 End Select
+            Else
+                Me.Close()
             End If
         Else
             'cas coefficients du membre en cours
