@@ -181,7 +181,9 @@ Partial Public Class frm_Loads
                 ' The list still holds the removed load here, so Count is the last filled grid
                 ' row. Its five cells (label plus four boxes) go, and the rebuild below refills
                 ' the remaining rows in place. RemoveAt must therefore come after this loop.
-                tpanel_DistributedLoads_zz.Controls.Remove(tpanel_DistributedLoads_zz.GetControlFromPosition(i, MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads_zz.Count))
+                Dim ctlRemoved As Control = tpanel_DistributedLoads_zz.GetControlFromPosition(i, MyMember.LoadCases(indLoadCaseEnCours).DistributedLoads_zz.Count)
+                tpanel_DistributedLoads_zz.Controls.Remove(ctlRemoved)
+                If ctlRemoved IsNot Nothing Then ctlRemoved.Dispose()
             Next
 
             If indDistributedEnCours > -1 Then
