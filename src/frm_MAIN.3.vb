@@ -645,7 +645,7 @@ Partial Public Class frm_MAIN
         ButtonsForHollowSections()
 
     End Sub
-    Private Sub Split_frmMAIN_Panel1_ControlRemoved(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ControlEventArgs) Handles Split_frmMAIN_h.ControlRemoved
+    Private Sub Split_frmMAIN_Panel1_ControlRemoved(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ControlEventArgs) Handles Split_frmMAIN_h.Panel1.ControlRemoved
 
         ' The left panel collapses as soon as it holds no controls, giving its space to the right
         ' panel.
@@ -653,7 +653,7 @@ Partial Public Class frm_MAIN
 
     End Sub
 
-    Private Sub Split_frmMAIN_Panel1_ControlAdded(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ControlEventArgs) Handles Split_frmMAIN_h.ControlAdded
+    Private Sub Split_frmMAIN_Panel1_ControlAdded(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ControlEventArgs) Handles Split_frmMAIN_h.Panel1.ControlAdded
 
         ' Any control added reopens the left panel.
         Split_frmMAIN_h.Panel1Collapsed = False
