@@ -217,6 +217,47 @@ Public Class MemberDataTests
     End Sub
 
     ''' <summary>
+    ''' Longueurs affichées en cm : sur une charge répartie x1 = 0, x2 = 6 m, la saisie x1 = 100 cm
+    ''' (1 m, sous x2 = 600 cm) est acceptée ; la borne x2 est comparée dans l'unité affichée.
+    ''' </summary>
+    <Fact>
+    Public Sub LoadsWindow_DistributedX1InCentimetres_IsAccepted()
+        TestEnvironment.NewSteelMember()
+        tabMembers(indMemberEnCours).LoadCases(0).DistributedLoads.Add(New cls_DistributedLoads(0, 4, 6, 4))
+        Dim indOld As Short = indLengthUnit
+        indLengthUnit = 1   ' cm
+        Try
+            Using f As New frm_Loads
+                f.Show()
+                Dim x1 As Windows.Forms.Control = f.tpanel_DistributedLoads.GetControlFromPosition(1, 1)
+                x1.Text = "100"
+                Assert.Equal(String.Empty, CStr(x1.Tag))
+                Assert.True(f.btn_OK.Enabled)
+            End Using
+        Finally
+            indLengthUnit = indOld
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' OK de la fenêtre des charges : le cas Q1 n'a qu'une charge ponctuelle nulle mais une charge
+    ''' répartie de 4 kN/m ; il est chargé, aucun avertissement « cas sans charge » ne s'affiche.
+    ''' </summary>
+    <Fact>
+    Public Sub LoadsWindow_OK_CaseWithZeroPointLoadAndDistributedLoad_NoWarning()
+        TestEnvironment.NewSteelMember()
+        Dim Q1 As New cls_LoadCase("Q1", "")
+        Q1.ConcentratedLoads.Add(New cls_ConcentratedLoads(0, 3))
+        Q1.DistributedLoads.Add(New cls_DistributedLoads(0, 4, 6, 4))
+        tabMembers(indMemberEnCours).LoadCases.Add(Q1)
+        Using f As New frm_Loads
+            f.Show()
+            Dim Shown As List(Of String) = ModalWatcher.Run(Sub() f.btn_OK.PerformClick())
+            Assert.Empty(Shown)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Dessin (cls_Member.Draw) de la vue z-z d'une barre bi-axiale maintenue à mi-portée, diagrammes
     ''' affichés : q_zz = 4 kN/m et 12 kN sur le maintien, poutre continue sur deux travées a = 3 m :
     ''' M sur le maintien = -q a²/8 = -4,5 kN.m (la charge de 12 kN va au maintien), et non 36 kN.m.
@@ -248,6 +289,86 @@ Public Class MemberDataTests
             Assert.Equal(1.35, Double.Parse(f.txt_G.Text), 6)
             Assert.Equal(1.5, Double.Parse(f.txt_Q1.Text), 6)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Fenêtre de calcul (frm_CalculationNew) hors mode expert : le premier des trois profils a un fy
+    ''' imposé, il est écarté à l'ouverture. Le profil de la note de calcul (IPE 400, indice 2) devient
+    ''' l'indice 1 de la liste gardée, et OK le rend à la barre au lieu de le perdre (-1).
+    ''' </summary>
+    <Fact>
+    Public Sub CalculationWindow_RejectedProfileBeforeTheNDCProfile_KeepsTheNDCProfile()
+        TestEnvironment.NewSteelMember()
+        Dim m As cls_Member = tabMembers(indMemberEnCours)
+        For Each Name As String In {"IPE 200", "IPE 300", "IPE 400"}
+            Dim s As New cls_Section(enu_TypeOfProfile.Rolled_Catalogue), lOK As Boolean
+            s.Gamme = "IPE" : s.Etiquette = Name
+            s.TransfertFromNewBase(s.Gamme, s.Etiquette, lOK)
+            m.SelectedProfiles.Add(s)
+        Next
+        m.SelectedProfiles(0).AcierNew.ImposeFy(235)
+        m.indNDCProfile = 2
+        Dim Expert As Boolean = InformationMEMBER.lExpertMode
+        InformationMEMBER.lExpertMode = False
+        Try
+            Using f As New frm_CalculationNew
+                ModalWatcher.Run(Sub() f.Show())
+                f.btn_OK.PerformClick()
+            End Using
+        Finally
+            InformationMEMBER.lExpertMode = Expert
+        End Try
+        Assert.Equal(2, m.SelectedProfiles.Count)
+        Assert.Equal(1, m.indNDCProfile)
+        Assert.Equal("IPE 400", m.SelectedProfiles(m.indNDCProfile).Etiquette)
+    End Sub
+
+    ''' <summary>
+    ''' Fenêtre des combinaisons de la note (frm_CombinaisonsNDC) d'une barre G + Q1 dont aucune
+    ''' combinaison ELU n'est cochée : la liste reste vide et la fenêtre s'ouvre sans erreur.
+    ''' </summary>
+    <Fact>
+    Public Sub NDCCombinationsWindow_NoCheckedULS_OpensWithAnEmptyList()
+        TestEnvironment.NewSteelMember()
+        Dim m As cls_Member = tabMembers(indMemberEnCours)
+        m.LoadCases.Add(New cls_LoadCase("Q1", ""))
+        AutoGenerateEL(m.CombinaisonsELU, m.CombinaisonsELS, m.CombinaisonsELF)
+        For Each c As cls_Combinaison In m.CombinaisonsELU
+            c.IsChecked = False
+        Next
+        Using f As New frm_CombinaisonsNDC
+            f.Show()
+            Assert.Equal(0, f.lst_Combinaisons.Items.Count)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Fenêtre de calcul (frm_CalculationNew) : la liste IPE 300, IPE 200 est triée par nom, puis on
+    ''' ajoute de nouveau IPE 300, déjà présent. La ligne sélectionnée est celle de l'IPE 300, et OK
+    ''' rend à la barre l'indice de l'IPE 300 dans sa liste (0), non le numéro de ligne du tableau trié.
+    ''' </summary>
+    <Fact>
+    Public Sub CalculationWindow_AddInASortedGrid_KeepsTheSelectedProfileForTheSheet()
+        TestEnvironment.NewSteelMember()
+        Dim m As cls_Member = tabMembers(indMemberEnCours)
+        m.LoadCases.Add(New cls_LoadCase("Q1", ""))
+        AutoGenerateEL(m.CombinaisonsELU, m.CombinaisonsELS, m.CombinaisonsELF)
+        For Each Name As String In {"IPE 300", "IPE 200"}
+            Dim s As New cls_Section(enu_TypeOfProfile.Rolled_Catalogue), lOK As Boolean
+            s.Gamme = "IPE" : s.Etiquette = Name
+            s.TransfertFromNewBase(s.Gamme, s.Etiquette, lOK)
+            m.SelectedProfiles.Add(s)
+        Next
+        m.indNDCProfile = 1
+        Using f As New frm_CalculationNew
+            ModalWatcher.Run(Sub() f.Show())
+            f.grid_SelectedProfiles.Sort(f.grid_SelectedProfiles.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
+            f.lst_Rolled_Profiles.ClearSelected()
+            f.lst_Rolled_Profiles.SelectedItem = "IPE 300"
+            ModalWatcher.Run(Sub() f.btn_Add.PerformClick())
+            f.btn_OK.PerformClick()
+        End Using
+        Assert.Equal("IPE 300", m.SelectedProfiles(m.indNDCProfile).Etiquette)
     End Sub
 
 End Class

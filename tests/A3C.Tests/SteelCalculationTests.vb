@@ -221,6 +221,33 @@ Public Class SteelCalculationTests
     End Sub
 
     <Fact>
+    Public Sub Fire_ZZColumn_CriticalTemperatureTakesTheInteractionCheck()
+        ' Poteau IPE 300 fléchi selon z-z, maintiens aux appuis, N = 40 kN et gz = 2 kN/m dans G :
+        ' (4.42) N / (chi,min,fi A ky fy) + kz Mz / (Wpl,z ky fy) <= 1 avec kz >= 1 (muz < 0 pour
+        ' betaM = 1.3 et lambda z,theta > 0.44). theta,crit ne dépasse pas la température où cette
+        ' borne inférieure (kz = 1) atteint 1 ; chi du 4.2.3.2 (alpha = 0.65), tableau 3.1.
+        Dim m As cls_Member = Beam(0.0, False, 2.0)
+        m.BendingAxis = Enum_BendingAxis.zz
+        m.LoadCases(0).AxialForce = 40.0
+        Dim ok As Boolean, lOut As Boolean
+        Dim Lines As List(Of String) = FireSheet(m, ok, lOut)
+        Dim A As Double = 53.81E-4, Wplz As Double = 125.2E-6, Mz As Double = 2.0 * L ^ 2 / 8
+        Dim Lam As Double = L / Sqrt(603.8E-8 / A) / (PI * Sqrt(210000.0 / 235))
+        Dim T() As Double = {400, 500, 600, 700, 800}, Ky() As Double = {1.0, 0.78, 0.47, 0.23, 0.11}, KE() As Double = {0.7, 0.6, 0.31, 0.13, 0.09}
+        Dim ThetaLim As Double = 800
+        For Theta As Double = 800 To 400 Step -0.5
+            Dim i As Integer = Math.Min(CInt(Math.Floor((Theta - 400) / 100)), 3)
+            Dim f As Double = (Theta - T(i)) / 100
+            Dim k_y As Double = Ky(i) + f * (Ky(i + 1) - Ky(i)), k_E As Double = KE(i) + f * (KE(i + 1) - KE(i))
+            Dim LamT As Double = Lam * Sqrt(k_y / k_E)
+            Dim phi As Double = 0.5 * (1 + 0.65 * LamT + LamT ^ 2)
+            Dim chi As Double = 1 / (phi + Sqrt(phi ^ 2 - LamT ^ 2))
+            If 40.0 / (chi * A * k_y * FY) + Mz / (Wplz * k_y * FY) <= 1 Then ThetaLim = Theta : Exit For
+        Next
+        Assert.True(SheetValue(Lines, "a,crit") <= ThetaLim + 1, SheetValue(Lines, "a,crit") & " > " & ThetaLim)
+    End Sub
+
+    <Fact>
     Public Sub BiaxialColumn_MzAloneStillTakesTheMemberCheck()
         ' HE 400 B S355 JR (tf = 24 mm : fy = 345), bi-axiale, maintiens aux appuis, N = 2000 kN et
         ' qz = 28 kN/m selon z-z dans G, sans My. Annexe A, classe 1 : (6.62) = NEd / (chiz NRk)
@@ -244,6 +271,22 @@ Public Class SteelCalculationTests
         MyNote.EcrireNote(Lines)
         Assert.False(ok)
         Assert.Equal(0.697 + 1.44 * 1.35 * 28.0 * L ^ 2 / 8 / (1104.0E-6 * 345000.0), SheetValue(Lines, "ΓbMN2"), 2)
+    End Sub
+
+    ''' <summary>
+    ''' Moment plastique réduit par N d'un PRS (cls_Section.CalculMply) : un PRS n'a pas de congé, donc
+    ''' le rayon Rc saisi ne change rien, quelle que soit la position de l'axe neutre (N de compression
+    ''' ou de traction, jusqu'à l'axe dans une semelle). Npl = (2 x 0.2 x 0.01 + 0.38 x 0.008) fy = 1654 kN.
+    ''' </summary>
+    <Fact>
+    Public Sub WeldedSection_Mply_IgnoresTheRootRadius()
+        TestEnvironment.Prepare()
+        Dim s0 As New cls_Section(enu_TypeOfProfile.Welded_Dimensions, "PRS", "PRS", 0.4, 0.2, 0.01, 0.008, 0.0)
+        Dim sR As New cls_Section(enu_TypeOfProfile.Welded_Dimensions, "PRS", "PRS", 0.4, 0.2, 0.01, 0.008, 0.02)
+        For NEd As Double = -1600.0 To 1600.0 Step 100.0
+            Assert.Equal(s0.CalculMply(FY, FY, 0.2, NEd, 100.0), sR.CalculMply(FY, FY, 0.2, NEd, 100.0), 6)
+            Assert.Equal(s0.CalculMply(FY, FY, 0.2, NEd, -100.0), sR.CalculMply(FY, FY, 0.2, NEd, -100.0), 6)
+        Next
     End Sub
 
 End Class
