@@ -132,6 +132,28 @@ Public Class FormsTests
         Return Pairs
     End Function
 
+    ''' <summary>
+    ''' Courbe de réduction de la fenêtre CHS mixte (frm_Composite_CHS) sans ligne d'acier choisie :
+    ''' rien n'est tracé et l'unité des dimensions de l'utilisateur (ici cm) est rendue telle quelle.
+    ''' </summary>
+    <Fact>
+    Public Sub CHSCompositeDialog_CurveWithoutSteelRow_KeepsTheDimensionUnit()
+        TestEnvironment.NewSteelMember()
+        tabMembers(indMemberEnCours) = CompositeCalculationTests.Column(Enum_ElementTypes.CHS_I, 1000.0)
+        Dim Unit As Short = indDimensionUnit
+        indDimensionUnit = 1
+        Try
+            Using f As New frm_Composite_CHS, g As Drawing.Graphics = Drawing.Graphics.FromImage(New Drawing.Bitmap(300, 200))
+                f.Show()
+                f.grid_Steel.ClearSelection()
+                f.DrawReductionCurves(g, 200, 300)
+                Assert.Equal(1S, indDimensionUnit)
+            End Using
+        Finally
+            indDimensionUnit = Unit
+        End Try
+    End Sub
+
 End Class
 
 ''' <summary>
