@@ -221,6 +221,16 @@ Public Class SteelCalculationTests
     End Sub
 
     <Fact>
+    Public Sub Fire_ThickProtection_SteelTemperatureNeverFallsBelowAmbient()
+        ' EN 1993-1-2 (4.27) : 50 mm de protection, 15 min ; le terme (e^(phi/10) - 1) Δθg,t ne fait
+        ' pas baisser l'acier tant que les gaz s'échauffent (Δθa,t >= 0).
+        Dim m As cls_Member = Beam(0.0, True)
+        m.Fire.FireExposure = Enum_FireExposure.FourSides
+        m.Fire.GenericMaterial = New cls_GenericMaterial(ProtectionMaterials(Enum_FireProtection.Contour)(0))
+        Assert.InRange(CDbl(Calcul_Temp(50, 15, m.Fire, IPE300(), m.Fire.GenericMaterial)), 20.0, 100.0)
+    End Sub
+
+    <Fact>
     Public Sub Fire_ZZColumn_CriticalTemperatureTakesTheInteractionCheck()
         ' Poteau IPE 300 fléchi selon z-z, maintiens aux appuis, N = 40 kN et gz = 2 kN/m dans G :
         ' (4.42) N / (chi,min,fi A ky fy) + kz Mz / (Wpl,z ky fy) <= 1 avec kz >= 1 (muz < 0 pour
