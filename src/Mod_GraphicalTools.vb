@@ -1054,6 +1054,18 @@ Module Mod_GraphicalTools
     End Sub
 
     '****************************************************************************
+    'Width in pixels of the label "1000" in Arial 8 on a form: margin left around the drawings
+    'Parameters
+    'MyForm: form whose graphics measure the label (its window handle is created)
+    'Note.: common procedure; the graphics and the font are released at once
+    '****************************************************************************
+    Public Function MeasureDecalLabel(ByVal MyForm As Control) As Double
+        Using MyGr As Graphics = MyForm.CreateGraphics(), MyFont As New Font("Arial", 8)
+            Return MyGr.MeasureString("1000", MyFont).Width
+        End Using
+    End Function
+
+    '****************************************************************************
     'Transfomation of an horizontal reference frame position from the real world to the Screen
     'Parameters
     'ParAff: Part of graphic used for drawing

@@ -101,19 +101,13 @@ Partial Public Class frm_Calculation
     ''' forces the form's window handle to be created. The value is the pixel width of "1000" in
     ''' Arial 8 on this form's graphics.
     ''' </summary>
-    Dim DecalLabel As Double = MeasureDecalLabel()
+    Dim DecalLabel As Double = MeasureDecalLabel(Me)
 
 #End Region
 
     Public Sub New()
         InitializeComponent()
     End Sub
-
-    Private Function MeasureDecalLabel() As Double
-        Using g As Graphics = Me.CreateGraphics(), f As New Font("Arial", 8)
-            Return g.MeasureString("1000", f).Width
-        End Using
-    End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

@@ -53,13 +53,7 @@ Partial Public Class frm_CalculationNew
     ''' Measured once while the form is being constructed, before InitializeComponent runs, so it
     ''' uses a fixed Arial 8 font rather than any font set in the designer.
     ''' </summary>
-    Private DecalLabel As Double = MeasureDecalLabel()
-
-    Private Function MeasureDecalLabel() As Double
-        Using g As Graphics = Me.CreateGraphics(), f As New Font("Arial", 8)
-            Return g.MeasureString("1000", f).Width
-        End Using
-    End Function
+    Private DecalLabel As Double = MeasureDecalLabel(Me)
 
     Dim ColorGrade As Color = Color.Crimson
     Dim ColorGridHI As Color = Color.Blue

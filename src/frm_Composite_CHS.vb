@@ -158,13 +158,7 @@ Partial Public Class frm_Composite_CHS
     ''' explicit Arial 8 font, so the width of "1000" does not depend on the form's own font or on
     ''' the controls.
     ''' </summary>
-    Private DecalLabel As Double = MeasureDecalLabel()
-
-    Private Function MeasureDecalLabel() As Double
-        Using g As System.Drawing.Graphics = Me.CreateGraphics, f As New System.Drawing.Font("Arial", 8)
-            Return g.MeasureString("1000", f).Width
-        End Using
-    End Function
+    Private DecalLabel As Double = MeasureDecalLabel(Me)
     ' color
     Private ColorGrade As Color = Drawing.Color.Crimson
     Private ColorGridHI As Color = Drawing.Color.Blue

@@ -82,13 +82,7 @@ Partial Public Class frm_Composite_Profile
     Dim MyParAff As strucAffichage
 
     ' utilisé pour trouver la longueur la flèche
-    Private DecalLabel As Double = MeasureDecalLabel()
-
-    Private Function MeasureDecalLabel() As Double
-        Using g As Graphics = Me.CreateGraphics, f As New Font("Arial", 8)
-            Return g.MeasureString("1000", f).Width
-        End Using
-    End Function
+    Private DecalLabel As Double = MeasureDecalLabel(Me)
 
     ' couleur pour les grades
     Private ColorGrade As Color = Color.Crimson

@@ -57,13 +57,7 @@ Public Class frm_Composite_Section
     ''' Pixel width of "1000" in Arial 8, measured once. It is used as the label margin around the
     ''' profile drawing.
     ''' </summary>
-    Private DecalLabel As Double = MeasureDecalLabel()
-
-    Private Function MeasureDecalLabel() As Double
-        Using Gr As Graphics = CreateGraphics(), Fnt As New System.Drawing.Font("Arial", 8)
-            Return Gr.MeasureString("1000", Fnt).Width
-        End Using
-    End Function
+    Private DecalLabel As Double = MeasureDecalLabel(Me)
 
     ''' <summary>
     ''' Builds unit labels, combo lists and subscripted captions for the current element type. It

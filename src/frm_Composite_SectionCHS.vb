@@ -40,12 +40,7 @@ Public Class frm_Composite_SectionCHS
   ''' This is the pixel width of "1000" in Arial 8, measured once when the form is built. It serves
   ''' as the label margin around the profile and CHS drawings.
   ''' </summary>
-  Private DecalLabel As Double = MeasureDecalLabel()
-  Private Function MeasureDecalLabel() As Double
-    Using g As Graphics = Me.CreateGraphics(), f As New Font("Arial", 8)
-      Return g.MeasureString("1000", f).Width
-    End Using
-  End Function
+  Private DecalLabel As Double = MeasureDecalLabel(Me)
 #End Region
 
 #Region "PROCEDURES LIEES AU FORMS"

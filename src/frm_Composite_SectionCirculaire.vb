@@ -814,12 +814,7 @@ Public Class frm_Composite_SectionCirculaire
     ''' This is the pixel width of a four-digit label in Arial 8. It is reserved as a margin around
     ''' the profile drawing.
     ''' </summary>
-    Dim DecalLabel As Double = MeasureDecalLabel()
-    Private Function MeasureDecalLabel() As Double
-        Using gr As Graphics = Me.CreateGraphics(), fnt As New Font("Arial", 8)
-            Return gr.MeasureString("1000", fnt).Width
-        End Using
-    End Function
+    Dim DecalLabel As Double = MeasureDecalLabel(Me)
     Private Sub Update_ParametresAffichage(ByVal sWi As Single, ByVal sHi As Single, ByRef sDecalF As Single)
 
         Dim xminF, yminF As Single

@@ -114,13 +114,7 @@ Public Class frm_PRSCatalogue
     Const ROWHEIGH As Integer = 21
     Dim MyParAff As strucAffichage
 
-    Dim DecalLabel As Double = MeasureDecalLabel()
-
-    Private Function MeasureDecalLabel() As Double
-        Using g As Graphics = CreateGraphics(), f As New Font("Arial", 8)
-            Return g.MeasureString("1000", f).Width
-        End Using
-    End Function
+    Dim DecalLabel As Double = MeasureDecalLabel(Me)
 
     Private Sub InitialiseWindow()
 
