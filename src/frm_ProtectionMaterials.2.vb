@@ -410,19 +410,19 @@ Public Class frm_ProtectionMaterials
         Next
 
         ' A material used by a calculated member can be neither removed nor have table points
-        ' added or removed.
+        ' added or removed; the Remove buttons also keep each table's first and last points.
         lSel = grid_Materials.SelectedCells.Count > 0 AndAlso Not MaterialIsUsing(MyMaterial)
 
         btn_Materials_Remove.Enabled = lSel
 
         btn_CP_Add.Enabled = lSel
-        btn_CP_Remove.Enabled = lSel
+        btn_CP_Remove.Enabled = lSel AndAlso grid_CP.SelectedCells.Count > 0 AndAlso grid_CP.SelectedCells(0).RowIndex <> 0 AndAlso grid_CP.SelectedCells(0).RowIndex <> grid_CP.RowCount - 1
 
         btn_Lambda_Add.Enabled = lSel
-        btn_Lambda_Remove.Enabled = lSel
+        btn_Lambda_Remove.Enabled = lSel AndAlso grid_Lambda.SelectedCells.Count > 0 AndAlso grid_Lambda.SelectedCells(0).RowIndex <> 0 AndAlso grid_Lambda.SelectedCells(0).RowIndex <> grid_Lambda.RowCount - 1
 
         btn_Rho_Add.Enabled = lSel
-        btn_Rho_Remove.Enabled = lSel
+        btn_Rho_Remove.Enabled = lSel AndAlso grid_Rho.SelectedCells.Count > 0 AndAlso grid_Rho.SelectedCells(0).RowIndex <> 0 AndAlso grid_Rho.SelectedCells(0).RowIndex <> grid_Rho.RowCount - 1
 
         ' No selection: the tables are emptied and the next selection reloads whatever row it
         ' lands on.
@@ -499,6 +499,11 @@ Public Class frm_ProtectionMaterials
 
         NewMat = Mots(Enum_Mots.Material) & CStr(ValTMP + 1)
 
+        If MyCatalogue.Count = 0 Then
+            For TypeM = Enum_FireProtection.Contour To Enum_FireProtection.Paint
+                MyCatalogue.Add(TypeM, New List(Of cls_ProtectionMaterial))
+            Next
+        End If
         MyCatalogue(Enum_FireProtection.Contour).Add(New cls_ProtectionMaterial)
         i = MyCatalogue(Enum_FireProtection.Contour).Count - 1
         MyCatalogue(Enum_FireProtection.Contour)(i).Name = NewMat
@@ -541,6 +546,9 @@ Public Class frm_ProtectionMaterials
                 Exit For
             End If
         Next
+
+        ' The row that takes this slot must have its own material loaded.
+        ind_SelectedMaterial = -1
 
         ' Removing the row fires RowsRemoved, which resizes the grid, and SelectionChanged.
         grid_Materials.Rows.RemoveAt(j)
@@ -694,6 +702,8 @@ Public Class frm_ProtectionMaterials
                             Exit For
                         End If
                     Next
+                    MyMaterial = MyCatalogue(NewType)(MyCatalogue(NewType).Count - 1)
+                    grid_Materials(col_Materials_TMP.Index, RowChanged).Value = NewType
                 Else
                     MsgBox(Mots(Enum_Mots.MaterialExist), MsgBoxStyle.Critical, Me.Text)
                     ' Putting the old text back fires this handler again. Since TMPType then
