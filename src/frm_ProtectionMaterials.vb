@@ -456,16 +456,16 @@ Public Class frm_ProtectionMaterials
         Next
 
         ' Bool is True only with a selected cell and a material not used by any calculated member;
-        ' the curve Remove buttons are refined again by each curve grid's SelectionChanged.
+        ' the curve Remove buttons also follow each curve grid's rule on first and last points.
         Dim Bool As Boolean = grid_Materials.SelectedCells.Count > 0 AndAlso Not MaterialIsUsing(MyMaterial)
 
         btn_Materials_Remove.Enabled = Bool
         btn_CP_Add.Enabled = Bool
-        btn_CP_Remove.Enabled = Bool
+        btn_CP_Remove.Enabled = Bool AndAlso grid_CP.SelectedCells.Count > 0 AndAlso grid_CP.SelectedCells.Item(0).RowIndex <> 0 AndAlso grid_CP.SelectedCells.Item(0).RowIndex <> grid_CP.RowCount - 1
         btn_Lambda_Add.Enabled = Bool
-        btn_Lambda_Remove.Enabled = Bool
+        btn_Lambda_Remove.Enabled = Bool AndAlso grid_Lambda.SelectedCells.Count > 0 AndAlso grid_Lambda.SelectedCells.Item(0).RowIndex <> 0 AndAlso grid_Lambda.SelectedCells.Item(0).RowIndex <> grid_Lambda.RowCount - 1
         btn_Rho_Add.Enabled = Bool
-        btn_Rho_Remove.Enabled = Bool
+        btn_Rho_Remove.Enabled = Bool AndAlso grid_Rho.SelectedCells.Count > 0 AndAlso grid_Rho.SelectedCells.Item(0).RowIndex <> 0 AndAlso grid_Rho.SelectedCells.Item(0).RowIndex <> grid_Rho.RowCount - 1
 
         ' With no selection the curve grids are emptied and ind_SelectedMaterial reset, so the
         ' next selection reloads even the same row.
@@ -547,6 +547,11 @@ Public Class frm_ProtectionMaterials
         MaterialName = Mots(CInt(Enum_Mots.Material)) & (Indice + 1)
 
         ' Creation of a new material
+        If MyCatalogue.Count = 0 Then
+            For TMP As Enum_FireProtection = Enum_FireProtection.Contour To Enum_FireProtection.Paint
+                MyCatalogue.Add(TMP, New List(Of cls_GenericMaterial))
+            Next
+        End If
         MyCatalogue(Enum_FireProtection.Contour).Add(New cls_GenericMaterial)
         ' Number of the last element
         Nb_i = MyCatalogue.Item(Enum_FireProtection.Contour).Count - 1
@@ -605,6 +610,9 @@ Public Class frm_ProtectionMaterials
                 Exit For
             End If
         Next
+
+        ' The row that takes this slot must have its own material loaded.
+        ind_SelectedMaterial = -1
 
         ' Removing of the ligne
         grid_Materials.Rows.RemoveAt(i)
@@ -740,10 +748,18 @@ Public Class frm_ProtectionMaterials
             ' An unchanged type needs no move; this also makes the revert below harmless when it
             ' fires this handler again.
             If TypeMatPrec <> TypeMatNow Then
+                ' The row's own material is taken, found by name in its former list: under Mono the
+                ' first edit of a type cell moves the selection to row 0 and loads that row's
+                ' material. The next selection reloads its row.
+                For Each MyMat As cls_GenericMaterial In MyCatalogue(TypeMatPrec)
+                    If MyMat.Name = grid_Materials.Item(col_Materials_Name.Index, ligne).Value Then MyMaterial = MyMat
+                Next
+                ind_SelectedMaterial = -1
+
                 ' Verification if material exists in this category of protection materials
                 Dim lCopy As Boolean = False
 
-                ' Equality is decided by IsTheSame against the currently selected material.
+                ' Equality is decided by IsTheSame against the row's material.
                 For Each MyMat As cls_GenericMaterial In MyCatalogue(TypeMatNow)
                     If MyMat.IsTheSame(MyMaterial) Then
                         lCopy = True
@@ -751,15 +767,16 @@ Public Class frm_ProtectionMaterials
                     End If
                 Next
                 If Not lCopy Then
-                    ' A copy is added to the new list and the original is removed from the old one
-                    ' by matching IsTheSame.
-                    MyCatalogue(TypeMatNow).Add(New cls_GenericMaterial(MyMaterial))
+                    ' The material itself is added to the new list and removed from the old one
+                    ' by matching IsTheSame, so MyMaterial stays the catalogue entry.
+                    MyCatalogue(TypeMatNow).Add(MyMaterial)
                     For j As Integer = 0 To MyCatalogue(TypeMatPrec).Count - 1
                         If MyCatalogue(TypeMatPrec)(j).IsTheSame(MyMaterial) Then
                             MyCatalogue(TypeMatPrec).RemoveAt(j)
                             Exit For
                         End If
                     Next
+                    grid_Materials.Item(col_Materials_TMP.Index, ligne).Value = TypeMatNow
                 Else
                     ' The duplicate is refused and the cell is set back to the former type's text,
                     ' which fires this handler again with equal types.
