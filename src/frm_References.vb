@@ -59,9 +59,11 @@ Public Class frm_References
         Me.btn_RemoveLogo.Enabled = IO.File.Exists(FileMEMBER.Logo)
 
         If IO.File.Exists(FileMEMBER.Logo) Then
-            Dim fs As IO.FileStream = New IO.FileStream(FileMEMBER.Logo, IO.FileMode.Open)
-            Me.pic_logo.Image = Image.FromStream(fs)
-            fs.Close()
+            Using fs As IO.FileStream = New IO.FileStream(FileMEMBER.Logo, IO.FileMode.Open)
+                Using img As Image = Image.FromStream(fs)
+                    Me.pic_logo.Image = New Bitmap(img)
+                End Using
+            End Using
         Else
             Me.pic_logo.Image = Nothing
         End If
@@ -124,12 +126,16 @@ Public Class frm_References
 
         Try
             If Get_Logo.ShowDialog() = DialogResult.OK And Get_Logo.FileName <> String.Empty Then
+                ' The chosen file is read first, so a file that is not an image leaves the logo as
+                ' it was.
+                Using fs As IO.FileStream = New IO.FileStream(Get_Logo.FileName, IO.FileMode.Open, IO.FileAccess.Read)
+                    Using img As Image = Image.FromStream(fs)
+                        Me.pic_logo.Image = New Bitmap(img)
+                    End Using
+                End Using
                 ' The chosen file overwrites the logo path at once, so the new logo stays even if
                 ' the dialog is then cancelled.
                 IO.File.Copy(Get_Logo.FileName, FileMEMBER.Logo, True)
-                Dim fs As IO.FileStream = New IO.FileStream(FileMEMBER.Logo, IO.FileMode.Open)
-                Me.pic_logo.Image = Image.FromStream(fs)
-                fs.Close()
                 Me.pic_logo.Invalidate()
                 ' Re-enabling the button also drops a pending removal, so OK keeps the new logo.
                 Me.btn_RemoveLogo.Enabled = True
