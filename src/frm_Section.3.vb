@@ -54,11 +54,11 @@ Partial Public Class frm_Section
 
                 grid_Rolled_Profiles.ClearSelection()
                 Dim indEtiquette As Integer = 0
-                ' The catalogue position is used as the grid row index, so the grid rows are taken
-                ' to follow the catalogue order, one row per entry.
-                For Each PairRolled As KeyValuePair(Of String, cls_Section) In Catalogue(SectionSelected.Gamme)
+                ' The grid rows are searched by label, since the grid lists only the profiles
+                ' kept by the serie's filter.
+                For Each PairRolled As System.Windows.Forms.DataGridViewRow In grid_Rolled_Profiles.Rows
                     indEtiquette += 1
-                    If PairRolled.Value.Etiquette = SectionSelected.Etiquette Then
+                    If CStr(PairRolled.Cells(0).Value) = SectionSelected.Etiquette Then
                         'Select the corresponding row in the grid
                         grid_Rolled_Profiles.Rows(indEtiquette - 1).Selected = True
 
@@ -400,10 +400,11 @@ Partial Public Class frm_Section
         If MyCompositeSection.CheckData = False Then
             ' The invalid data warning is centred horizontally, 1.5 text heights above the bottom
             ' edge.
-            Dim fontWarning As New Font("Arial", 10, FontStyle.Bold)
+            Using fontWarning As New Font("Arial", 10, FontStyle.Bold)
             Dim myheight As String = e.Graphics.MeasureString("A", fontWarning).Height
             Dim myWidth As String = e.Graphics.MeasureString(Mots(9).ToUpper, fontWarning).Width
             e.Graphics.DrawString(Mots(9).ToUpper, fontWarning, Brushes.Red, CSng((pic_Section.Width - CDbl(myWidth)) / 2), CSng(pic_Section.Height - (CDbl(myheight) * 1.5)))
+            End Using
         End If
 
         'avertissement si la section est recouverte, et les armatures trop près du bord
@@ -412,10 +413,11 @@ Partial Public Class frm_Section
             ' caz exceeds 0.3*hc. It is drawn half a text height below the top.
             If MyCompositeSection.cay > 0.4 * MyCompositeSection.bc OrElse MyCompositeSection.caz > 0.3 * MyCompositeSection.hc Then
                 'déclare un message
-                Dim fontWarning As New Font("Arial", 10, FontStyle.Italic)
+                Using fontWarning As New Font("Arial", 10, FontStyle.Italic)
                 Dim myheight As String = e.Graphics.MeasureString("A", fontWarning).Height
                 Dim myWidth As String = e.Graphics.MeasureString("- - - " & Mots(11), fontWarning).Width
                 e.Graphics.DrawString("- - - " & Mots(11), fontWarning, Brushes.Red, CSng((pic_Section.Width - CDbl(myWidth)) / 2), CSng(0.5 * CDbl(myheight)))
+                End Using
             End If
         End If
     End Sub
