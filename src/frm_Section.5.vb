@@ -189,15 +189,17 @@ Partial Public Class frm_Section
         '--->Détermination des limites
         zLimInf = MyCompositeSection.z0(ind_LayerEdit - 1) + Limit_inf
         zLimSup = MyCompositeSection.z0(ind_LayerEdit + 1) - Limit_inf
-        ' With an even count the two middle layers mirror each other about h/2, so each stays half
-        ' a limit from the middle; with h = 400 and a limit of 36 the lower one is at most 182 and
-        ' the upper one at least 218.
+        ' With an even count the two middle layers mirror each other about h/2 (partially encased:
+        ' (h - 2·Tf)/2), so each stays half a limit from the middle; with h = 400 and a limit of 36
+        ' the lower one is at most 182 and the upper one at least 218.
         If MyCompositeSection.nbLayers Mod 2 = 0 Then
             If ind_LayerEdit = (MyCompositeSection.nbLayers / 2 - 1) Then
-                zLimSup = (MyCompositeSection.h - Limit_inf) / 2
+                zLimSup = (MyCompositeSection.h - If(MyCompositeSection.ElementType = Enum_ElementTypes.PartiallyEncased, _
+                           2 * MyCompositeSection.Section.Tf, 0) - Limit_inf) / 2
             End If
             If ind_LayerEdit = (MyCompositeSection.nbLayers / 2) Then
-                zLimInf = (MyCompositeSection.h + Limit_inf) / 2
+                zLimInf = (MyCompositeSection.h - If(MyCompositeSection.ElementType = Enum_ElementTypes.PartiallyEncased, _
+                           2 * MyCompositeSection.Section.Tf, 0) + Limit_inf) / 2
             End If
         End If
         '-------->Validation
