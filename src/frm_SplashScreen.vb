@@ -72,6 +72,7 @@ Public Class frm_SplashScreen
         ' Fonts and brushes hold GDI handles, so they are released on every paint.
         prevFntSoft1.Dispose()
         prevFntSoft.Dispose()
+        prevFntSoft2.Dispose()
         prevFntSoft3.Dispose()
         prevSolidBrSoft2.Dispose()
         prevSolidBrSoft.Dispose()
