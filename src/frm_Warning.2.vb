@@ -64,7 +64,7 @@ Public Class frm_Warning
         ''----------------------------------
         ''Gestion de la langue du programme
         ''----------------------------------
-        file = InstallationDir & "\Member_" & lst_Langue(tab_Warning.SelectedIndex).Substring(0, 2).ToUpper & ".LNG"
+        file = InstallationDir & "\Member_" & If(lst_Langue.Count = 0, "EN", lst_Langue(tab_Warning.SelectedIndex).Substring(0, 2).ToUpper) & ".LNG"
         LNG = New Dictionary(Of String, String)
         hFile = New cls_LinesOfFile(file, "#WARNING")
         hFile.CreationBloc(LNG)
@@ -104,6 +104,9 @@ Public Class frm_Warning
         ''----------------------------------
         ''Déversement du controle label dans l'onglet
         ''----------------------------------
+        For i As Integer = tab_Warning.SelectedTab.Controls.Count - 1 To 0 Step -1
+            tab_Warning.SelectedTab.Controls(i).Dispose()
+        Next i
         tab_Warning.SelectedTab.Controls.Clear()
         ' Clearing first means switching back to a tab replaces its label instead of stacking a
         ' second one.
