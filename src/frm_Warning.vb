@@ -78,10 +78,9 @@ Public Class frm_Warning
             ReDim Preserve Mots(cpt)
             Mots(enu_Mots.Fourth) = "BY PRESSING THE 'ACCEPT' BUTTON, THE USER EXPRESSLY DECLARES THAT HE HAS ATTENTIVELY READ THE ABOVEMENTIONED TEXT AND THAT HE ACCEPTS ALL THE JURIDICAL EFFECTS AND OBLIGATIONS RESULTING FOR HIM."
         End If
-        ' Overrides are read only when there are languages and the selected tab is not the one
-        ' stored in indLangueUser. When indLangueUser is -1 every tab qualifies, so the "English"
+        ' Overrides are read only when there are languages, so the "English"
         ' tab reads a file ending in "_EN.LNG" from the installation folder.
-        If lst_Langue.Count > 0 AndAlso tab_Warning.SelectedIndex <> indLangueUser Then
+        If lst_Langue.Count > 0 Then
             Dim fileMot As String = String.Empty
             ' A tab name starting with "Us", such as "User", maps to the "_US.LNG" file in the
             ' per-user config folder instead of the installation folder.
@@ -135,6 +134,9 @@ Public Class frm_Warning
         txt.Height = tab_Warning.SelectedTab.Height - 8
         ' Removes the label from an earlier visit to this tab, so labels do not pile up when the
         ' user switches back and forth.
+        For i As Integer = tab_Warning.SelectedTab.Controls.Count - 1 To 0 Step -1
+            tab_Warning.SelectedTab.Controls(i).Dispose()
+        Next
         tab_Warning.SelectedTab.Controls.Clear()
         tab_Warning.SelectedTab.Controls.Add(txt)
 
@@ -209,7 +211,7 @@ Public Class frm_Warning
             If File.Exists(fileMot) Then
                 CptLngg += 1
                 lst_Langue.Add("User")
-                indLangueUser = CptLngg
+                indLangueUser = lst_Langue.Count - 1
             End If
         End If
 
