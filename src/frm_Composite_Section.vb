@@ -1056,10 +1056,10 @@ Public Class frm_Composite_Section
         MaxV = MyCompositeSection.z0(ind_LayerEdit + 1) - MyInterbarDistanceMin
         If MyCompositeSection.nbLayers Mod 2 = 0 Then
             ' With an even count the two middle layers mirror each other, so each is kept half a
-            ' spacing from h/2. With h = 400 and spacing 40, layer n/2−1 is capped at 180 and
-            ' layer n/2 starts at 220.
-            If ind_LayerEdit = MyCompositeSection.nbLayers / 2 - 1 Then MaxV = (MyCompositeSection.h - MyInterbarDistanceMin) / 2
-            If ind_LayerEdit = MyCompositeSection.nbLayers / 2 Then MinV = (MyCompositeSection.h + MyInterbarDistanceMin) / 2
+            ' spacing from h/2 (partially encased: (h − 2·Tf)/2). With h = 400 and spacing 40, layer
+            ' n/2−1 is capped at 180 and layer n/2 starts at 220.
+            If ind_LayerEdit = MyCompositeSection.nbLayers / 2 - 1 Then MaxV = (MyCompositeSection.h - If(MyCompositeSection.ElementType = Enum_ElementTypes.PartiallyEncased, 2 * MyCompositeSection.Section.Tf, 0) - MyInterbarDistanceMin) / 2
+            If ind_LayerEdit = MyCompositeSection.nbLayers / 2 Then MinV = (MyCompositeSection.h - If(MyCompositeSection.ElementType = Enum_ElementTypes.PartiallyEncased, 2 * MyCompositeSection.Section.Tf, 0) + MyInterbarDistanceMin) / 2
         End If
 
         iErr = ValideSaisieTextBox(grid_LayersPosition.Item(col_Position.Index, ind_LayerEdit).Value.ToString, True, True, MinV * kLengthUnits(2), True, True, MaxV * kLengthUnits(2), False, V)
