@@ -154,6 +154,88 @@ Public Class FormsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Outils > Matériaux de protection : un matériau changé deux fois de type puis renommé, et le
+    ''' matériau qui prend la ligne d'un matériau supprimé puis renommé, gardent leur nom dans le
+    ''' catalogue de la fenêtre, sans doublon (le clic sur une ligne appelle SelectionChanged, que
+    ''' Mono ne lève pas pour une sélection par le code ; sous Mono, la première édition d'une cellule
+    ''' Type sélectionne un instant la ligne 0).
+    ''' </summary>
+    <Fact>
+    Public Sub ProtectionMaterialsWindow_RenameAfterATypeChangeOrARemoval_ReachesTheCatalogue()
+        TestEnvironment.Prepare()
+        Using f As New frm_ProtectionMaterials
+            f.Show()
+            Dim g As DataGridView = f.grid_Materials
+            Dim Catalogue As Dictionary(Of Enum_FireProtection, List(Of cls_GenericMaterial)) = Field(Of Dictionary(Of Enum_FireProtection, List(Of cls_GenericMaterial)))(f, "MyCatalogue")
+            Dim Names As Func(Of List(Of String)) = Function() Catalogue.Values.SelectMany(Function(l) l.Select(Function(m) m.Name)).ToList()
+            Dim Rename As Action(Of Integer, String) = Sub(Row, Name)
+                                                           Raise(f, "grid_Materials_CellBeginEdit", g, New DataGridViewCellCancelEventArgs(f.col_Materials_Name.Index, Row))
+                                                           g.Item(f.col_Materials_Name.Index, Row).Value = Name
+                                                           Raise(f, "grid_Materials_CellEndEdit", g, New DataGridViewCellEventArgs(f.col_Materials_Name.Index, Row))
+                                                       End Sub
+            Dim Click As Action(Of Integer) = Sub(Row)
+                                                  g.ClearSelection()
+                                                  g.Item(0, Row).Selected = True
+                                                  Raise(f, "grid_Materials_SelectionChanged", g, EventArgs.Empty)
+                                              End Sub
+            Dim nb As Integer = Names().Count
+            Dim First As String = CStr(g.Item(f.col_Materials_Name.Index, 0).Value)
+
+            f.btn_Materials_Add.PerformClick()
+            Dim r As Integer = g.RowCount - 1
+            Click(0)
+            g.Item(f.col_Materials_Type.Index, r).Value = f.col_Materials_Type.Items(1)
+            g.Item(f.col_Materials_Type.Index, r).Value = f.col_Materials_Type.Items(2)
+            Rename(r, "Board A")
+            Assert.Equal(nb + 1, Names().Count)
+            Assert.Contains("Board A", Catalogue(Enum_FireProtection.Paint).Select(Function(m) m.Name))
+            Assert.Contains(First, Names())
+
+            f.btn_Materials_Add.PerformClick()
+            Click(r)
+            f.btn_Materials_Remove.PerformClick()
+            Rename(r, "Board B")
+            Assert.Equal(nb + 1, Names().Count)
+            Assert.Contains("Board B", Names())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Section mixte partiellement enrobée à 4 lits d'armatures : les deux lits du milieu sont
+    ''' symétriques par rapport à (h - 2 Tf) / 2 ; le 2e lit placé à un demi-entraxe minimal sous
+    ''' h / 2, qui mettrait son symétrique à moins de l'entraxe minimal, est refusé.
+    ''' </summary>
+    <Fact>
+    Public Sub CompositeSectionDialog_PartiallyEncasedMiddleLayers_KeepTheMinimumSpacing()
+        TestEnvironment.NewSteelMember()
+        Dim Saved As cls_Member = tabMembers(indMemberEnCours)
+        tabMembers(indMemberEnCours) = CompositeCalculationTests.Column(Enum_ElementTypes.PartiallyEncased, 1000.0)
+        Try
+            Using f As New frm_Composite_Section
+                ModalWatcher.Run(Sub() f.Show())
+                f.nud_nbLayers.Value = 4
+                Dim cs As cls_CompositeSection = Field(Of cls_CompositeSection)(f, "MyCompositeSection")
+                Dim Spacing As Double = cs.DistanceMin2Bars + LongDiameters(cs.ind_dLongBars)
+                Dim g As DataGridView = f.grid_LayersPosition
+                Raise(f, "grid_LayersPosition_CellBeginEdit", g, New DataGridViewCellCancelEventArgs(f.col_Position.Index, 1))
+                g.Item(f.col_Position.Index, 1).Value = Format(Math.Floor((cs.h - Spacing) / 2 * kLengthUnits(2) * 10) / 10, "0.0")
+                Raise(f, "grid_LayersPosition_CellEndEdit", g, New DataGridViewCellEventArgs(f.col_Position.Index, 1))
+                Assert.NotEqual(String.Empty, g.Item(f.col_Position.Index, 1).ErrorText)
+            End Using
+        Finally
+            tabMembers(indMemberEnCours) = Saved
+        End Try
+    End Sub
+
+    Private Shared Function Field(Of T)(ByVal f As Form, ByVal Name As String) As T
+        Return CType(f.GetType().GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), T)
+    End Function
+
+    Private Shared Sub Raise(ByVal f As Form, ByVal Handler As String, ByVal Sender As Object, ByVal e As EventArgs)
+        f.GetType().GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {Sender, e})
+    End Sub
+
 End Class
 
 ''' <summary>
