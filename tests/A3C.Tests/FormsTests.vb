@@ -139,6 +139,7 @@ Public Class FormsTests
     <Fact>
     Public Sub CHSCompositeDialog_CurveWithoutSteelRow_KeepsTheDimensionUnit()
         TestEnvironment.NewSteelMember()
+        Dim Saved As cls_Member = tabMembers(indMemberEnCours)
         tabMembers(indMemberEnCours) = CompositeCalculationTests.Column(Enum_ElementTypes.CHS_I, 1000.0)
         Dim Unit As Short = indDimensionUnit
         indDimensionUnit = 1
@@ -151,6 +152,7 @@ Public Class FormsTests
             End Using
         Finally
             indDimensionUnit = Unit
+            tabMembers(indMemberEnCours) = Saved
         End Try
     End Sub
 
