@@ -3,7 +3,7 @@ Imports System.Reflection.Emit
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Les fenêtres de la construction et leurs textes (issue 7) : chaque fenêtre se crée avec ses
+''' Les fenêtres de la construction et leurs textes : chaque fenêtre se crée avec ses
 ''' ressources, et chaque bloc / clé de langue que le code lit est dans les fichiers .LNG livrés.
 ''' </summary>
 Public Class FormsTests

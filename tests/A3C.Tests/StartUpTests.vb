@@ -1,5 +1,5 @@
 ''' <summary>
-''' Le démarrage (issue 14) par les routines de Mod_StartUp / Mod_Tools : dossiers de l'utilisateur et
+''' Le démarrage par les routines de Mod_StartUp / Mod_Tools : dossiers de l'utilisateur et
 ''' copies des bases (Prepare_Environnement), fichier Member.INI (Write_INIFile / Read_INIFile), drapeau
 ''' d'édition Member.bin.
 ''' </summary>

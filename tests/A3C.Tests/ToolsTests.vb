@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Menu Outils (issue 12) : catalogue PRS (Write_PRSCatalogue / InitialiseCataloguePRS), base des
+''' Menu Outils : catalogue PRS (Write_PRSCatalogue / InitialiseCataloguePRS), base des
 ''' matériaux de protection (SaveProtectionMaterials / InitialiseProtectionMaterial) et règles de
 ''' décision de la recherche de mise à jour. Les fichiers sont écrits dans le dossier temporaire.
 ''' </summary>
