@@ -197,7 +197,7 @@ Public Class frm_PRSCatalogue
         End If
 
         'LANCER LA BOITE DE DIALOGUE
-        frm_NewSeriePRS.Tag = CStr("ADD")
+        frm_NewSeriePRS.Tag = "ADD"
         ' With Tag "ADD", the dialog returns the new series name in Tag, and that key is then read
         ' from CataloguePRS.
         If frm_NewSeriePRS.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
@@ -465,7 +465,7 @@ Public Class frm_PRSCatalogue
     Private Sub btn_Profiles_Add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Profiles_Add.Click
         Dim StrCurrentSerie As String = CStr(grid_Series(1, grid_Series.SelectedRows(0).Index).Value)
         ' Tag "ADD;<serie>" goes in. After OK, Tag holds the new profile's key within that series.
-        frm_NewProfilePRS.Tag = CStr("ADD;" & StrCurrentSerie)
+        frm_NewProfilePRS.Tag = "ADD;" & StrCurrentSerie
         If frm_NewProfilePRS.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
             frm_NewProfilePRS.Dispose()
             Exit Sub
@@ -521,7 +521,7 @@ Public Class frm_PRSCatalogue
 
         ' Tag "MODIFY;<serie>;<profile>" goes in. After OK, Tag holds the possibly renamed profile
         ' key.
-        frm_NewProfilePRS.Tag = CStr("MODIFY" & ";" & StrSerie & ";" & StrProfil)
+        frm_NewProfilePRS.Tag = "MODIFY" & ";" & StrSerie & ";" & StrProfil
         If frm_NewProfilePRS.ShowDialog = Windows.Forms.DialogResult.Cancel Then
             frm_NewProfilePRS.Dispose()
             Exit Sub

@@ -444,7 +444,7 @@ Partial Public Class frm_CalculationNew
             Else
                 ' Otherwise Add stays enabled unless expert mode has an imposed fy and txt_fy.Tag
                 ' is non-empty.
-                btn_Add.Enabled = CBool(Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked)) OrElse CBool(txt_fy.Tag = String.Empty)
+                btn_Add.Enabled = Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) OrElse CBool(txt_fy.Tag = String.Empty)
             End If
 
             ' The steel grid and the reduction curve are hidden while an expert imposes fy.
@@ -463,7 +463,7 @@ Partial Public Class frm_CalculationNew
             lbl_fy_Unit.Visible = InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked
 
             ' OK follows the same fy rule as Add but ignores the grade rule above.
-            btn_OK.Enabled = CBool(Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked)) OrElse CBool(txt_fy.Tag = String.Empty)
+            btn_OK.Enabled = Not (InformationMEMBER.lExpertMode AndAlso chk_FyImposed.Checked) OrElse CBool(txt_fy.Tag = String.Empty)
 
         Else
             btn_Add.Enabled = False

@@ -169,8 +169,8 @@ Partial Public Class frm_CalculationNew
 
                     ' This first call only supplies CRed, which converts the label offset into
                     ' section units. The final call below sets the scale with the margin included.
-                    MyParAff = GetParametresAffichage(CDbl(-.Bf / 2.0), CDbl(-.Ht / 2.0),
-                                                CDbl(.Bf), CDbl(.Ht), sWi, sHi)
+                    MyParAff = GetParametresAffichage(-.Bf / 2.0, -.Ht / 2.0,
+                                                .Bf, .Ht, sWi, sHi)
 
                     ' sXfmin gets the positive edge and sXfmax the negative one, so the width is
                     ' sXfmin - sXfmax. Example: Bf = 0.2 with margin m gives 0.1 + m and -0.1 - m,
@@ -182,8 +182,8 @@ Partial Public Class frm_CalculationNew
 
                 Case enu_TypeOfProfile.CHS_Catalogue, enu_TypeOfProfile.CHS_Dimensions
 
-                    MyParAff = GetParametresAffichage(CDbl(-.Dext / 2.0), CDbl(-.Dext / 2.0), _
-                                                CDbl(.Dext), CDbl(.Dext), sWi, sHi)
+                    MyParAff = GetParametresAffichage(-.Dext / 2.0, -.Dext / 2.0, _
+                                                .Dext, .Dext, sWi, sHi)
 
                     sXfmin = CSng(.Dext / 2.0 + 2 * DecalLabel / MyParAff.CRed)
                     sXfmax = CSng(-.Dext / 2.0 - 2 * DecalLabel / MyParAff.CRed)
@@ -195,8 +195,8 @@ Partial Public Class frm_CalculationNew
                     enu_TypeOfProfile.SHS_Dimensions, _
                     enu_TypeOfProfile.RHS_Dimensions
 
-                    MyParAff = GetParametresAffichage(CDbl(-.B / 2.0), CDbl(-.H_HS() / 2.0), _
-                                                CDbl(.B), CDbl(.H_HS()), sWi, sHi)
+                    MyParAff = GetParametresAffichage(-.B / 2.0, -.H_HS() / 2.0, _
+                                                .B, .H_HS(), sWi, sHi)
 
                     sXfmin = CSng(.B / 2.0 + 2 * DecalLabel / MyParAff.CRed)
                     sXfmax = CSng(-.B / 2.0 - 2 * DecalLabel / MyParAff.CRed)

@@ -366,10 +366,10 @@ Partial Public Class frm_Composite_CHS
 			' The catalogue delivery language uses the first two letters of the user's language,
 			' upper-cased. If that is not found, it falls back to "EN", then to index 0.
 			' Substring(0, 2) requires Langue to have at least two characters.
-			If CInt(MyCatalogueAM.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper)) >= 0 Then
-				ILangueDeliveryAM = CInt(MyCatalogueAM.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper))
-			ElseIf CInt(MyCatalogueAM.Langues.IndexOf("EN")) >= 0 Then
-				ILangueDeliveryAM = CInt(MyCatalogueAM.Langues.IndexOf("EN"))
+			If MyCatalogueAM.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper) >= 0 Then
+				ILangueDeliveryAM = MyCatalogueAM.Langues.IndexOf(InformationMEMBER.Langue.Substring(0, 2).ToUpper)
+			ElseIf MyCatalogueAM.Langues.IndexOf("EN") >= 0 Then
+				ILangueDeliveryAM = MyCatalogueAM.Langues.IndexOf("EN")
 			Else
 				ILangueDeliveryAM = 0
 			End If

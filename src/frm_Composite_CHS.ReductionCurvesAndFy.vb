@@ -378,40 +378,40 @@ Partial Public Class frm_Composite_CHS
             Case enu_TypeOfProfile.Rolled_Catalogue
                 ' The grade table and its curve are shown only when fy is taken from the catalogue
                 ' and a profile is chosen.
-                grid_Steel.Visible = CBool(chk_FyImposed.Checked = False AndAlso lst_Rolled_Profiles.SelectedItems.Count > 0)
-                img_ReductionCurve.Visible = CBool(chk_FyImposed.Checked = False AndAlso grid_Steel.SelectedRows.Count > 0 _
-                                                   AndAlso lst_Rolled_Profiles.SelectedItems.Count > 0)
+                grid_Steel.Visible = chk_FyImposed.Checked = False AndAlso lst_Rolled_Profiles.SelectedItems.Count > 0
+                img_ReductionCurve.Visible = chk_FyImposed.Checked = False AndAlso grid_Steel.SelectedRows.Count > 0 _
+                                                   AndAlso lst_Rolled_Profiles.SelectedItems.Count > 0
                 ' OK needs a profile and either an imposed fy or a selected steel row.
-                btn_OK.Enabled = CBool(lst_Rolled_Profiles.SelectedItems.Count > 0 AndAlso (MySection.AcierNew.lUser OrElse (grid_Steel.SelectedRows.Count > 0)))
+                btn_OK.Enabled = lst_Rolled_Profiles.SelectedItems.Count > 0 AndAlso (MySection.AcierNew.lUser OrElse (grid_Steel.SelectedRows.Count > 0))
 
             Case enu_TypeOfProfile.Welded_Catalogue
-                grid_Steel.Visible = CBool(chk_FyImposed.Checked = False AndAlso lst_PRSCatalogue_Profile.SelectedItems.Count > 0)
-                img_ReductionCurve.Visible = CBool(chk_FyImposed.Checked = False AndAlso grid_Steel.SelectedRows.Count > 0 _
-                                                   AndAlso lst_PRSCatalogue_Profile.SelectedItems.Count > 0)
-                btn_OK.Enabled = CBool(lst_PRSCatalogue_Profile.SelectedItems.Count > 0 AndAlso (MySection.AcierNew.lUser OrElse (grid_Steel.SelectedRows.Count > 0)))
+                grid_Steel.Visible = chk_FyImposed.Checked = False AndAlso lst_PRSCatalogue_Profile.SelectedItems.Count > 0
+                img_ReductionCurve.Visible = chk_FyImposed.Checked = False AndAlso grid_Steel.SelectedRows.Count > 0 _
+                                                   AndAlso lst_PRSCatalogue_Profile.SelectedItems.Count > 0
+                btn_OK.Enabled = lst_PRSCatalogue_Profile.SelectedItems.Count > 0 AndAlso (MySection.AcierNew.lUser OrElse (grid_Steel.SelectedRows.Count > 0))
 
             Case enu_TypeOfProfile.Welded_Dimensions
-                grid_Steel.Visible = CBool(chk_FyImposed.Checked = False AndAlso lst_PRSDimensions_Profiles.SelectedItems.Count > 0)
-                img_ReductionCurve.Visible = CBool(chk_FyImposed.Checked = False AndAlso grid_Steel.SelectedRows.Count > 0 _
-                                                   AndAlso lst_PRSDimensions_Profiles.SelectedItems.Count > 0)
-                btn_OK.Enabled = CBool(lst_PRSDimensions_Profiles.SelectedItems.Count > 0 AndAlso (MySection.AcierNew.lUser OrElse (grid_Steel.SelectedRows.Count > 0)))
+                grid_Steel.Visible = chk_FyImposed.Checked = False AndAlso lst_PRSDimensions_Profiles.SelectedItems.Count > 0
+                img_ReductionCurve.Visible = chk_FyImposed.Checked = False AndAlso grid_Steel.SelectedRows.Count > 0 _
+                                                   AndAlso lst_PRSDimensions_Profiles.SelectedItems.Count > 0
+                btn_OK.Enabled = lst_PRSDimensions_Profiles.SelectedItems.Count > 0 AndAlso (MySection.AcierNew.lUser OrElse (grid_Steel.SelectedRows.Count > 0))
 
             Case enu_TypeOfProfile.CHS_Catalogue
-                grid_Steel.Visible = CBool(chk_FyImposed.Checked = False AndAlso lst_CHS_Profile.SelectedItems.Count > 0)
-                img_ReductionCurve.Visible = CBool(chk_FyImposed.Checked = False AndAlso grid_Steel.SelectedRows.Count > 0 _
-                                                   AndAlso lst_CHS_Profile.SelectedItems.Count > 0)
+                grid_Steel.Visible = chk_FyImposed.Checked = False AndAlso lst_CHS_Profile.SelectedItems.Count > 0
+                img_ReductionCurve.Visible = chk_FyImposed.Checked = False AndAlso grid_Steel.SelectedRows.Count > 0 _
+                                                   AndAlso lst_CHS_Profile.SelectedItems.Count > 0
                 ' A class 4 catalogue CHS keeps OK disabled whatever steel is chosen.
                 If MySection.Classe_CHS() < 4 Then
-                    btn_OK.Enabled = CBool(lst_CHS_Profile.SelectedItems.Count > 0 AndAlso (MySection.AcierNew.lUser OrElse (grid_Steel.SelectedRows.Count > 0)))
+                    btn_OK.Enabled = lst_CHS_Profile.SelectedItems.Count > 0 AndAlso (MySection.AcierNew.lUser OrElse (grid_Steel.SelectedRows.Count > 0))
                 Else
                     btn_OK.Enabled = False
                 End If
 
             Case enu_TypeOfProfile.CHS_Dimensions
-                grid_Steel.Visible = CBool(chk_FyImposed.Checked = False AndAlso lst_CHSDimensions_Profiles.SelectedItems.Count > 0)
-                img_ReductionCurve.Visible = CBool(chk_FyImposed.Checked = False AndAlso grid_Steel.SelectedRows.Count > 0 _
-                                                   AndAlso lst_CHSDimensions_Profiles.SelectedItems.Count > 0)
-                btn_OK.Enabled = CBool(lst_CHSDimensions_Profiles.SelectedItems.Count > 0 AndAlso (MySection.AcierNew.lUser OrElse (grid_Steel.SelectedRows.Count > 0)))
+                grid_Steel.Visible = chk_FyImposed.Checked = False AndAlso lst_CHSDimensions_Profiles.SelectedItems.Count > 0
+                img_ReductionCurve.Visible = chk_FyImposed.Checked = False AndAlso grid_Steel.SelectedRows.Count > 0 _
+                                                   AndAlso lst_CHSDimensions_Profiles.SelectedItems.Count > 0
+                btn_OK.Enabled = lst_CHSDimensions_Profiles.SelectedItems.Count > 0 AndAlso (MySection.AcierNew.lUser OrElse (grid_Steel.SelectedRows.Count > 0))
 
         End Select
 

@@ -56,7 +56,7 @@ Partial Public Class frm_Composite_CHS
 			' NBLIGNESTEELMAX rows the height stops growing and the grid scrolls.
 			grid_Steel.Height = grid_Steel.ColumnHeadersHeight + grid_Steel.RowCount * HEIGHSTEEL + 2 'Modif V1.3 : augmentation de 1 pixel de la hauteur pour la bordure du tableau
 		Else
-			grid_Steel.Height = grid_Steel.ColumnHeadersHeight + CShort(NBLIGNESTEELMAX * HEIGHSTEEL) + 2 'Modif V1.3 : augmentation de 1 pixel de la hauteur pour la bordure du tableau
+			grid_Steel.Height = grid_Steel.ColumnHeadersHeight + NBLIGNESTEELMAX * HEIGHSTEEL + 2 'Modif V1.3 : augmentation de 1 pixel de la hauteur pour la bordure du tableau
 		End If
 	End Sub
 

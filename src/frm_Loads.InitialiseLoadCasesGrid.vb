@@ -266,8 +266,8 @@ Partial Public Class frm_Loads
     ''' label on row 3. A value of -1 means nothing is selected and nothing is changed.
     ''' </summary>
     Private Sub ActiveCase(ByVal tpanel As TableLayoutPanel, ByVal LoadCase As Integer)
-        If CBool(LoadCase > -1) Then
-            tpanel.GetControlFromPosition(0, CInt(LoadCase + 1)).BackColor = Color.OrangeRed
+        If LoadCase > -1 Then
+            tpanel.GetControlFromPosition(0, LoadCase + 1).BackColor = Color.OrangeRed
         End If
     End Sub
 
@@ -276,8 +276,8 @@ Partial Public Class frm_Loads
     ''' again with -1 does nothing.
     ''' </summary>
     Private Sub DesactiveCase(ByVal tpanel As TableLayoutPanel, ByRef LoadCase As Integer)
-        If CBool(LoadCase > -1) Then
-            tpanel.GetControlFromPosition(0, CInt(LoadCase + 1)).BackColor = SystemColors.ControlLight
+        If LoadCase > -1 Then
+            tpanel.GetControlFromPosition(0, LoadCase + 1).BackColor = SystemColors.ControlLight
             LoadCase = -1
         End If
     End Sub
@@ -416,7 +416,7 @@ Partial Public Class frm_Loads
         Add_TextBox_LoadCases(MyMember.LoadCases(indRow - 1).Description, 2, indRow, IsReadOnly)
         ' Every row except a read-only first row shows its three psi factors as "0.00", for
         ' example 0.7 as "0.70". The read-only first row gets blank read-only psi boxes instead.
-        If (Not (IsReadOnly) Or CBool(indRow > 1)) Then
+        If (Not (IsReadOnly) Or indRow > 1) Then
             Add_TextBox_LoadCases(Format(MyMember.LoadCases(indRow - 1).Psi0, "0.00"), 3, indRow, IsReadOnly)
             Add_TextBox_LoadCases(Format(MyMember.LoadCases(indRow - 1).Psi1, "0.00"), 4, indRow, IsReadOnly)
             Add_TextBox_LoadCases(Format(MyMember.LoadCases(indRow - 1).Psi2, "0.00"), 5, indRow, IsReadOnly)
@@ -482,7 +482,7 @@ Partial Public Class frm_Loads
     Private Sub tpanel_LoadCases_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim indCell As TableLayoutPanelCellPosition
         indCell = tpanel_LoadCases.GetPositionFromControl(sender)
-        If CBool(indLoadCaseEnCours <> indCell.Row - 1) Then
+        If indLoadCaseEnCours <> indCell.Row - 1 Then
             DesactiveCase(tpanel_LoadCases, indLoadCaseEnCours)
             indLoadCaseEnCours = indCell.Row - 1
             ActiveCase(tpanel_LoadCases, indLoadCaseEnCours)
@@ -493,7 +493,7 @@ Partial Public Class frm_Loads
             InitialiseOthers()
             UpdateInternalForces()
         End If
-        If CBool(indCell.Column > 0) Then
+        If indCell.Column > 0 Then
             ' sender is an Object, so SelectAll is late-bound; this works because every column
             ' after 0 holds a TextBox.
             sender.SelectAll()

@@ -166,7 +166,7 @@ Partial Public Class frm_Loads
 
         lstBox.Left = 5 : lstBox.Top = 5
         ' Height fits every item with 10 px to spare, so the list needs no scroll bar.
-        lstBox.Height = CInt(lstBox.ItemHeight * lst_Items.Count + 10)
+        lstBox.Height = lstBox.ItemHeight * lst_Items.Count + 10
         lstBox.Width = tmp * 6
         AddHandler lstBox.DoubleClick, AddressOf MultipleSelection_DoubleClick
 
@@ -182,10 +182,10 @@ Partial Public Class frm_Loads
             frmSelection.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedSingle
 
             'Ajoute 30 pixels pour la largeur de la barre de titre
-            frmSelection.Width = CInt(lstBox.Width + 17)
+            frmSelection.Width = lstBox.Width + 17
             ' Height adds 30 px to the list height: with an ItemHeight of 13 and 3 items, the list
             ' is 49 px high and the dialog 79 px.
-            frmSelection.Height = CInt(lstBox.Height + 30)
+            frmSelection.Height = lstBox.Height + 30
 
             frmSelection.ShowInTaskbar = False
             frmSelection.StartPosition = FormStartPosition.Manual

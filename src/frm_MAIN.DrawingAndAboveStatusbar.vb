@@ -427,8 +427,8 @@ Partial Public Class frm_MAIN
         ' The guard also needs a valid selected load case, because every value below is read
         ' through cmb_LoadCases.SelectedIndex.
         If img_MAIN.Visible AndAlso indMemberEnCours > -1 AndAlso tabMembers.Count > 0 AndAlso tabMembers.Count > indMemberEnCours _
-            AndAlso CType(tabMembers(indMemberEnCours), cls_Member).LoadCases.Count > 0 _
-            AndAlso CType(tabMembers(indMemberEnCours), cls_Member).LoadCases.Count > cmb_LoadCases.SelectedIndex AndAlso cmb_LoadCases.SelectedIndex > -1 Then
+            AndAlso tabMembers(indMemberEnCours).LoadCases.Count > 0 _
+            AndAlso tabMembers(indMemberEnCours).LoadCases.Count > cmb_LoadCases.SelectedIndex AndAlso cmb_LoadCases.SelectedIndex > -1 Then
             If AboveStatusbar_Loads.BorderStyle = Border3DStyle.SunkenOuter OrElse _
                AboveStatusbar_M.BorderStyle = Border3DStyle.SunkenOuter OrElse _
                AboveStatusbar_V.BorderStyle = Border3DStyle.SunkenOuter Then

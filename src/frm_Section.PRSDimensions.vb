@@ -241,7 +241,7 @@ Partial Public Class frm_Section
             MyCompositeSection.Section.Etiquette = CType(sender.SelectedItems(0), String)
             ' The section is replaced by a New cls_Section built from the catalogue entry found by
             ' the list text. A missing key throws KeyNotFoundException.
-            MyCompositeSection.Section = New cls_Section(CType(MyCataloguePRSDimensions.Item(MyCompositeSection.Section.Etiquette), cls_Section))
+            MyCompositeSection.Section = New cls_Section(MyCataloguePRSDimensions.Item(MyCompositeSection.Section.Etiquette))
             FillProperties()
             SelectedSection(True)
         Else
@@ -267,14 +267,14 @@ Partial Public Class frm_Section
     Private Function Check_CompositeTag_yy() As Boolean
         ' True only when neither hc nor csz carries an error Tag; the zz check does the same for
         ' bc, csy and nbBars.
-        Return CBool(If(Not txt_hc.Tag = String.Empty OrElse Not txt_csz.Tag = String.Empty, False, True))
+        Return If(Not txt_hc.Tag = String.Empty OrElse Not txt_csz.Tag = String.Empty, False, True)
     End Function
 
     Private Function Check_CompositeTag_zz() As Boolean
-        Return CBool(If(Not txt_bc.Tag = String.Empty OrElse _
+        Return If(Not txt_bc.Tag = String.Empty OrElse _
                         Not txt_csy.Tag = String.Empty OrElse _
                         Not nud_nbBars.Tag = String.Empty, _
-                        False, True))
+                        False, True)
     End Function
 
     Private Function Check_CompositeTag() As Boolean
