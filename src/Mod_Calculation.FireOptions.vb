@@ -305,7 +305,7 @@ Partial Module Mod_Calculation
 
                                 ' Starts a new page when the header and a few rows would pass the
                                 ' 52-line page limit used throughout this sub.
-                                If nbLignes + 4 > 52 Then
+                                If nbLignes + 4 > MAXLIGNEPPAG Then
                                     SautePage()
                                 End If
 
@@ -313,7 +313,7 @@ Partial Module Mod_Calculation
                                 ' InitialiseLigne opens a row. The header row uses filled cells
                                 ' with the symbols and units of each curve, and the spacer columns
                                 ' get blank unfilled cells.
-                                InitialiseLigne(8, 1.8)
+                                InitialiseLigne(8, HLIGNEENTETE)
                                 AddCelluleFond(TabCaracteristicsGeneric(0), 15, PositionTexteInCell.Centre, "\I\Sq\s\i\= (°C)")
                                 AddCelluleFond(TabCaracteristicsGeneric(1), 15, PositionTexteInCell.Centre, "\Ic\i\-p\= (J kg\+-1\=K\+-1\=)")
                                 AddCellule(TabCaracteristicsGeneric(2), 0, PositionTexteInCell.Centre, "")
@@ -334,7 +334,7 @@ Partial Module Mod_Calculation
 
                                 For i = 0 To ColMax - 1
 
-                                    InitialiseLigne(8, 1.4)
+                                    InitialiseLigne(8, HLIGNE)
 
                                     'THERMIC CHARACTERISTIC
 
@@ -374,12 +374,12 @@ Partial Module Mod_Calculation
                                     ' repeated, so a continued table always starts with its
                                     ' header. The last row never triggers this, leaving FinTableau
                                     ' after the loop to close the table.
-                                    If nbLignes > 52 Then
+                                    If nbLignes > MAXLIGNEPPAG Then
                                         If i < ColMax - 1 Then
                                             FinTableau()
                                             SautePage()
                                             AddLigneNDC("\TABLEAU " & Format(50 - CInt(SumColumns / 2), "00"))
-                                            InitialiseLigne(8, 1.8)
+                                            InitialiseLigne(8, HLIGNEENTETE)
                                             AddCelluleFond(TabCaracteristicsGeneric(0), 15, PositionTexteInCell.Centre, "\I\Sq\s\i\= (°C)")
                                             AddCelluleFond(TabCaracteristicsGeneric(1), 15, PositionTexteInCell.Centre, "\Ic\i\-p\= (J kg\+-1\=K\+-1\=)")
                                             AddCelluleFond(TabCaracteristicsGeneric(2), 0, PositionTexteInCell.Centre, "")

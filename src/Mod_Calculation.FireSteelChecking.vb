@@ -1509,7 +1509,7 @@ Imports Microsoft.VisualBasic.FileIO
                         ' the same limit used for the rows below.
                         If nbLignes + 4 > 54 Then SautePage()
                         AddLigneNDC("\TABLEAU " & Format(50 - CInt(lengthTotal / 2), "00"))
-                        InitialiseLigne(6, 1.8)
+                        InitialiseLigne(6, HLIGNEENTETE)
                         AddCelluleFond(lenghtscolumn(0), 15, PositionTexteInCell.Centre, "Section No.")
                         AddCelluleFond(lenghtscolumn(1), 15, PositionTexteInCell.Centre, "\SG\s\-fi,N\=")
                         AddCelluleFond(lenghtscolumn(2), 15, PositionTexteInCell.Centre, "\SG\s\-fi,V\=")
@@ -1519,7 +1519,7 @@ Imports Microsoft.VisualBasic.FileIO
                         iError = 0
 
                         For iSec = 0 To LCase.xSections.Count - 1
-                            InitialiseLigne(6, 1.4)
+                            InitialiseLigne(6, HLIGNE)
                             AddCellule(lenghtscolumn(0), 15, PositionTexteInCell.Centre, CStr(iSec + 1))
                             AddCellule(lenghtscolumn(1), 15, PositionTexteInCell.Centre, ValueInTableOfNDC(ratioN(iSec), 1, iError))
                             AddCellule(lenghtscolumn(2), 15, PositionTexteInCell.Centre, ValueInTableOfNDC(ratioV(iSec), 1, iError))
@@ -1532,7 +1532,7 @@ Imports Microsoft.VisualBasic.FileIO
                                 FinTableau()
                                 SautePage()
                                 AddLigneNDC("\TABLEAU " & Format(50 - CInt(lengthTotal / 2), "00"))
-                                InitialiseLigne(6, 1.8)
+                                InitialiseLigne(6, HLIGNEENTETE)
                                 AddCelluleFond(lenghtscolumn(0), 15, PositionTexteInCell.Centre, "Section No.")
                                 AddCelluleFond(lenghtscolumn(1), 15, PositionTexteInCell.Centre, "\SG\s\-fi,N\=")
                                 AddCelluleFond(lenghtscolumn(2), 15, PositionTexteInCell.Centre, "\SG\s\-fi,V\=")

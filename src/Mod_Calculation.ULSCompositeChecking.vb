@@ -1404,12 +1404,12 @@ Partial Module Mod_Calculation
                                                 ' A new page is started when fewer than four lines
                                                 ' remain before the 52-line limit, so the legend and
                                                 ' header row stay with the first data rows.
-                                                If nbLignes + 4 > 52 Then
+                                                If nbLignes + 4 > MAXLIGNEPPAG Then
                                                     SautePage()
                                                 End If
                                                 AddLegendeTableau(50, Bloc("INTERACTIONMN") & " (" & Bloc("YYAXIS") & ").", False)
                                                 AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                                InitialiseLigne(nbColonnes, 1.8F)
+                                                InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                 AddCelluleFond(colWidthsY(0), 15, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                                 AddCelluleFond(colWidthsY(1), 15, PositionTexteInCell.Centre, "x (m)")
                                                 AddCelluleFond(colWidthsY(2), 15, PositionTexteInCell.Centre, "V\-z,Ed\= (kN)")
@@ -1431,7 +1431,7 @@ Partial Module Mod_Calculation
                                                     Else
                                                         VEdz = CalculationsVariables.VEd(i, 1)
                                                     End If
-                                                    InitialiseLigne(nbColonnes, 1.4F)
+                                                    InitialiseLigne(nbColonnes, HLIGNE)
                                                     AddCellule(colWidthsY(0), 15, PositionTexteInCell.Centre, CStr(i + 1))
                                                     AddCellule(colWidthsY(1), 15, PositionTexteInCell.Centre, GetStringInUnit(CalculationsVariables.xSections(i), Enum_TypeOfVariable.Length))
                                                     AddCellule(colWidthsY(2), 15, PositionTexteInCell.Centre, Format(VEdz, "0.000"))
@@ -1458,15 +1458,15 @@ Partial Module Mod_Calculation
                                                     ' remain, the table is closed, a page is added, and
                                                     ' the legend (flagged as continued) and header row
                                                     ' are repeated.
-                                                    If nbLignes > 52 AndAlso i < indiceN Then
+                                                    If nbLignes > MAXLIGNEPPAG AndAlso i < indiceN Then
                                                         FinTableau()
                                                         SautePage()
-                                                        If nbLignes + 4 > 52 Then
+                                                        If nbLignes + 4 > MAXLIGNEPPAG Then
                                                             SautePage()
                                                         End If
                                                         AddLegendeTableau(50, Bloc("INTERACTIONMN") & " (" & Bloc("YYAXIS") & ").", True)
                                                         AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                                        InitialiseLigne(nbColonnes, 1.8F)
+                                                        InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                         AddCelluleFond(colWidthsY(0), 15, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                                         AddCelluleFond(colWidthsY(1), 15, PositionTexteInCell.Centre, "x (m)")
                                                         AddCelluleFond(colWidthsY(2), 15, PositionTexteInCell.Centre, "V\-z,Ed\= (kN)")
@@ -1502,12 +1502,12 @@ Partial Module Mod_Calculation
                                                 ' about z exists.
                                                 AddImageNdC("COMPOSITE_MZ_N", 80.0, 25.0, True, Bloc("INTERACTIONMZN"), CStr(iCombi))
                                                 SauteLigne()
-                                                If nbLignes + 4 > 52 Then
+                                                If nbLignes + 4 > MAXLIGNEPPAG Then
                                                     SautePage()
                                                 End If
                                                 AddLegendeTableau(50, Bloc("INTERACTIONMN") & " (" & Bloc("ZZAXIS") & ").", False)
                                                 AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                                InitialiseLigne(nbColonnes, 1.8F)
+                                                InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                 AddCelluleFond(colWidthsZ(0), 15, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                                 AddCelluleFond(colWidthsZ(1), 15, PositionTexteInCell.Centre, "V\-y,Ed\= (kN)")
                                                 AddCelluleFond(colWidthsZ(2), 15, PositionTexteInCell.Centre, "\SG\s\-Vy\=")
@@ -1527,7 +1527,7 @@ Partial Module Mod_Calculation
                                                     Else
                                                         VEdy = CalculationsVariables.VEd_zz(i, 1)
                                                     End If
-                                                    InitialiseLigne(nbColonnes, 1.4F)
+                                                    InitialiseLigne(nbColonnes, HLIGNE)
                                                     AddCellule(colWidthsZ(0), 15, PositionTexteInCell.Centre, CStr(i + 1))
                                                     AddCellule(colWidthsZ(1), 15, PositionTexteInCell.Centre, Format(VEdy, "0.000"))
                                                     AddCellule(colWidthsZ(2), 15, PositionTexteInCell.Centre, Format(VEdy / AvyRd_My, "0.000"))
@@ -1550,15 +1550,15 @@ Partial Module Mod_Calculation
                                                     If lMyNonZero Then
                                                         AddCellule(colWidthsZ(9), 15, PositionTexteInCell.Centre, Format(ArrayGammaMyMzN(i), "0.000"))
                                                     End If
-                                                    If nbLignes > 52 AndAlso i < indiceN Then
+                                                    If nbLignes > MAXLIGNEPPAG AndAlso i < indiceN Then
                                                         FinTableau()
                                                         SautePage()
-                                                        If nbLignes + 4 > 52 Then
+                                                        If nbLignes + 4 > MAXLIGNEPPAG Then
                                                             SautePage()
                                                         End If
                                                         AddLegendeTableau(50, Bloc("INTERACTIONMN") & " (" & Bloc("ZZAXIS") & ").", True)
                                                         AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                                        InitialiseLigne(nbColonnes, 1.8F)
+                                                        InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                         AddCelluleFond(colWidthsZ(0), 15, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                                         AddCelluleFond(colWidthsZ(1), 15, PositionTexteInCell.Centre, "V\-y,Ed\= (kN)")
                                                         AddCelluleFond(colWidthsZ(2), 15, PositionTexteInCell.Centre, "\SG\s\-Vy\=")
@@ -1797,7 +1797,7 @@ Partial Module Mod_Calculation
                                         Next iCol
                                         If lMyNonZero OrElse lBucklingYY Then
                                             ' Tableau imperfection +e0,z
-                                            If nbLignes + 4 > 52 Then
+                                            If nbLignes + 4 > MAXLIGNEPPAG Then
                                                 SautePage()
                                             End If
                                             ' Table for bending about y with +e0,z. The rows show
@@ -1806,7 +1806,7 @@ Partial Module Mod_Calculation
                                             ' variant.
                                             AddLegendeTableau(50, Bloc("BUCKLINGMNV") & " (" & Bloc("IMPERFECTIONYPOS") & ").", False)
                                             AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                            InitialiseLigne(nbColonnes, 1.8F)
+                                            InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                             AddCelluleFond(colWidthsB(0), 7, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                             AddCelluleFond(colWidthsB(1), 7, PositionTexteInCell.Centre, "x")
                                             AddCelluleFond(colWidthsB(2), 7, PositionTexteInCell.Centre, "V\-z,Ed\=")
@@ -1815,7 +1815,7 @@ Partial Module Mod_Calculation
                                             AddCelluleFond(colWidthsB(5), 7, PositionTexteInCell.Centre, "M\-y,b,NV,Rd\=")
                                             AddCelluleFond(colWidthsB(6), 7, PositionTexteInCell.Centre, "M\-y,b,Ed\=")
                                             AddCelluleFond(colWidthsB(7), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,N\=")
-                                            InitialiseLigne(nbColonnes, 1.8F)
+                                            InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                             AddCelluleFond(colWidthsB(0), 13, PositionTexteInCell.Centre, String.Empty)
                                             AddCelluleFond(colWidthsB(1), 13, PositionTexteInCell.Centre, "(m)")
                                             AddCelluleFond(colWidthsB(2), 13, PositionTexteInCell.Centre, "(kN)")
@@ -1825,7 +1825,7 @@ Partial Module Mod_Calculation
                                             AddCelluleFond(colWidthsB(6), 13, PositionTexteInCell.Centre, "(kN.m)")
                                             AddCelluleFond(colWidthsB(7), 13, PositionTexteInCell.Centre, String.Empty)
                                             For i = 0 To indiceN
-                                                InitialiseLigne(nbColonnes, 1.4F)
+                                                InitialiseLigne(nbColonnes, HLIGNE)
                                                 AddCellule(colWidthsB(0), 15, PositionTexteInCell.Centre, CStr(i + 1))
                                                 AddCellule(colWidthsB(1), 15, PositionTexteInCell.Centre, GetStringInUnit(CalculationsVariables.xSections(i), Enum_TypeOfVariable.Length))
                                                 ' The signed buckled shear of larger magnitude is
@@ -1854,15 +1854,15 @@ Partial Module Mod_Calculation
                                                 ' Same page-break rule as the other tables: close,
                                                 ' new page, repeat the legend flagged as continued,
                                                 ' then both header rows.
-                                                If nbLignes > 52 AndAlso i < indiceN Then
+                                                If nbLignes > MAXLIGNEPPAG AndAlso i < indiceN Then
                                                     FinTableau()
                                                     SautePage()
-                                                    If nbLignes + 4 > 52 Then
+                                                    If nbLignes + 4 > MAXLIGNEPPAG Then
                                                         SautePage()
                                                     End If
                                                     AddLegendeTableau(50, Bloc("BUCKLINGMNV") & " (" & Bloc("IMPERFECTIONYPOS") & ").", True)
                                                     AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                                    InitialiseLigne(nbColonnes, 1.8F)
+                                                    InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                     AddCelluleFond(colWidthsB(0), 7, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                                     AddCelluleFond(colWidthsB(1), 7, PositionTexteInCell.Centre, "x")
                                                     AddCelluleFond(colWidthsB(2), 7, PositionTexteInCell.Centre, "V\-z,Ed\=")
@@ -1871,7 +1871,7 @@ Partial Module Mod_Calculation
                                                     AddCelluleFond(colWidthsB(5), 7, PositionTexteInCell.Centre, "M\-y,b,NV,Rd\=")
                                                     AddCelluleFond(colWidthsB(6), 7, PositionTexteInCell.Centre, "M\-y,b,Ed\=")
                                                     AddCelluleFond(colWidthsB(7), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,N\=")
-                                                    InitialiseLigne(nbColonnes, 1.8F)
+                                                    InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                     AddCelluleFond(colWidthsB(0), 13, PositionTexteInCell.Centre, String.Empty)
                                                     AddCelluleFond(colWidthsB(1), 13, PositionTexteInCell.Centre, "(m)")
                                                     AddCelluleFond(colWidthsB(2), 13, PositionTexteInCell.Centre, "(kN)")
@@ -1886,14 +1886,14 @@ Partial Module Mod_Calculation
                                             SauteLigne()
 
                                             ' Tableau imperfection -e0,z
-                                            If nbLignes + 4 > 52 Then
+                                            If nbLignes + 4 > MAXLIGNEPPAG Then
                                                 SautePage()
                                             End If
                                             ' Table for bending about y with −e0,z, built from the
                                             ' m arrays.
                                             AddLegendeTableau(50, Bloc("BUCKLINGMNV") & " (" & Bloc("IMPERFECTIONYNEG") & ").", False)
                                             AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                            InitialiseLigne(nbColonnes, 1.8F)
+                                            InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                             AddCelluleFond(colWidthsB(0), 7, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                             AddCelluleFond(colWidthsB(1), 7, PositionTexteInCell.Centre, "x")
                                             AddCelluleFond(colWidthsB(2), 7, PositionTexteInCell.Centre, "V\-z,Ed\=")
@@ -1902,7 +1902,7 @@ Partial Module Mod_Calculation
                                             AddCelluleFond(colWidthsB(5), 7, PositionTexteInCell.Centre, "M\-y,b,NV,Rd\=")
                                             AddCelluleFond(colWidthsB(6), 7, PositionTexteInCell.Centre, "M\-y,b,Ed\=")
                                             AddCelluleFond(colWidthsB(7), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,N\=")
-                                            InitialiseLigne(nbColonnes, 1.8F)
+                                            InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                             AddCelluleFond(colWidthsB(0), 13, PositionTexteInCell.Centre, String.Empty)
                                             AddCelluleFond(colWidthsB(1), 13, PositionTexteInCell.Centre, "(m)")
                                             AddCelluleFond(colWidthsB(2), 13, PositionTexteInCell.Centre, "(kN)")
@@ -1912,7 +1912,7 @@ Partial Module Mod_Calculation
                                             AddCelluleFond(colWidthsB(6), 13, PositionTexteInCell.Centre, "(kN.m)")
                                             AddCelluleFond(colWidthsB(7), 13, PositionTexteInCell.Centre, String.Empty)
                                             For i = 0 To indiceN
-                                                InitialiseLigne(nbColonnes, 1.4F)
+                                                InitialiseLigne(nbColonnes, HLIGNE)
                                                 AddCellule(colWidthsB(0), 15, PositionTexteInCell.Centre, CStr(i + 1))
                                                 AddCellule(colWidthsB(1), 15, PositionTexteInCell.Centre, GetStringInUnit(CalculationsVariables.xSections(i), Enum_TypeOfVariable.Length))
                                                 If IsGreaterOrEqual(Math.Abs(VEd_bYm(i, 0)), Math.Abs(VEd_bYm(i, 1))) Then
@@ -1930,15 +1930,15 @@ Partial Module Mod_Calculation
                                                 AddCellule(colWidthsB(5), 15, PositionTexteInCell.Centre, Format(MyNVRd_bm(i), "0.00"))
                                                 AddCellule(colWidthsB(6), 15, PositionTexteInCell.Centre, Format(MEd_bYm(i), "0.00"))
                                                 AddCellule(colWidthsB(7), 15, PositionTexteInCell.Centre, Format(GammabMyNm(i), "0.000"))
-                                                If nbLignes > 52 AndAlso i < indiceN Then
+                                                If nbLignes > MAXLIGNEPPAG AndAlso i < indiceN Then
                                                     FinTableau()
                                                     SautePage()
-                                                    If nbLignes + 4 > 52 Then
+                                                    If nbLignes + 4 > MAXLIGNEPPAG Then
                                                         SautePage()
                                                     End If
                                                     AddLegendeTableau(50, Bloc("BUCKLINGMNV") & " (" & Bloc("IMPERFECTIONYNEG") & ").", True)
                                                     AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                                    InitialiseLigne(nbColonnes, 1.8F)
+                                                    InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                     AddCelluleFond(colWidthsB(0), 7, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                                     AddCelluleFond(colWidthsB(1), 7, PositionTexteInCell.Centre, "x")
                                                     AddCelluleFond(colWidthsB(2), 7, PositionTexteInCell.Centre, "V\-z,Ed\=")
@@ -1947,7 +1947,7 @@ Partial Module Mod_Calculation
                                                     AddCelluleFond(colWidthsB(5), 7, PositionTexteInCell.Centre, "M\-y,b,NV,Rd\=")
                                                     AddCelluleFond(colWidthsB(6), 7, PositionTexteInCell.Centre, "M\-y,b,Ed\=")
                                                     AddCelluleFond(colWidthsB(7), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,N\=")
-                                                    InitialiseLigne(nbColonnes, 1.8F)
+                                                    InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                     AddCelluleFond(colWidthsB(0), 13, PositionTexteInCell.Centre, String.Empty)
                                                     AddCelluleFond(colWidthsB(1), 13, PositionTexteInCell.Centre, "(m)")
                                                     AddCelluleFond(colWidthsB(2), 13, PositionTexteInCell.Centre, "(kN)")
@@ -1963,7 +1963,7 @@ Partial Module Mod_Calculation
                                         End If
                                         If lMzNonZero OrElse lBucklingZZ Then
                                             ' Tableau imperfection +e0,y
-                                            If nbLignes + 4 > 52 Then
+                                            If nbLignes + 4 > MAXLIGNEPPAG Then
                                                 SautePage()
                                             End If
                                             ' Tables for bending about z with ±e0,y follow the
@@ -1971,7 +1971,7 @@ Partial Module Mod_Calculation
                                             ' resistances.
                                             AddLegendeTableau(50, Bloc("BUCKLINGMNV") & " (" & Bloc("IMPERFECTIONZPOS") & ").", False)
                                             AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                            InitialiseLigne(nbColonnes, 1.8F)
+                                            InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                             AddCelluleFond(colWidthsB(0), 7, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                             AddCelluleFond(colWidthsB(1), 7, PositionTexteInCell.Centre, "x")
                                             AddCelluleFond(colWidthsB(2), 7, PositionTexteInCell.Centre, "V\-y,Ed\=")
@@ -1980,7 +1980,7 @@ Partial Module Mod_Calculation
                                             AddCelluleFond(colWidthsB(5), 7, PositionTexteInCell.Centre, "M\-z,b,NV,Rd\=")
                                             AddCelluleFond(colWidthsB(6), 7, PositionTexteInCell.Centre, "M\-z,b,Ed\=")
                                             AddCelluleFond(colWidthsB(7), 7, PositionTexteInCell.Centre, "\SG\s \-b,Mz,N\=")
-                                            InitialiseLigne(nbColonnes, 1.8F)
+                                            InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                             AddCelluleFond(colWidthsB(0), 13, PositionTexteInCell.Centre, String.Empty)
                                             AddCelluleFond(colWidthsB(1), 13, PositionTexteInCell.Centre, "(m)")
                                             AddCelluleFond(colWidthsB(2), 13, PositionTexteInCell.Centre, "(kN)")
@@ -1990,7 +1990,7 @@ Partial Module Mod_Calculation
                                             AddCelluleFond(colWidthsB(6), 13, PositionTexteInCell.Centre, "(kN.m)")
                                             AddCelluleFond(colWidthsB(7), 13, PositionTexteInCell.Centre, String.Empty)
                                             For i = 0 To indiceN
-                                                InitialiseLigne(nbColonnes, 1.4F)
+                                                InitialiseLigne(nbColonnes, HLIGNE)
                                                 AddCellule(colWidthsB(0), 15, PositionTexteInCell.Centre, CStr(i + 1))
                                                 AddCellule(colWidthsB(1), 15, PositionTexteInCell.Centre, GetStringInUnit(CalculationsVariables.xSections(i), Enum_TypeOfVariable.Length))
                                                 If IsGreaterOrEqual(Math.Abs(VEd_bZp(i, 0)), Math.Abs(VEd_bZp(i, 1))) Then
@@ -2010,15 +2010,15 @@ Partial Module Mod_Calculation
                                                 AddCellule(colWidthsB(5), 15, PositionTexteInCell.Centre, Format(MzNVRd_bp(i), "0.00"))
                                                 AddCellule(colWidthsB(6), 15, PositionTexteInCell.Centre, Format(MEd_bZp(i), "0.00"))
                                                 AddCellule(colWidthsB(7), 15, PositionTexteInCell.Centre, Format(GammabMzNp(i), "0.000"))
-                                                If nbLignes > 52 AndAlso i < indiceN Then
+                                                If nbLignes > MAXLIGNEPPAG AndAlso i < indiceN Then
                                                     FinTableau()
                                                     SautePage()
-                                                    If nbLignes + 4 > 52 Then
+                                                    If nbLignes + 4 > MAXLIGNEPPAG Then
                                                         SautePage()
                                                     End If
                                                     AddLegendeTableau(50, Bloc("BUCKLINGMNV") & " (" & Bloc("IMPERFECTIONZPOS") & ").", True)
                                                     AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                                    InitialiseLigne(nbColonnes, 1.8F)
+                                                    InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                     AddCelluleFond(colWidthsB(0), 7, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                                     AddCelluleFond(colWidthsB(1), 7, PositionTexteInCell.Centre, "x")
                                                     AddCelluleFond(colWidthsB(2), 7, PositionTexteInCell.Centre, "V\-y,Ed\=")
@@ -2027,7 +2027,7 @@ Partial Module Mod_Calculation
                                                     AddCelluleFond(colWidthsB(5), 7, PositionTexteInCell.Centre, "M\-z,b,NV,Rd\=")
                                                     AddCelluleFond(colWidthsB(6), 7, PositionTexteInCell.Centre, "M\-z,b,Ed\=")
                                                     AddCelluleFond(colWidthsB(7), 7, PositionTexteInCell.Centre, "\SG\s \-b,Mz,N\=")
-                                                    InitialiseLigne(nbColonnes, 1.8F)
+                                                    InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                     AddCelluleFond(colWidthsB(0), 13, PositionTexteInCell.Centre, String.Empty)
                                                     AddCelluleFond(colWidthsB(1), 13, PositionTexteInCell.Centre, "(m)")
                                                     AddCelluleFond(colWidthsB(2), 13, PositionTexteInCell.Centre, "(kN)")
@@ -2042,12 +2042,12 @@ Partial Module Mod_Calculation
                                             SauteLigne()
 
                                             ' Tableau imperfection -e0,y
-                                            If nbLignes + 4 > 52 Then
+                                            If nbLignes + 4 > MAXLIGNEPPAG Then
                                                 SautePage()
                                             End If
                                             AddLegendeTableau(50, Bloc("BUCKLINGMNV") & " (" & Bloc("IMPERFECTIONZNEG") & ").", False)
                                             AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                            InitialiseLigne(nbColonnes, 1.8F)
+                                            InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                             AddCelluleFond(colWidthsB(0), 7, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                             AddCelluleFond(colWidthsB(1), 7, PositionTexteInCell.Centre, "x")
                                             AddCelluleFond(colWidthsB(2), 7, PositionTexteInCell.Centre, "V\-y,Ed\=")
@@ -2056,7 +2056,7 @@ Partial Module Mod_Calculation
                                             AddCelluleFond(colWidthsB(5), 7, PositionTexteInCell.Centre, "M\-z,b,NV,Rd\=")
                                             AddCelluleFond(colWidthsB(6), 7, PositionTexteInCell.Centre, "M\-z,b,Ed\=")
                                             AddCelluleFond(colWidthsB(7), 7, PositionTexteInCell.Centre, "\SG\s \-b,Mz,N\=")
-                                            InitialiseLigne(nbColonnes, 1.8F)
+                                            InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                             AddCelluleFond(colWidthsB(0), 13, PositionTexteInCell.Centre, String.Empty)
                                             AddCelluleFond(colWidthsB(1), 13, PositionTexteInCell.Centre, "(m)")
                                             AddCelluleFond(colWidthsB(2), 13, PositionTexteInCell.Centre, "(kN)")
@@ -2066,7 +2066,7 @@ Partial Module Mod_Calculation
                                             AddCelluleFond(colWidthsB(6), 13, PositionTexteInCell.Centre, "(kN.m)")
                                             AddCelluleFond(colWidthsB(7), 13, PositionTexteInCell.Centre, String.Empty)
                                             For i = 0 To indiceN
-                                                InitialiseLigne(nbColonnes, 1.4F)
+                                                InitialiseLigne(nbColonnes, HLIGNE)
                                                 AddCellule(colWidthsB(0), 15, PositionTexteInCell.Centre, CStr(i + 1))
                                                 AddCellule(colWidthsB(1), 15, PositionTexteInCell.Centre, GetStringInUnit(CalculationsVariables.xSections(i), Enum_TypeOfVariable.Length))
                                                 If IsGreaterOrEqual(Math.Abs(VEd_bZm(i, 0)), Math.Abs(VEd_bZm(i, 1))) Then
@@ -2084,15 +2084,15 @@ Partial Module Mod_Calculation
                                                 AddCellule(colWidthsB(5), 15, PositionTexteInCell.Centre, Format(MzNVRd_bm(i), "0.00"))
                                                 AddCellule(colWidthsB(6), 15, PositionTexteInCell.Centre, Format(MEd_bZm(i), "0.00"))
                                                 AddCellule(colWidthsB(7), 15, PositionTexteInCell.Centre, Format(GammabMzNm(i), "0.000"))
-                                                If nbLignes > 52 AndAlso i < indiceN Then
+                                                If nbLignes > MAXLIGNEPPAG AndAlso i < indiceN Then
                                                     FinTableau()
                                                     SautePage()
-                                                    If nbLignes + 4 > 52 Then
+                                                    If nbLignes + 4 > MAXLIGNEPPAG Then
                                                         SautePage()
                                                     End If
                                                     AddLegendeTableau(50, Bloc("BUCKLINGMNV") & " (" & Bloc("IMPERFECTIONZNEG") & ").", True)
                                                     AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                                    InitialiseLigne(nbColonnes, 1.8F)
+                                                    InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                     AddCelluleFond(colWidthsB(0), 7, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                                     AddCelluleFond(colWidthsB(1), 7, PositionTexteInCell.Centre, "x")
                                                     AddCelluleFond(colWidthsB(2), 7, PositionTexteInCell.Centre, "V\-y,Ed\=")
@@ -2101,7 +2101,7 @@ Partial Module Mod_Calculation
                                                     AddCelluleFond(colWidthsB(5), 7, PositionTexteInCell.Centre, "M\-z,b,NV,Rd\=")
                                                     AddCelluleFond(colWidthsB(6), 7, PositionTexteInCell.Centre, "M\-z,b,Ed\=")
                                                     AddCelluleFond(colWidthsB(7), 7, PositionTexteInCell.Centre, "\SG\s \-b,Mz,N\=")
-                                                    InitialiseLigne(nbColonnes, 1.8F)
+                                                    InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                     AddCelluleFond(colWidthsB(0), 13, PositionTexteInCell.Centre, String.Empty)
                                                     AddCelluleFond(colWidthsB(1), 13, PositionTexteInCell.Centre, "(m)")
                                                     AddCelluleFond(colWidthsB(2), 13, PositionTexteInCell.Centre, "(kN)")
@@ -2128,19 +2128,19 @@ Partial Module Mod_Calculation
                                                 For iCol = 0 To colWidthsI.GetUpperBound(0)
                                                     LargeurTotale += colWidthsI(iCol)
                                                 Next iCol
-                                                If nbLignes + 4 > 52 Then
+                                                If nbLignes + 4 > MAXLIGNEPPAG Then
                                                     SautePage()
                                                 End If
                                                 AddLegendeTableau(50, Bloc("BUCKLINGMNV") & " (" & Bloc("INTERACTION") & ").", False)
                                                 AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                                InitialiseLigne(nbColonnes, 1.8F)
+                                                InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                 AddCelluleFond(colWidthsI(0), 7, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                                 AddCelluleFond(colWidthsI(1), 7, PositionTexteInCell.Centre, "x")
                                                 AddCelluleFond(colWidthsI(2), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,Mz,N\=\+(+ey)\=")
                                                 AddCelluleFond(colWidthsI(3), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,Mz,N\=\+(-ey)\=")
                                                 AddCelluleFond(colWidthsI(4), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,Mz,N\=\+(+ez)\=")
                                                 AddCelluleFond(colWidthsI(5), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,Mz,N\=\+(-ez)\=")
-                                                InitialiseLigne(nbColonnes, 1.8F)
+                                                InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                 AddCelluleFond(colWidthsI(0), 13, PositionTexteInCell.Centre, String.Empty)
                                                 AddCelluleFond(colWidthsI(1), 13, PositionTexteInCell.Centre, "(m)")
                                                 AddCelluleFond(colWidthsI(2), 13, PositionTexteInCell.Centre, String.Empty)
@@ -2148,7 +2148,7 @@ Partial Module Mod_Calculation
                                                 AddCelluleFond(colWidthsI(4), 13, PositionTexteInCell.Centre, String.Empty)
                                                 AddCelluleFond(colWidthsI(5), 13, PositionTexteInCell.Centre, String.Empty)
                                                 For i = 0 To indiceN
-                                                    InitialiseLigne(nbColonnes, 1.4F)
+                                                    InitialiseLigne(nbColonnes, HLIGNE)
                                                     AddCellule(colWidthsI(0), 15, PositionTexteInCell.Centre, CStr(i + 1))
                                                     AddCellule(colWidthsI(1), 15, PositionTexteInCell.Centre, GetStringInUnit(CalculationsVariables.xSections(i), Enum_TypeOfVariable.Length))
                                                     ' The four columns follow the same order as the
@@ -2158,22 +2158,22 @@ Partial Module Mod_Calculation
                                                     AddCellule(colWidthsI(3), 15, PositionTexteInCell.Centre, Format(GammabMyMzN_mey(i), "0.000"))
                                                     AddCellule(colWidthsI(4), 15, PositionTexteInCell.Centre, Format(GammabMyMzN_pez(i), "0.000"))
                                                     AddCellule(colWidthsI(5), 15, PositionTexteInCell.Centre, Format(GammabMyMzN_mez(i), "0.000"))
-                                                    If nbLignes > 52 AndAlso i < indiceN Then
+                                                    If nbLignes > MAXLIGNEPPAG AndAlso i < indiceN Then
                                                         FinTableau()
                                                         SautePage()
-                                                        If nbLignes + 4 > 52 Then
+                                                        If nbLignes + 4 > MAXLIGNEPPAG Then
                                                             SautePage()
                                                         End If
                                                         AddLegendeTableau(50, Bloc("BUCKLINGMNV") & " (" & Bloc("INTERACTION") & ").", True)
                                                         AddLigneNDC("\TABLEAU " & Format(50 - CInt(LargeurTotale / 2), "00"))
-                                                        InitialiseLigne(nbColonnes, 1.8F)
+                                                        InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                         AddCelluleFond(colWidthsI(0), 7, PositionTexteInCell.Centre, Bloc("SECTIONNO"))
                                                         AddCelluleFond(colWidthsI(1), 7, PositionTexteInCell.Centre, "x")
                                                         AddCelluleFond(colWidthsI(2), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,Mz,N\=\+(+ey)\=")
                                                         AddCelluleFond(colWidthsI(3), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,Mz,N\=\+(-ey)\=")
                                                         AddCelluleFond(colWidthsI(4), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,Mz,N\=\+(+ez)\=")
                                                         AddCelluleFond(colWidthsI(5), 7, PositionTexteInCell.Centre, "\SG\s \-b,My,Mz,N\=\+(-ez)\=")
-                                                        InitialiseLigne(nbColonnes, 1.8F)
+                                                        InitialiseLigne(nbColonnes, HLIGNEENTETE)
                                                         AddCelluleFond(colWidthsI(0), 13, PositionTexteInCell.Centre, String.Empty)
                                                         AddCelluleFond(colWidthsI(1), 13, PositionTexteInCell.Centre, "(m)")
                                                         AddCelluleFond(colWidthsI(2), 13, PositionTexteInCell.Centre, String.Empty)

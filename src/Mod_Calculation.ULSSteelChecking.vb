@@ -1564,7 +1564,7 @@ Partial Module Mod_Calculation
                         ' to even. Width 75 gives CInt(37.5) = 38, so offset 12. Width 65
                         ' gives CInt(32.5) = 32, so offset 18.
                         AddLigneNDC("\TABLEAU " & Format(50 - CInt(TableWidth / 2), "00"))
-                        InitialiseLigne(7, 1.8F)
+                        InitialiseLigne(7, HLIGNEENTETE)
                         AddCelluleFond(ColWidths(0), 15, PositionTexteInCell.Centre, "Section No.")
                         AddCelluleFond(ColWidths(1), 15, PositionTexteInCell.Centre, "\SG\s\-N\=")
                         AddCelluleFond(ColWidths(2), 15, PositionTexteInCell.Centre, "\SG\s\-V\=")
@@ -1574,7 +1574,7 @@ Partial Module Mod_Calculation
                         AddCelluleFond(ColWidths(6), 15, PositionTexteInCell.Centre, "\SG\s\-MNV\=")
                         NeglectedCount = 0
                         For iRow As Integer = 0 To MyCombinations.xSections.Count - 1
-                            InitialiseLigne(7, 1.4F)
+                            InitialiseLigne(7, HLIGNE)
                             AddCellule(ColWidths(0), 15, PositionTexteInCell.Centre, CStr(iRow + 1))
                             AddCellule(ColWidths(1), 15, PositionTexteInCell.Centre, ValueInTableOfNDC(CritN(iRow), 1, NeglectedCount))
                             AddCellule(ColWidths(2), 15, PositionTexteInCell.Centre, ValueInTableOfNDC(CritV(iRow), 1, NeglectedCount))
@@ -1598,7 +1598,7 @@ Partial Module Mod_Calculation
                                 FinTableau()
                                 SautePage()
                                 AddLigneNDC("\TABLEAU " & Format(50 - CInt(TableWidth / 2), "00"))
-                                InitialiseLigne(7, 1.8F)
+                                InitialiseLigne(7, HLIGNEENTETE)
                                 AddCelluleFond(ColWidths(0), 15, PositionTexteInCell.Centre, "Section No.")
                                 AddCelluleFond(ColWidths(1), 15, PositionTexteInCell.Centre, "\SG\s\-N\=")
                                 AddCelluleFond(ColWidths(2), 15, PositionTexteInCell.Centre, "\SG\s\-V\=")
@@ -1635,7 +1635,7 @@ Partial Module Mod_Calculation
                                     SautePage()
                                 End If
                                 AddLigneNDC("\TABLEAU " & Format(50 - CInt(TableWidthWeb / 2), "00"))
-                                InitialiseLigne(5, 1.8F)
+                                InitialiseLigne(5, HLIGNEENTETE)
                                 AddCelluleFond(ColWidthsWeb(0), 15, PositionTexteInCell.Centre, "Section No.")
                                 AddCelluleFond(ColWidthsWeb(1), 15, PositionTexteInCell.Centre, "\SG\s\-Vb\=")
                                 AddCelluleFond(ColWidthsWeb(2), 15, PositionTexteInCell.Centre, "\Sh\s\-1\=")
@@ -1643,7 +1643,7 @@ Partial Module Mod_Calculation
                                 AddCelluleFond(ColWidthsWeb(4), 15, PositionTexteInCell.Centre, "\SG\s\-MNVb\=")
                                 NeglectedCount = 0
                                 For iRow As Integer = 0 To MyCombinations.xSections.Count - 1
-                                    InitialiseLigne(5, 1.4F)
+                                    InitialiseLigne(5, HLIGNE)
                                     AddCellule(ColWidthsWeb(0), 15, PositionTexteInCell.Centre, CStr(iRow + 1))
                                     AddCellule(ColWidthsWeb(1), 15, PositionTexteInCell.Centre, ValueInTableOfNDC(CritVb(iRow)))
                                     AddCellule(ColWidthsWeb(2), 15, PositionTexteInCell.Centre, ValueInTableOfNDC(eta1(iRow)))
@@ -1653,7 +1653,7 @@ Partial Module Mod_Calculation
                                         FinTableau()
                                         SautePage()
                                         AddLigneNDC("\TABLEAU " & Format(50 - CInt(TableWidthWeb / 2), "00"))
-                                        InitialiseLigne(5, 1.8F)
+                                        InitialiseLigne(5, HLIGNEENTETE)
                                         AddCelluleFond(ColWidthsWeb(0), 15, PositionTexteInCell.Centre, "Section No.")
                                         AddCelluleFond(ColWidthsWeb(1), 15, PositionTexteInCell.Centre, "\SG\s\-Vb\=")
                                         AddCelluleFond(ColWidthsWeb(2), 15, PositionTexteInCell.Centre, "\Sh\s\-1\=")
@@ -1722,7 +1722,7 @@ Partial Module Mod_Calculation
                                     SautePage()
                                 End If
                                 AddLigneNDC("\TABLEAU " & Format(50 - CInt(TableWidthBz / 2), "00"))
-                                InitialiseLigne(5, 1.8F)
+                                InitialiseLigne(5, HLIGNEENTETE)
                                 AddCelluleFond(ColWidthsBz(0), 15, PositionTexteInCell.Centre, Bloc("BETWEENRESTRAINTS"))
                                 AddCelluleFond(ColWidthsBz(1), 15, PositionTexteInCell.Centre, "L\-z\= (" & tabLengthUnits(indLengthUnit) & ")")
                                 AddCelluleFond(ColWidthsBz(2), 15, PositionTexteInCell.Centre, "\Sl\s\-z\=")
@@ -1734,7 +1734,7 @@ Partial Module Mod_Calculation
                                     ' Walks segments with the same matching rule as the
                                     ' checks.
                                     If Abs(MyCombinations.xSections(iRow) - MyMember.LateralRestraints.xSections(iSegment).x) <= 0.000001 AndAlso iSegment < MyMember.LateralRestraints.xSections.Count - 1 Then
-                                        InitialiseLigne(5, 1.4F)
+                                        InitialiseLigne(5, HLIGNE)
                                         AddCellule(ColWidthsBz(0), 15, PositionTexteInCell.Centre, CStr(iSegment + 1) & " & " & CStr(iSegment + 2))
                                         AddCellule(ColWidthsBz(1), 15, PositionTexteInCell.Centre, GetStringInUnit(Lcr_z(iSegment), Enum_TypeOfVariable.Length, False))
                                         AddCellule(ColWidthsBz(2), 15, PositionTexteInCell.Centre, ValueInTableOfNDC(lambdabar_z(iSegment)))
@@ -1745,7 +1745,7 @@ Partial Module Mod_Calculation
                                             FinTableau()
                                             SautePage()
                                             AddLigneNDC("\TABLEAU " & Format(50 - CInt(TableWidthBz / 2), "00"))
-                                            InitialiseLigne(5, 1.8F)
+                                            InitialiseLigne(5, HLIGNEENTETE)
                                             AddCelluleFond(ColWidthsBz(0), 15, PositionTexteInCell.Centre, Bloc("BETWEENRESTRAINTS"))
                                             AddCelluleFond(ColWidthsBz(1), 15, PositionTexteInCell.Centre, "L\-z\= (" & tabLengthUnits(indLengthUnit) & ")")
                                             AddCelluleFond(ColWidthsBz(2), 15, PositionTexteInCell.Centre, "\Sl\s\-z\=")
@@ -1806,7 +1806,7 @@ Partial Module Mod_Calculation
                                     SautePage()
                                 End If
                                 AddLigneNDC("\TABLEAU " & Format(50 - CInt(TableWidthBy / 2), "00"))
-                                InitialiseLigne(5, 1.8F)
+                                InitialiseLigne(5, HLIGNEENTETE)
                                 AddCelluleFond(ColWidthsBy(0), 15, PositionTexteInCell.Centre, Bloc("BETWEENRESTRAINTS"))
                                 AddCelluleFond(ColWidthsBy(1), 15, PositionTexteInCell.Centre, "L\-y\= (" & tabLengthUnits(indLengthUnit) & ")")
                                 AddCelluleFond(ColWidthsBy(2), 15, PositionTexteInCell.Centre, "\Sl\s\-y\=")
@@ -1816,7 +1816,7 @@ Partial Module Mod_Calculation
                                 iSegment = 0
                                 For iRow As Integer = 0 To MyCombinations.xSections.Count - 1
                                     If Abs(MyCombinations.xSections(iRow) - MyMember.LateralRestraints.xSections(iSegment).x) <= 0.000001 AndAlso iSegment < MyMember.LateralRestraints.xSections.Count - 1 Then
-                                        InitialiseLigne(5, 1.4F)
+                                        InitialiseLigne(5, HLIGNE)
                                         AddCellule(ColWidthsBy(0), 15, PositionTexteInCell.Centre, CStr(iSegment + 1) & " & " & CStr(iSegment + 2))
                                         AddCellule(ColWidthsBy(1), 15, PositionTexteInCell.Centre, GetStringInUnit(Lcr_y(iSegment), Enum_TypeOfVariable.Length, False))
                                         AddCellule(ColWidthsBy(2), 15, PositionTexteInCell.Centre, ValueInTableOfNDC(lambdabar_y(iSegment)))
@@ -1827,7 +1827,7 @@ Partial Module Mod_Calculation
                                             FinTableau()
                                             SautePage()
                                             AddLigneNDC("\TABLEAU " & Format(50 - CInt(TableWidthBy / 2), "00"))
-                                            InitialiseLigne(5, 1.8F)
+                                            InitialiseLigne(5, HLIGNEENTETE)
                                             AddCelluleFond(ColWidthsBy(0), 15, PositionTexteInCell.Centre, Bloc("BETWEENRESTRAINTS"))
                                             AddCelluleFond(ColWidthsBy(1), 15, PositionTexteInCell.Centre, "L\-y\= (" & tabLengthUnits(indLengthUnit) & ")")
                                             AddCelluleFond(ColWidthsBy(2), 15, PositionTexteInCell.Centre, "\Sl\s\-y\=")

@@ -395,7 +395,7 @@ Partial Module Mod_CalculationSheet
                     Next
                     ' A new page starts when the legend, the header and at least one row would not
                     ' fit under the 52-line limit held in nbLignes.
-                    If nbLignes + 4 > 52 Then
+                    If nbLignes + 4 > MAXLIGNEPPAG Then
                         SautePage()
                     End If
                     ' The legend text depends on MyMember.ElementType. The False argument is used
@@ -424,7 +424,7 @@ Partial Module Mod_CalculationSheet
                         AddCellule(m_LargeursTableau(2), 15, PositionTexteInCell.Centre, Format(MyMember.CompositeSection.z0(I) * kLengthUnits(2), "0.0"))
 
                         'Saut de page
-                        If nbLignes > 52 AndAlso I < MyMember.CompositeSection.nbLayers - 1 Then
+                        If nbLignes > MAXLIGNEPPAG AndAlso I < MyMember.CompositeSection.nbLayers - 1 Then
                             ' When the page passes 52 lines and rows remain, the table is closed,
                             ' a page is broken, and the legend and header are repeated. The I <
                             ' nbLayers - 1 test keeps an empty continuation table from opening
@@ -433,7 +433,7 @@ Partial Module Mod_CalculationSheet
                             SautePage()
                             ' The check is repeated on the new page in the same way as before the
                             ' first table.
-                            If nbLignes + 4 > 52 Then
+                            If nbLignes + 4 > MAXLIGNEPPAG Then
                                 SautePage()
                             End If
                             ' Continuation legends pass True to AddLegendeTableau, while the first
@@ -467,7 +467,7 @@ Partial Module Mod_CalculationSheet
                     SauteLigne()
 
                     'Y
-                    If nbLignes + 4 > 52 Then
+                    If nbLignes + 4 > MAXLIGNEPPAG Then
                         ' The y table gets its own fit check, because the z table may have left
                         ' the page nearly full.
                         SautePage()
@@ -489,12 +489,12 @@ Partial Module Mod_CalculationSheet
                         AddCellule(m_LargeursTableau(2), 15, PositionTexteInCell.Centre, Format(MyMember.CompositeSection.y0(I) * kLengthUnits(2), "0.0"))
 
                         'Saut de page
-                        If nbLignes > 52 AndAlso I < MyMember.CompositeSection.nbBars - 1 Then
+                        If nbLignes > MAXLIGNEPPAG AndAlso I < MyMember.CompositeSection.nbBars - 1 Then
                             ' The same overflow rule as the z table applies. Here the continuation
                             ' legend passes True.
                             FinTableau()
                             SautePage()
-                            If nbLignes + 4 > 52 Then
+                            If nbLignes + 4 > MAXLIGNEPPAG Then
                                 SautePage()
                             End If
                             AddLegendeTableau(50, Dico("YI") + ".", True)

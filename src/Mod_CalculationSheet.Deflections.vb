@@ -36,7 +36,7 @@ Partial Module Mod_CalculationSheet
 
             ' Breaks the page first when the header plus a few rows would go past the 52-line
             ' limit.
-            If nbLignes + 4 > 52 Then
+            If nbLignes + 4 > MAXLIGNEPPAG Then
                 SautePage()
             End If
 
@@ -74,7 +74,7 @@ Partial Module Mod_CalculationSheet
                 AddCellule(tabLarg(2), 15, PositionTexteInCell.Centre, GetStringInUnit(xWmax, Enum_TypeOfVariable.Length, False))
                 ' The page breaks only when another row is still to come, so a new page never
                 ' holds just a header. The header is written again on the new page.
-                If nbLignes > 52 AndAlso ic < MyMember.LoadCases.Count - 1 Then
+                If nbLignes > MAXLIGNEPPAG AndAlso ic < MyMember.LoadCases.Count - 1 Then
                     FinTableau()
                     SautePage()
                     AddLigneNDC("\TABLEAU " & Format(50 - CInt(largeur / 2), "00"))
@@ -92,7 +92,7 @@ Partial Module Mod_CalculationSheet
         ' table used Iyy.
         If MyMember.BendingAxis <> Enum_BendingAxis.yy Then
 
-            If nbLignes + 4 > 52 Then
+            If nbLignes + 4 > MAXLIGNEPPAG Then
                 SautePage()
             End If
 
@@ -156,7 +156,7 @@ Partial Module Mod_CalculationSheet
                 AddCellule(tabLarg(1), 15, PositionTexteInCell.Centre, Format(wMax * 1000.0, "0.00"))
                 AddCellule(tabLarg(2), 15, PositionTexteInCell.Centre, GetStringInUnit(xWmax, Enum_TypeOfVariable.Length, False))
                 ' Uses the same page-break rule as the first table and repeats the y-axis header.
-                If nbLignes > 52 AndAlso ic < MyMember.LoadCases.Count - 1 Then
+                If nbLignes > MAXLIGNEPPAG AndAlso ic < MyMember.LoadCases.Count - 1 Then
                     FinTableau()
                     SautePage()
                     AddLigneNDC("\TABLEAU " & Format(50 - CInt(largeur / 2), "00"))

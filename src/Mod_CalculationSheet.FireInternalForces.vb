@@ -251,7 +251,7 @@ Partial Module Mod_CalculationSheet
 
                                 ' Breaks the page when fewer than four lines remain before the
                                 ' 52-line limit, so a header is not left alone at the bottom.
-                                If nbLignes + 4 > 52 Then SautePage()
+                                If nbLignes + 4 > MAXLIGNEPPAG Then SautePage()
 
                                 ' Single-axis table: five columns of 12 each, V_Width = 60.
                                 If MyMember.BendingAxis <> Enum_BendingAxis.BiAxial Then
@@ -295,7 +295,7 @@ Partial Module Mod_CalculationSheet
                                         ' remain, the table is closed, a new page is started and
                                         ' the header is repeated. After the last row no break is
                                         ' forced here.
-                                        If nbLignes > 52 AndAlso e < MyLoadCase.xSections.Count - 1 Then
+                                        If nbLignes > MAXLIGNEPPAG AndAlso e < MyLoadCase.xSections.Count - 1 Then
                                             FinTableau()
                                             SautePage()
                                             AddLigneNDC("\TABLEAU " & Format(50 - CInt(V_Width / 2), "00"))
@@ -357,7 +357,7 @@ Partial Module Mod_CalculationSheet
 
                                         ' Same mid-table page-break rule as the single-axis table,
                                         ' with the eight-column header repeated.
-                                        If nbLignes > 52 AndAlso e < MyLoadCase.xSections.Count - 1 Then
+                                        If nbLignes > MAXLIGNEPPAG AndAlso e < MyLoadCase.xSections.Count - 1 Then
                                             FinTableau()
                                             SautePage()
                                             AddLigneNDC("\TABLEAU " & Format(50 - CInt(V_Width / 2), "00"))

@@ -258,7 +258,7 @@ Partial Module Mod_CalculationSheet
                             ' Starts a new page if the header and a few rows would not fit. For
                             ' example, at nbLignes = 49, 49 + 4 = 53 > 52, so the page breaks
                             ' first.
-                            If nbLignes + 4 > 52 Then SautePage()
+                            If nbLignes + 4 > MAXLIGNEPPAG Then SautePage()
 
                             ' Uniaxial members get a five-column table, and biaxial members an
                             ' eight-column table that adds the second-axis shears and moment.
@@ -322,7 +322,7 @@ Partial Module Mod_CalculationSheet
                                     ' closed, a page is started, and the table is reopened with
                                     ' the same offset and a repeated header. After the last row no
                                     ' break is made, and FinTableau below closes the table.
-                                    If nbLignes > 52 Then
+                                    If nbLignes > MAXLIGNEPPAG Then
                                         If i < ELSsol.xSections.Count - 1 Then
                                             FinTableau()
                                             SautePage()
@@ -413,7 +413,7 @@ Partial Module Mod_CalculationSheet
 
                                     ' Same continuation rule as the uniaxial table, repeating the
                                     ' eight-column header on each new page.
-                                    If nbLignes > 52 Then
+                                    If nbLignes > MAXLIGNEPPAG Then
                                         If i < ELSsol.xSections.Count - 1 Then
                                             FinTableau()
                                             SautePage()

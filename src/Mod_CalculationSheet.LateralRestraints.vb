@@ -34,7 +34,7 @@ Partial Module Mod_CalculationSheet
             Next
             ' Starts a new page first unless there is room for 4 more lines within the 52-line
             ' limit.
-            If nbLignes + 4 > 52 Then SautePage()
+            If nbLignes + 4 > MAXLIGNEPPAG Then SautePage()
             ' Centers the table: 50 - CInt(80 / 2) = 10, which is written as "\TABLEAU 10".
             AddLigneNDC("\TABLEAU " & Format(50 - CInt(largeur / 2), "00"))
 
@@ -67,7 +67,7 @@ Partial Module Mod_CalculationSheet
                 ' Skipping this on the last row means a full page never adds a continuation page
                 ' that holds only a header; otherwise the table is closed and reopened with its
                 ' header repeated.
-                If nbLignes > 52 AndAlso j < MyMember.LateralRestraints.xSections.Count - 1 Then
+                If nbLignes > MAXLIGNEPPAG AndAlso j < MyMember.LateralRestraints.xSections.Count - 1 Then
                     FinTableau()
                     SautePage()
                     AddLigneNDC("\TABLEAU " & Format(50 - CInt(largeur / 2), "00"))

@@ -199,7 +199,7 @@ Partial Module Mod_CalculationSheet
                     If MyMember.LoadCases(i).ConcentratedLoads.Count > 0 Then
                         ' Keeps a table from starting at the page foot. For example, with nbLignes
                         ' at 49, 49 + 4 = 53 > 52, so the table starts on a new page.
-                        If nbLignes + 4 > 52 Then
+                        If nbLignes + 4 > MAXLIGNEPPAG Then
                             SautePage()
                         End If
 
@@ -236,7 +236,7 @@ Partial Module Mod_CalculationSheet
                             ' After each row, an overfull page closes the table and reopens it on
                             ' the next page with the header repeated. The break is skipped after
                             ' the last row, so a new page never gets an empty table.
-                            If nbLignes > 52 Then
+                            If nbLignes > MAXLIGNEPPAG Then
                                 If j < MyMember.LoadCases(i).ConcentratedLoads.Count - 1 Then
                                     FinTableau()
                                     SautePage()
@@ -258,7 +258,7 @@ Partial Module Mod_CalculationSheet
                         ' For biaxial members, the zz-list point loads get their own three-column
                         ' table without a position column. It uses largeurF, so the offset is 50 -
                         ' CInt(22.5) = 50 - 22 = 28, because CInt rounds halves to even.
-                        If nbLignes + 4 > 52 Then
+                        If nbLignes + 4 > MAXLIGNEPPAG Then
                             SautePage()
                         End If
 
@@ -276,7 +276,7 @@ Partial Module Mod_CalculationSheet
 
                             ' Same split rule as the main table. It uses the zz-list count, so the
                             ' break is skipped after that list's last row.
-                            If nbLignes > 52 Then
+                            If nbLignes > MAXLIGNEPPAG Then
                                 If j < MyMember.LoadCases(i).ConcentratedLoads_zz.Count - 1 Then
                                     FinTableau()
                                     SautePage()
@@ -300,7 +300,7 @@ Partial Module Mod_CalculationSheet
                     ' Members bending about zz only. For them the outer test means the main list
                     ' is non-empty. Its loads are shown in a three-column table without a position
                     ' column.
-                    If nbLignes + 4 > 52 Then
+                    If nbLignes + 4 > MAXLIGNEPPAG Then
                         SautePage()
                     End If
 
@@ -318,7 +318,7 @@ Partial Module Mod_CalculationSheet
 
                         ' Same page-split rule, with the three-column header repeated after the
                         ' break.
-                        If nbLignes > 52 Then
+                        If nbLignes > MAXLIGNEPPAG Then
                             If j < MyMember.LoadCases(i).ConcentratedLoads.Count - 1 Then
                                 FinTableau()
                                 SautePage()
@@ -352,7 +352,7 @@ Partial Module Mod_CalculationSheet
                         ' Main-list distributed loads for yy or biaxial bending. There are six
                         ' columns: start and end position, start and end intensity, and
                         ' application point.
-                        If nbLignes + 4 > 52 Then
+                        If nbLignes + 4 > MAXLIGNEPPAG Then
                             SautePage()
                         End If
 
@@ -389,7 +389,7 @@ Partial Module Mod_CalculationSheet
 
                             ' Splits the table across pages as above, repeating the six-column
                             ' header. Rows are never dropped, only moved to the next page.
-                            If nbLignes > 52 Then
+                            If nbLignes > MAXLIGNEPPAG Then
                                 If j < MyMember.LoadCases(i).DistributedLoads.Count - 1 Then
                                     FinTableau()
                                     SautePage()
@@ -411,7 +411,7 @@ Partial Module Mod_CalculationSheet
                     'selon zz
                     If MyMember.BendingAxis = Enum_BendingAxis.BiAxial AndAlso MyMember.LoadCases(i).DistributedLoads_zz.Count > 0 Then
                         ' Page-start check for the biaxial zz distributed table.
-                        If nbLignes + 4 > 52 Then
+                        If nbLignes + 4 > MAXLIGNEPPAG Then
                             SautePage()
                         End If
 
@@ -436,7 +436,7 @@ Partial Module Mod_CalculationSheet
 
                             ' Break test uses the zz-list count, so the header is never repeated
                             ' after that list's last row.
-                            If nbLignes > 52 Then
+                            If nbLignes > MAXLIGNEPPAG Then
                                 If j < MyMember.LoadCases(i).DistributedLoads_zz.Count - 1 Then
                                     FinTableau()
                                     SautePage()
@@ -459,7 +459,7 @@ Partial Module Mod_CalculationSheet
                 Else
                     ' Members bending about zz only. Their main-list distributed loads appear in
                     ' five columns, with intensity headers that carry no axis subscript.
-                    If nbLignes + 4 > 52 Then
+                    If nbLignes + 4 > MAXLIGNEPPAG Then
                         SautePage()
                     End If
 
@@ -480,7 +480,7 @@ Partial Module Mod_CalculationSheet
                         AddCellule(lDL(4), 15, Mod_CalculationSheet.PositionTexteInCell.Centre, GetStringInUnit(MyMember.LoadCases(i).DistributedLoads(j).q2, Enum_TypeOfVariable.LineForce, False))
 
                         ' Same split rule, with the five-column header repeated on the new page.
-                        If nbLignes > 52 Then
+                        If nbLignes > MAXLIGNEPPAG Then
                             If j < MyMember.LoadCases(i).DistributedLoads.Count - 1 Then
                                 FinTableau()
                                 SautePage()

@@ -183,7 +183,7 @@ Partial Module Mod_CalculationSheet
             AddTitre(3, MyLibelles("ULS"))
             ' Checks for room before the table starts. At nbLignes 49, 49 + 4 = 53 > 52, so the
             ' page breaks first. At 48 the sum is 52 and the table starts on the current page.
-            If nbLignes + 4 > 52 Then
+            If nbLignes + 4 > MAXLIGNEPPAG Then
                 SautePage()
             End If
             ' The offset centres the table. With a total of 88: 50 - CInt(88 / 2) = 6, formatted
@@ -264,7 +264,7 @@ Partial Module Mod_CalculationSheet
                 ' Once nbLignes passes 52, the table is closed, a page break is inserted, and the
                 ' table is reopened with the same offset and header. The i test skips this after
                 ' the last row, which would otherwise leave an empty continued table.
-                If nbLignes > 52 AndAlso i < MyMember.CombinaisonsELU.Count - 1 Then
+                If nbLignes > MAXLIGNEPPAG AndAlso i < MyMember.CombinaisonsELU.Count - 1 Then
                     FinTableau()
                     SautePage()
                     AddLigneNDC("\TABLEAU " & Format(50 - CInt(largeurtotaleTableau / 2), "00"))
@@ -286,7 +286,7 @@ Partial Module Mod_CalculationSheet
         If MyMember.CombinaisonsELS.Count > 0 AndAlso MyMember.ElementType = Enum_ElementTypes.Steel AndAlso MyMember.NDCperso.lParam_Combinations_SLS Then
 
             AddTitre(3, MyLibelles("SLS"))
-            If nbLignes + 4 > 52 Then
+            If nbLignes + 4 > MAXLIGNEPPAG Then
                 SautePage()
             End If
             AddLigneNDC("\TABLEAU " & Format(50 - CInt(largeurtotaleTableau / 2), "00"))
@@ -347,7 +347,7 @@ Partial Module Mod_CalculationSheet
 
                 ' Same page-break rule as the ULS table: a break after more than 52 lines, but
                 ' never after the last row.
-                If nbLignes > 52 AndAlso i < MyMember.CombinaisonsELS.Count - 1 Then
+                If nbLignes > MAXLIGNEPPAG AndAlso i < MyMember.CombinaisonsELS.Count - 1 Then
                     FinTableau()
                     SautePage()
                     AddLigneNDC("\TABLEAU " & Format(50 - CInt(largeurtotaleTableau / 2), "00"))
@@ -371,7 +371,7 @@ Partial Module Mod_CalculationSheet
 
             AddTitre(3, MyLibelles("FLS"))
 
-            If nbLignes + 4 > 52 Then
+            If nbLignes + 4 > MAXLIGNEPPAG Then
                 SautePage()
             End If
             AddLigneNDC("\TABLEAU " & Format(50 - CInt(largeurtotaleTableau / 2), "00"))
@@ -434,7 +434,7 @@ Partial Module Mod_CalculationSheet
 
                 ' Same continuation rule: close the table, break the page, reopen with the header,
                 ' but only while rows remain.
-                If nbLignes > 52 AndAlso i < MyMember.CombinaisonsELF.Count - 1 Then
+                If nbLignes > MAXLIGNEPPAG AndAlso i < MyMember.CombinaisonsELF.Count - 1 Then
                     FinTableau()
                     SautePage()
                     AddLigneNDC("\TABLEAU " & Format(50 - CInt(largeurtotaleTableau / 2), "00"))

@@ -75,7 +75,7 @@ Partial Module Mod_CalculationSheet
 
         ' Breaks the page first if the image would not fit, e.g. 45 lines used plus a 10-line
         ' image gives 55 > 52, so the image starts a new page and the count then becomes 10.
-        If nbLignes + MynbLignes > 52 Then Call SautePage()
+        If nbLignes + MynbLignes > MAXLIGNEPPAG Then Call SautePage()
         PositionType = " 0 " + CStr(pLargeur) + " " + CStr(MynbLignes) + " "
         If lCadre = True Then
             myString = "CADRE"
@@ -135,7 +135,7 @@ Partial Module Mod_CalculationSheet
         ' for level 3. The page break is tested after adding this cost, so the heading always
         ' starts the new page rather than ending the old one.
         nbLignes = nbLignes + 1.6 + CSng(1 / (Niveau))
-        If nbLignes > 52 Then Call SautePage()
+        If nbLignes > MAXLIGNEPPAG Then Call SautePage()
         ' IndTitre holds one counter per level at index Niveau-1. The loop then zeroes the deeper
         ' counters: level 1 clears indexes 1 and 2, level 2 clears index 2, and level 3 clears
         ' none. A new chapter therefore restarts its sub-numbering.
@@ -153,7 +153,7 @@ Partial Module Mod_CalculationSheet
         ' Counting before the test means the line that crosses 52 is the one moved to the next
         ' page.
         nbLignes = nbLignes + 1
-        If nbLignes > 52 Then Call SautePage()
+        If nbLignes > MAXLIGNEPPAG Then Call SautePage()
         MyNote.AddLigneInRapport(Ligne)
 
     End Sub

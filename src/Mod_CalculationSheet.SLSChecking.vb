@@ -462,7 +462,7 @@ Partial Module Mod_CalculationSheet
                                             ' Starts a new page when the header rows would not fit
                                             ' under 52 lines. For example, at nbLignes 49 the sum
                                             ' 49 + 4 = 53 forces a break first.
-                                            If nbLignes + 4 > 52 Then SautePage()
+                                            If nbLignes + 4 > MAXLIGNEPPAG Then SautePage()
 
                                             ' The indent centres 88 columns in 100: 50 - CInt(44)
                                             ' = 6, written as "\TABLEAU 06".
@@ -573,7 +573,7 @@ Partial Module Mod_CalculationSheet
 
                                                     'Paginer si le nombre maximum de lignes est dépassé
                                                     '========================================================
-                                                    If nbLignes > 52 AndAlso nbLignesEcrites < NbCombELS_Flèche Then
+                                                    If nbLignes > MAXLIGNEPPAG AndAlso nbLignesEcrites < NbCombELS_Flèche Then
                                                         ' Past 52 lines the table is closed, a page is
                                                         ' started and both header rows are repeated, so
                                                         ' every page of the table has its own headings.
@@ -618,7 +618,7 @@ Partial Module Mod_CalculationSheet
                                         If MyMember.BendingAxis <> Enum_BendingAxis.yy Then
                                             ' Same page-fit test as for the z table, so the two
                                             ' tables may land on different pages.
-                                            If nbLignes + 4 > 52 Then SautePage()
+                                            If nbLignes + 4 > MAXLIGNEPPAG Then SautePage()
 
                                             AddLigneNDC("\TABLEAU " & Format(50 - CInt(LgTot / 2), "00"))
 
@@ -709,7 +709,7 @@ Partial Module Mod_CalculationSheet
 
                                                     'Paginer si le nombre maximum de lignes est dépassé
                                                     '========================================================
-                                                    If nbLignes > 52 AndAlso nbLignesEcrites < NbCombELS_Flèche Then
+                                                    If nbLignes > MAXLIGNEPPAG AndAlso nbLignesEcrites < NbCombELS_Flèche Then
                                                         FinTableau()
                                                         SautePage()
 
@@ -1055,7 +1055,7 @@ Partial Module Mod_CalculationSheet
                                                 End If
                                                 ' A page break happens only when more rows follow,
                                                 ' and only the single header row is repeated.
-                                                If nbLignes > 52 And I < MyMember.LoadCases.Count - 1 Then
+                                                If nbLignes > MAXLIGNEPPAG And I < MyMember.LoadCases.Count - 1 Then
                                                     FinTableau()
                                                     SautePage()
                                                     AddLigneNDC("\TABLEAU " & (50 - CInt(LgTot / 2)))
@@ -1104,7 +1104,7 @@ Partial Module Mod_CalculationSheet
                                                     AddCellule(Largeur(2), 15, PositionTexteInCell.Centre, "-")
                                                     AddCellule(Largeur(3), 15, PositionTexteInCell.Centre, "-")
                                                 End If
-                                                If nbLignes > 52 And I < MyMember.LoadCases.Count - 1 Then
+                                                If nbLignes > MAXLIGNEPPAG And I < MyMember.LoadCases.Count - 1 Then
                                                     FinTableau()
                                                     SautePage()
                                                     AddLigneNDC("\TABLEAU " & (50 - CInt(LgTot / 2)))
@@ -1153,7 +1153,7 @@ Partial Module Mod_CalculationSheet
                                                     AddCellule(Largeur(2), 15, PositionTexteInCell.Centre, "-")
                                                     AddCellule(Largeur(3), 15, PositionTexteInCell.Centre, "-")
                                                 End If
-                                                If nbLignes > 52 And I < MyMember.LoadCases.Count - 1 Then
+                                                If nbLignes > MAXLIGNEPPAG And I < MyMember.LoadCases.Count - 1 Then
                                                     FinTableau()
                                                     SautePage()
                                                     AddLigneNDC("\TABLEAU " & (50 - CInt(LgTot / 2)))
