@@ -26,7 +26,7 @@ Module Mod_Analyse2D
 
       'DONNEES ALGORITHME DE CALCUL
       'CONSTANTES ELASTIQUES DU MATERIAU CONSTITUTIF
-      .MAT.E = 210000000.0#
+      .MAT.E = EYOUNG
       '***************************************************
       .MAT.ALPHAT = 0.0#
       '***************************************************

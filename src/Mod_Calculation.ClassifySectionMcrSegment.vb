@@ -209,8 +209,8 @@ Partial Module Mod_Calculation
         End If
         ' 2.1E+8 is the steel modulus E in kN/m², the same unit as the 235000 used for epsilon.
         ' Requires L > 0, so indx1 and indx2 must be at different positions.
-        Mcr = C1 * PI ^ 2 * 2.1E+8 * MySection.Izz / L ^ 2 *
-              (Sqrt(MySection.Iw / MySection.Izz + L ^ 2 * GSHEAR * MySection.It / (PI ^ 2 * 2.1E+8 * MySection.Izz) _
+        Mcr = C1 * PI ^ 2 * EYOUNG * MySection.Izz / L ^ 2 *
+              (Sqrt(MySection.Iw / MySection.Izz + L ^ 2 * GSHEAR * MySection.It / (PI ^ 2 * EYOUNG * MySection.Izz) _
                     + (C2 * zg) ^ 2) -
                C2 * zg)
 

@@ -372,9 +372,9 @@ Imports Microsoft.VisualBasic.FileIO
                 LCase.SectionsDefinition(MyMember) 'définition des sections
                 LCase.InternalForces(MyMember)     'définition des efforts internes
                 If MyMember.BendingAxis = Enum_BendingAxis.yy Then
-                    LCase.Deflections(MyMember, MySection.Iyy() * 210000000)
+                    LCase.Deflections(MyMember, MySection.Iyy() * EYOUNG)
                 Else
-                    LCase.Deflections(MyMember, MySection.Izz() * 210000000)
+                    LCase.Deflections(MyMember, MySection.Izz() * EYOUNG)
                 End If
                 i_K += 1
                 ' Ratios start at -1, so a section or segment that is never evaluated passes every

@@ -387,7 +387,7 @@ Partial Module Mod_Calculation
             ' times the inertia of the bending axis, so fire softening enlarges them. The class 4
             ' Cm formulas later read these deflections through Wmax, Wmin and w.
             If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
-                MyLoadCase.Deflections(MyMember, FactorReductionKE * 210000000.0 * MySection.Iyy())
+                MyLoadCase.Deflections(MyMember, FactorReductionKE * EYOUNG * MySection.Iyy())
                 ' For biaxial bending with discrete restraints kept, a 2D elastic analysis
                 ' supplies the zz forces. Otherwise the member is switched to SimplySupported for
                 ' the two zz calls and restored straight after, so all later code sees its real
@@ -398,13 +398,13 @@ Partial Module Mod_Calculation
                     SupportSaved = MyMember.TypeOfSupport
                     MyMember.TypeOfSupport = Enum_TypeOfSupport.SimplySupported
                     MyLoadCase.InternalForces_zz(MyMember)
-                    MyLoadCase.Deflections_zz(MyMember, FactorReductionKE * 210000000.0 * MySection.Izz())
+                    MyLoadCase.Deflections_zz(MyMember, FactorReductionKE * EYOUNG * MySection.Izz())
                     MyMember.TypeOfSupport = SupportSaved
                 End If
             ElseIf MyMember.BendingAxis <> Enum_BendingAxis.zz Then
-                MyLoadCase.Deflections(MyMember, FactorReductionKE * 210000000.0 * MySection.Iyy())
+                MyLoadCase.Deflections(MyMember, FactorReductionKE * EYOUNG * MySection.Iyy())
             Else
-                MyLoadCase.Deflections(MyMember, FactorReductionKE * 210000000.0 * MySection.Izz())
+                MyLoadCase.Deflections(MyMember, FactorReductionKE * EYOUNG * MySection.Izz())
             End If
 
             ' Every ratio array gets one slot per analysis section. The segment ratios use only

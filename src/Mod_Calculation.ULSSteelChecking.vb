@@ -410,9 +410,9 @@ Partial Module Mod_Calculation
                     MyCombinations.SectionsDefinition(MyMember)
                     MyCombinations.InternalForces(MyMember)
                     If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
-                        MyCombinations.Deflections(MyMember, 210000000.0 * MySection.Iyy())
+                        MyCombinations.Deflections(MyMember, EYOUNG * MySection.Iyy())
                     Else
-                        MyCombinations.Deflections(MyMember, 210000000.0 * MySection.Izz())
+                        MyCombinations.Deflections(MyMember, EYOUNG * MySection.Izz())
                     End If
                     ' A bi-axial member takes its z-z forces as the calculation sheet does: the
                     ' continuous beam over the intermediate restraints, otherwise the member
@@ -424,7 +424,7 @@ Partial Module Mod_Calculation
                             SupportSaved = MyMember.TypeOfSupport
                             MyMember.TypeOfSupport = Enum_TypeOfSupport.SimplySupported
                             MyCombinations.InternalForces_zz(MyMember)
-                            MyCombinations.Deflections_zz(MyMember, 210000000.0 * MySection.Izz())
+                            MyCombinations.Deflections_zz(MyMember, EYOUNG * MySection.Izz())
                             MyMember.TypeOfSupport = SupportSaved
                         End If
                     End If

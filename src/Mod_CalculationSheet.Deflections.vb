@@ -55,7 +55,7 @@ Partial Module Mod_CalculationSheet
                 ' SectionsDefinition is called before Deflections, which fills the Wmax, Wmin,
                 ' xWmax and xWmin values read just below.
                 MyMember.LoadCases(ic).SectionsDefinition(MyMember)
-                MyMember.LoadCases(ic).Deflections(MyMember, 210000000.0 * MySection.Iyy)
+                MyMember.LoadCases(ic).Deflections(MyMember, EYOUNG * MySection.Iyy)
 
                 ' Keeps whichever extreme is larger in absolute value, and a tie goes to Wmax. For
                 ' example, Wmax = 0.004 and Wmin = -0.006 give wMax = 0.006 with xWmin, which is
@@ -126,7 +126,7 @@ Partial Module Mod_CalculationSheet
                         ' still sees the member's own support.
                         Dim initialSupport As Enum_TypeOfSupport = MyMember.TypeOfSupport
                         MyMember.TypeOfSupport = Enum_TypeOfSupport.SimplySupported
-                        MyMember.LoadCases(ic).Deflections_zz(MyMember, 210000000.0 * MySection.Izz)
+                        MyMember.LoadCases(ic).Deflections_zz(MyMember, EYOUNG * MySection.Izz)
                         MyMember.TypeOfSupport = initialSupport
 
                     End If
@@ -139,7 +139,7 @@ Partial Module Mod_CalculationSheet
                         xWmax = MyMember.LoadCases(ic).xWmin_zz
                     End If
                 Else
-                    MyMember.LoadCases(ic).Deflections(MyMember, 210000000.0 * MySection.Izz)
+                    MyMember.LoadCases(ic).Deflections(MyMember, EYOUNG * MySection.Izz)
 
                     If Math.Abs(MyMember.LoadCases(ic).Wmax) >= Math.Abs(MyMember.LoadCases(ic).Wmin) Then
                         wMax = Math.Abs(MyMember.LoadCases(ic).Wmax)

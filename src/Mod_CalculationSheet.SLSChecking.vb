@@ -131,7 +131,7 @@ Partial Module Mod_CalculationSheet
                                         ' section's second moment of area. The same constant is
                                         ' used for every deflection and vibration computation in
                                         ' this routine.
-                                        CDefl.Deflections(MyMember, 2.1E8 * MySection.Iyy)
+                                        CDefl.Deflections(MyMember, EYOUNG * MySection.Iyy)
 
                                         ' Only BiAxial members get a second, z-z deflection. It is
                                         ' computed from the y-y internal forces, as the existing
@@ -154,7 +154,7 @@ Partial Module Mod_CalculationSheet
                                                 ' and reports that follow see the member's own
                                                 ' support type.
                                                 MyMember.TypeOfSupport = Enum_TypeOfSupport.SimplySupported
-                                                CDefl.Deflections_zz(MyMember, 2.1E8 * MySection.Izz)
+                                                CDefl.Deflections_zz(MyMember, EYOUNG * MySection.Izz)
                                                 MyMember.TypeOfSupport = inTof
                                             End If
                                         End If
@@ -163,7 +163,7 @@ Partial Module Mod_CalculationSheet
                                         ' Members bent about zz use Izz and produce only the
                                         ' single set of Wmax/Wmin results, which are stored in the
                                         ' zz arrays below.
-                                        CDefl.Deflections(MyMember, 2.1E8 * MySection.Izz)
+                                        CDefl.Deflections(MyMember, EYOUNG * MySection.Izz)
                                     End If
 
 
@@ -238,7 +238,7 @@ Partial Module Mod_CalculationSheet
                                     If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
                                         ' The stiffness choice and the BiAxial z-z handling mirror
                                         ' the first pass, including the temporary simple support.
-                                        CDefl.Deflections(MyMember, 2.1E8 * MySection.Iyy)
+                                        CDefl.Deflections(MyMember, EYOUNG * MySection.Iyy)
 
                                         If MyMember.BendingAxis = Enum_BendingAxis.BiAxial Then
                                             'les flèches suivant z-z sont calculées à partir des efforts internes suivant y-y (pas d'efforts induits)
@@ -249,13 +249,13 @@ Partial Module Mod_CalculationSheet
                                                 '==============================================================================
                                                 Dim inTof As Enum_TypeOfSupport = MyMember.TypeOfSupport
                                                 MyMember.TypeOfSupport = Enum_TypeOfSupport.SimplySupported
-                                                CDefl.Deflections_zz(MyMember, 2.1E8 * MySection.Izz)
+                                                CDefl.Deflections_zz(MyMember, EYOUNG * MySection.Izz)
                                                 MyMember.TypeOfSupport = inTof
                                             End If
                                         End If
 
                                     Else
-                                        CDefl.Deflections(MyMember, 2.1E8 * MySection.Izz)
+                                        CDefl.Deflections(MyMember, EYOUNG * MySection.Izz)
                                     End If
 
                                     ' Peak and running-maximum selection as in the first pass,
@@ -798,10 +798,10 @@ Partial Module Mod_CalculationSheet
                                         ' unless the member is bent about zz, using the same 2.1E8
                                         ' constant.
                                         If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
-                                            EIy = 2.1E+08 * MySection.Iyy
+                                            EIy = EYOUNG * MySection.Iyy
                                             KW2.Deflections(MyMember, EIy)
                                         Else
-                                            EIy = 2.1E+08 * MySection.Izz
+                                            EIy = EYOUNG * MySection.Izz
                                             KW2.Deflections(MyMember, EIy)
                                         End If
 
@@ -888,10 +888,10 @@ Partial Module Mod_CalculationSheet
                                     KW2.InternalForces(MyMember)
 
                                     If MyMember.BendingAxis <> Enum_BendingAxis.zz Then
-                                        EIy = 2.1E+08 * MySection.Iyy
+                                        EIy = EYOUNG * MySection.Iyy
                                         KW2.Deflections(MyMember, EIy)
                                     Else
-                                        EIy = 2.1E+08 * MySection.Izz
+                                        EIy = EYOUNG * MySection.Izz
                                         KW2.Deflections(MyMember, EIy)
                                     End If
                                     W_Somme(0) = Math.Max(Math.Abs(KW2.Wmax), Math.Abs(KW2.Wmin))
