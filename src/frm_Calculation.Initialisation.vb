@@ -439,7 +439,7 @@ Partial Public Class frm_Calculation
         ' image at Y = 500 and the grid at Y = 100, (500 - 100 - 18) / 21 = 18.19, which floors to
         ' 18 rows. With 22 rows that gives 18 * 21 + 3 = 381 px. With fewer rows, the grid shrinks
         ' to fit them.
-        grid_Properties.Height = CInt(Math.Min(Math.Floor((img_Profile.Location.Y - grid_Properties.Location.Y - 18) / 21), grid_Properties.RowCount) * 21 + 3)
+        grid_Properties.Height = CInt(Math.Min(Math.Floor((img_Profile.Location.Y - grid_Properties.Location.Y - 18) / ROWHEIGHT), grid_Properties.RowCount) * ROWHEIGHT + 3)
         img_Profile.Invalidate()
 
 

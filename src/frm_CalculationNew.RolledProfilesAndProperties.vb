@@ -358,7 +358,7 @@ Partial Public Class frm_CalculationNew
         grid_Properties.ClearSelection()
 
         ' on redimensionne la taille de la grille
-        grid_Properties.Height = CInt(Math.Min(Math.Floor((img_Profile.Location.Y - grid_Properties.Location.Y - 11) / 21), grid_Properties.RowCount) * 21 + 3)
+        grid_Properties.Height = CInt(Math.Min(Math.Floor((img_Profile.Location.Y - grid_Properties.Location.Y - 11) / ROWHEIGHT), grid_Properties.RowCount) * ROWHEIGHT + 3)
 
         img_Profile.Invalidate()
 

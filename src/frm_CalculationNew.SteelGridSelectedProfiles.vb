@@ -266,7 +266,7 @@ Partial Public Class frm_CalculationNew
         ' Shows as many 21-pixel rows as fit above btn_CalculationSheet with a 6-pixel gap, but no
         ' more than RowCount. Example: header 23 and 200 pixels to the button give (200-6-23)/21 =
         ' 8 rows at most. With 5 rows the height is 23+5*21+2 = 130.
-        grid_SelectedProfiles.Height = grid_SelectedProfiles.ColumnHeadersHeight + Math.Min(Math.Floor((btn_CalculationSheet.Location.Y - grid_SelectedProfiles.Location.Y - 6 - grid_SelectedProfiles.ColumnHeadersHeight) / 21), grid_SelectedProfiles.RowCount) * 21 + 2
+        grid_SelectedProfiles.Height = grid_SelectedProfiles.ColumnHeadersHeight + Math.Min(Math.Floor((btn_CalculationSheet.Location.Y - grid_SelectedProfiles.Location.Y - 6 - grid_SelectedProfiles.ColumnHeadersHeight) / ROWHEIGHT), grid_SelectedProfiles.RowCount) * ROWHEIGHT + 2
         grid_SelectedProfiles.Enabled = grid_SelectedProfiles.Rows.Count > 0
     End Sub
     ''' <summary>

@@ -178,7 +178,7 @@ Partial Public Class frm_Composite_Profile
         ' more rows than exist; 3 px is added for the border. For example, with the image top 300
         ' px below the grid top, (300 - 18) / 21 = 13.4, so 13 rows are shown and the height is 13
         ' * 21 + 3 = 276.
-        grid_Properties.Height = Math.Min(Math.Floor(((img_Profile.Location.Y - grid_Properties.Location.Y - 18) / 21)), grid_Properties.RowCount) * 21 + 3
+        grid_Properties.Height = Math.Min(Math.Floor(((img_Profile.Location.Y - grid_Properties.Location.Y - 18) / ROWHEIGHT)), grid_Properties.RowCount) * ROWHEIGHT + 3
 
         img_Profile.Invalidate()
 

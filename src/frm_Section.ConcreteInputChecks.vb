@@ -196,7 +196,7 @@ Partial Public Class frm_Section
         ' the header and an 11 px margin. Example: button Y 300, grid Y 100, header 23 gives
         ' Floor(166 / 21) = 7 rows, so 10 rows give 7 * 21 + 23 + 2 = 172 px, and 3 rows give 88
         ' px.
-        grid_LayersPosition.Height = Min(grid_LayersPosition.RowCount, Floor((btn_UniformiseLayers.Location.Y - grid_LayersPosition.Location.Y - grid_LayersPosition.ColumnHeadersHeight - 11) / 21)) * 21 + grid_LayersPosition.ColumnHeadersHeight + 2
+        grid_LayersPosition.Height = Min(grid_LayersPosition.RowCount, Floor((btn_UniformiseLayers.Location.Y - grid_LayersPosition.Location.Y - grid_LayersPosition.ColumnHeadersHeight - 11) / HLINEGRID)) * HLINEGRID + grid_LayersPosition.ColumnHeadersHeight + 2
         ' Uniformising needs more than one row and more than 3 layers.
         btn_UniformiseLayers.Enabled = (grid_LayersPosition.RowCount > 1) AndAlso (MyCompositeSection.nbLayers > 3)
     End Sub
@@ -209,7 +209,7 @@ Partial Public Class frm_Section
         If lBuild Then Exit Sub
 
         ' Same sizing rule as the layers grid. Uniformising needs more than 3 bars.
-        grid_BarsPosition.Height = Min(grid_BarsPosition.RowCount, Floor((btn_UniformiseBars.Location.Y - grid_BarsPosition.Location.Y - grid_BarsPosition.ColumnHeadersHeight - 11) / 21)) * 21 + grid_BarsPosition.ColumnHeadersHeight + 2
+        grid_BarsPosition.Height = Min(grid_BarsPosition.RowCount, Floor((btn_UniformiseBars.Location.Y - grid_BarsPosition.Location.Y - grid_BarsPosition.ColumnHeadersHeight - 11) / HLINEGRID)) * HLINEGRID + grid_BarsPosition.ColumnHeadersHeight + 2
         btn_UniformiseBars.Enabled = (grid_BarsPosition.RowCount > 1) AndAlso (MyCompositeSection.nbBars > 3)
     End Sub
 

@@ -386,7 +386,7 @@ Partial Public Class frm_Section
         ' group box below the grid's top with a 20-pixel margin, plus 3 pixels. Example: group
         ' height 400 and grid at Y = 30 give floor(350 / 21) = 16 rows, so 16 × 21 + 3 = 339
         ' pixels even when there are 22 rows.
-        grid_Properties.Height = CInt(Math.Min(grid_Properties.RowCount, Math.Floor(CDbl(grp_Properties.Height - grid_Properties.Location.Y - 20) / 21)) * 21 + 3)
+        grid_Properties.Height = CInt(Math.Min(grid_Properties.RowCount, Math.Floor(CDbl(grp_Properties.Height - grid_Properties.Location.Y - 20) / HLINEGRID)) * HLINEGRID + 3)
 
     End Sub
 
