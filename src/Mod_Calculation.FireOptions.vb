@@ -2825,7 +2825,7 @@ RETRY4:
                                         ' The probe runs before any heading is written. The
                                         ' heading and the printed re-run follow only for the class
                                         ' retained.
-                                        FLSpartencaseCalChecking_zz(ind_ELFC, MyMember, lTableA3C, MyFire, period, ind_first_ELF, strCombinaison, MaxTempC, ind_last_ELF, ind_CombiC, Period_Max_Simple, zzSatisfied, 4, lOutOfRange, R_First_ZZ, 0, 0, 0, 0, 0, 0, 0, LimVar_C)
+                                        FLSpartencaseCalChecking_zz(ind_ELFC, MyMember, lTableA3C, MyFire, period, ind_first_ELF, strCombinaison, MaxTempC, ind_last_ELF, ind_CombiC, Period_Max_Simple, zzSatisfied, Enum_NiveauDetailNDC.None, lOutOfRange, R_First_ZZ, 0, 0, 0, 0, 0, 0, 0, LimVar_C)
 
                                         If zzSatisfied OrElse ind_R = R_End_S Then
 

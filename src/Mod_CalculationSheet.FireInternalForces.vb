@@ -244,7 +244,7 @@ Partial Module Mod_CalculationSheet
                             End If
 
                             'tableau
-                            If InformationMEMBER.NiveauNDC >= 1 Then
+                            If InformationMEMBER.NiveauNDC >= Enum_NiveauDetailNDC.Intermediaire Then
 
                                 ' Tables are written only at detail levels of 1 and above.
                                 SauteLigne() 'saute de ligne avant le tableau

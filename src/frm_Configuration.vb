@@ -82,11 +82,11 @@ Public Class frm_Configuration
             ' Only levels 0 to 2 are selected here; any other value leaves the combo with no
             ' selection.
             Select Case InformationMEMBER.NiveauNDC
-                Case 0
+                Case Enum_NiveauDetailNDC.Synthese
                     cmb_NiveauNDC.SelectedIndex = 0
-                Case 1
+                Case Enum_NiveauDetailNDC.Intermediaire
                     cmb_NiveauNDC.SelectedIndex = 1
-                Case 2
+                Case Enum_NiveauDetailNDC.Detaillee
                     cmb_NiveauNDC.SelectedIndex = 2
             End Select
 
@@ -298,11 +298,11 @@ Public Class frm_Configuration
 
             Dim strNDC As String = String.Empty
             Select Case InformationMEMBER.NiveauNDC
-                Case 0
+                Case Enum_NiveauDetailNDC.Synthese
                     strNDC = str(0)
-                Case 1
+                Case Enum_NiveauDetailNDC.Intermediaire
                     strNDC = str(1)
-                Case 2
+                Case Enum_NiveauDetailNDC.Detaillee
                     strNDC = str(2)
             End Select
         End If
