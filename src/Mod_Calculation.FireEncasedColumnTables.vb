@@ -439,15 +439,13 @@ Partial Module Mod_Calculation
         ' Ratio of the perimeter of the Bf by Ht rectangle to its area. Example: Bf 0.3 and Ht 0.3
         ' give a perimeter of 1.2 and an area of 0.09, so the ratio is 13.33. BcReduction feeds
         ' this ratio into its 90 and 120 minute formulas.
-        Dim l_Perimetre As Double, Res As Double
+        Dim l_Perimetre As Double
 
         l_Perimetre = 2 * (MySection.Bf + MySection.Ht)
 
         ' If Bf or Ht is 0, the Double division yields Infinity, or NaN when both are 0, and
         ' raises no exception.
-        Res = l_Perimetre / (MySection.Bf * MySection.Ht)
-
-        Return Res
+        Return l_Perimetre / (MySection.Bf * MySection.Ht)
     End Function
 
     ''' <summary>
@@ -581,7 +579,6 @@ Partial Module Mod_Calculation
         ' for the value), then by row. Only indices 30, 60, 90 and 120 are filled. Resistance must
         ' lie between 0 and 240, or the reads below throw IndexOutOfRangeException.
         Dim l_Epaisseur(240, 1, 6) As Double
-        Dim l_Res As Double
         Dim l_Tab(6, 1) As Double
 
         ' Within each duration the key column rises from row to row. Each duration has its own row
@@ -631,9 +628,7 @@ Partial Module Mod_Calculation
 
         ' The result depends on InterpolateTabc reading l_Tab with keys in column 0 and results in
         ' column 1, as laid out above.
-        l_Res = InterpolateTabc(l_Tab, AmV)
-
-        Return l_Res
+        Return InterpolateTabc(l_Tab, AmV)
     End Function
 
 
@@ -651,7 +646,6 @@ Partial Module Mod_Calculation
         ' interpolates that column at moyennegeo.
         Dim i As Integer
         Dim l_Tab(5, 1) As Double
-        Dim l_Res As Double
         Dim MG(5) As Double
         Dim l_Epaisseur(240, 1, 5) As Double
 
@@ -702,9 +696,7 @@ Partial Module Mod_Calculation
             l_Tab(i, 1) = l_Epaisseur(Resistance, Coef, i)
         Next
 
-        l_Res = InterpolateTabc(l_Tab, moyennegeo)
-
-        Return l_Res
+        Return InterpolateTabc(l_Tab, moyennegeo)
     End Function
 
 

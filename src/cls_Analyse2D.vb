@@ -130,7 +130,6 @@ Public Class cls_Analyse2D
     ''' </summary>
     Public Function AngleBarre(ByVal x As Double) As Double
         Dim i As Integer, Izero As Boolean, ind As Integer
-        Dim theta As Double
 
         Izero = False
         ind = -1
@@ -156,8 +155,7 @@ Public Class cls_Analyse2D
                 End If
             Next i
         End If
-        theta = Math.Atan((Me.NOEUDS.Y(ind + 1) - Me.NOEUDS.Y(ind)) / (Me.NOEUDS.X(ind + 1) - Me.NOEUDS.X(ind)))
-        Return theta
+        Return Math.Atan((Me.NOEUDS.Y(ind + 1) - Me.NOEUDS.Y(ind)) / (Me.NOEUDS.X(ind + 1) - Me.NOEUDS.X(ind)))
     End Function
 
 End Class
