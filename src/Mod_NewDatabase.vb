@@ -360,8 +360,9 @@ Module Mod_NewDatabase
                 ' MyCorIndStd maps a standard index to its 1-based position in the catalogue
                 ' standards block, hence the - 1 into the 0-based IStandard array. It must be
                 ' built from the same catalogue file as MySection. An iStandard absent from it
-                ' throws KeyNotFoundException.
-                lIsNuanceCompatibleProfile = MySection.IStandard(MyCorIndStd(iStandard) - 1) = 1
+                ' throws KeyNotFoundException. The profile's flag for the standard applies on top of
+                ' the rules by standard below.
+                Dim lStandardFlag As Boolean = MySection.IStandard(MyCorIndStd(iStandard) - 1) = 1
                 Select Case iStandard
                     Case 3, 7
                         lIsNuanceCompatibleProfile = Not lS500Exclut
@@ -370,6 +371,7 @@ Module Mod_NewDatabase
                     Case Else
                         lIsNuanceCompatibleProfile = True
                 End Select
+                lIsNuanceCompatibleProfile = lIsNuanceCompatibleProfile AndAlso lStandardFlag
             Case enu_TypeOfProfile.Welded_Catalogue ' Profilé soudé ouvert ou fermé
                 Select Case iStandard
                     Case 3, 7

@@ -371,4 +371,24 @@ Public Class MemberDataTests
         Assert.Equal("IPE 300", m.SelectedProfiles(m.indNDCProfile).Etiquette)
     End Sub
 
+    ''' <summary>
+    ''' Acier compatible avec un profilé laminé du catalogue (SteelIsToCompatibleToProfile) : l'IPE 300
+    ''' dont l'indicateur de la norme EN 10025-4 vaut 0 n'admet pas S420 M, que la règle par norme
+    ''' (indice 2) admettrait ; S235 JR (EN 10025-2, indicateur 1) reste admis.
+    ''' </summary>
+    <Fact>
+    Public Sub SteelCompatibility_RolledProfileWithoutTheStandard_RejectsItsSteels()
+        TestEnvironment.Prepare()
+        Dim Cat As New Mod_Declarations.strucCatalogue
+        InitialiseCatalogue_AM(FileMEMBER.SectionsNew, Cat)
+        Dim s As New cls_Section(enu_TypeOfProfile.Rolled_Catalogue), lOK As Boolean, lCompatible As Boolean
+        s.Gamme = "IPE" : s.Etiquette = "IPE 300"
+        s.TransfertFromNewBase(s.Gamme, s.Etiquette, lOK)
+        s.IStandard(Cat.CorIndStd(2) - 1) = 0
+        SteelIsToCompatibleToProfile(s, NewSteelBase, Cat.CorIndStd, False, True, True, "S420", "M", "EN 10025-4", "EN", EnuChoiceAcier.AllSteel, lCompatible)
+        Assert.False(lCompatible)
+        SteelIsToCompatibleToProfile(s, NewSteelBase, Cat.CorIndStd, False, True, True, "S235", "JR", "EN 10025-2", "EN", EnuChoiceAcier.AllSteel, lCompatible)
+        Assert.True(lCompatible)
+    End Sub
+
 End Class
