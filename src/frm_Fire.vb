@@ -364,14 +364,14 @@ Public Class frm_Fire
                 rbtn_Resistance.Checked = (MyFire.Options = Enum_FireDesignOptions.Resistance)
 
                 ' The duration list is rebuilt first because a commercial product can list its own
-                ' durations. The steel list starts at R15, so its index equals ind_Resistance;
-                ' other lists start at R30, so the index is ind_Resistance - 1.
+                ' durations, so a steel member's rating is selected by its text; other lists start
+                ' at R30, so the index is ind_Resistance - 1.
                 If MyFire.Options = Enum_FireDesignOptions.Resistance Then
                     Call UpdateListDuree()
 
                     Select Case .ElementType
                         Case Enum_ElementTypes.Steel
-                            cmb_Resistance.SelectedIndex = MyFire.ind_Resistance
+                            cmb_Resistance.SelectedIndex = cmb_Resistance.Items.IndexOf("R" & Duration(MyFire.ind_Resistance))
                         Case Else
                             cmb_Resistance.SelectedIndex = MyFire.ind_Resistance - 1
                     End Select
@@ -641,15 +641,18 @@ Public Class frm_Fire
     End Sub
 
     ''' <summary>
-    ''' Steel lists start at R15 and other lists at R30, hence the offset of one; for example, index
-    ''' 0 on a composite member stores R15 + 1.
+    ''' Steel lists may hold a commercial product's own durations, so the rating is found by the
+    ''' text shown. Other lists start at R30, hence the offset of one; for example, index 0 on a
+    ''' composite member stores R15 + 1.
     ''' </summary>
     Private Sub cmb_Resistance_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmb_Resistance.SelectedIndexChanged
         If lBuild = True Then Exit Sub
 
         Select Case tabMembers(indMemberEnCours).ElementType
             Case Enum_ElementTypes.Steel
-                MyFire.ind_Resistance = cmb_Resistance.SelectedIndex
+                For I As Enum_FireResistance = Enum_FireResistance.R15 To Enum_FireResistance.R240
+                    If cmb_Resistance.SelectedItem = "R" & Duration(I) Then MyFire.ind_Resistance = I
+                Next
             Case Else
                 MyFire.ind_Resistance = cmb_Resistance.SelectedIndex + 1
         End Select
@@ -928,7 +931,7 @@ Public Class frm_Fire
 
     ''' <summary>
     ''' For commercial products, the name, company and website are copied from the parallel arrays
-    ''' at the same index, and the tooltip shows the full address. Each product has its own
+    ''' at the same index, and the label, link and tooltip show them. Each product has its own
     ''' thickness and duration ranges, so both lists are rebuilt.
     ''' </summary>
     Private Sub cmb_Material_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cmb_Material.SelectedIndexChanged
@@ -939,6 +942,8 @@ Public Class frm_Fire
             MyFire.CommercialProduct.Company = lst_FabricantName(cmb_Material.SelectedIndex)
             MyFire.CommercialProduct.CompanyWebsite = lst_FabricantWebsite(cmb_Material.SelectedIndex)
             tip_Fire.SetToolTip(lnk_Fabricant, lst_FabricantWebsite(cmb_Material.SelectedIndex))
+            lbl_Fabricant.Text = lst_FabricantName(cmb_Material.SelectedIndex) & " & "
+            lnk_Fabricant.Text = ShortLink(lst_FabricantWebsite(cmb_Material.SelectedIndex))
         Else
             tip_Fire.SetToolTip(lnk_Fabricant, System.String.Empty)
         End If

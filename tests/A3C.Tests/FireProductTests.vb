@@ -91,4 +91,28 @@ Public Class FireProductTests
         Assert.False(ok)
     End Sub
 
+    ''' <summary>
+    ''' Fenêtre incendie d'une barre acier, peinture commerciale dont la liste des durées commence à
+    ''' R30 : la 2e durée choisie (R60) est gardée telle qu'affichée, et la fenêtre rouverte l'affiche.
+    ''' </summary>
+    <Fact>
+    Public Sub FireDialog_CommercialPaint_KeepsTheDurationShown()
+        TestEnvironment.NewSteelMember()
+        Dim Shown As String
+        Using f As New frm_Fire
+            f.Show()
+            f.chk_FireCalculation.Checked = True
+            f.rbtn_Paint.Checked = True
+            f.rbtn_Commercial.Checked = True
+            f.cmb_Resistance.SelectedIndex = 1
+            Shown = CStr(f.cmb_Resistance.SelectedItem)
+            f.btn_OK.PerformClick()
+        End Using
+        Assert.Equal(Shown, "R" & Duration(tabMembers(indMemberEnCours).Fire.ind_Resistance))
+        Using f As New frm_Fire
+            f.Show()
+            Assert.Equal(Shown, CStr(f.cmb_Resistance.SelectedItem))
+        End Using
+    End Sub
+
 End Class
