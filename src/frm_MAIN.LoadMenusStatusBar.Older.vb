@@ -232,9 +232,9 @@ Partial Public Class frm_MAIN
     Private Sub CloseMemberFile(ByVal I As Integer, ByVal sender As Object)
 
         Dim lCloseIt As Boolean = True
-        ' A trailing "*" on the title marks unsaved changes, and only files that are not new get
-        ' the save prompt. The title must not be empty, since Substring(-1) throws.
-        If tabMembers(I).Title.Substring(tabMembers(I).Title.Length - 1) = "*" AndAlso tabMembers(I).IsNewFile = False Then
+        ' A trailing "*" on the title marks unsaved changes, and new files get the save prompt as
+        ' well. The title must not be empty, since Substring(-1) throws.
+        If tabMembers(I).Title.Substring(tabMembers(I).Title.Length - 1) = "*" Then
             ' Display MsgBox to ask the user if he wants to save
             frm_MsgYesNoCancel.Text = Me.Text
             frm_MsgYesNoCancel.Icon = Me.Icon
