@@ -456,8 +456,22 @@ Partial Public Class frm_Composite_CHS
                 btn_OK.Enabled = False
                 lbl_CHSDimensions_Class4.Visible = True
             Else
-                ' Clears both class 4 warnings, since neither tube type is class 4 here.
-                btn_OK.Enabled = True
+                ' Clears both class 4 warnings, since neither tube type is class 4 here. OK still
+                ' needs a profile in the list of the profile's type, as in chk_FyImposed_CheckedChanged.
+                Select Case MySection.TypeOfProfile
+                    Case enu_TypeOfProfile.Rolled_Catalogue
+                        btn_OK.Enabled = lst_Rolled_Profiles.SelectedItems.Count > 0
+                    Case enu_TypeOfProfile.Welded_Catalogue
+                        btn_OK.Enabled = lst_PRSCatalogue_Profile.SelectedItems.Count > 0
+                    Case enu_TypeOfProfile.Welded_Dimensions
+                        btn_OK.Enabled = lst_PRSDimensions_Profiles.SelectedItems.Count > 0
+                    Case enu_TypeOfProfile.CHS_Catalogue
+                        btn_OK.Enabled = lst_CHS_Profile.SelectedItems.Count > 0
+                    Case enu_TypeOfProfile.CHS_Dimensions
+                        btn_OK.Enabled = lst_CHSDimensions_Profiles.SelectedItems.Count > 0
+                    Case Else
+                        btn_OK.Enabled = True
+                End Select
                 lbl_CHS_Class4.Visible = False
                 lbl_CHSDimensions_Class4.Visible = False
             End If

@@ -989,7 +989,7 @@ Public Class frm_Eurocodes
 
                                 'si l'élément est libre (déversement libre), la méthode via modes propres est impossible
                                 Dim lFreeLTB As Boolean = False
-                                If Not (booDefaultValues) AndAlso .LateralRestraints.IsContinue = False AndAlso .BendingAxis = Enum_BendingAxis.yy Then
+                                If .LateralRestraints.IsContinue = False AndAlso .BendingAxis = Enum_BendingAxis.yy Then
                                     For j As Integer = 0 To .LateralRestraints.xSections.Count - 1
                                         If .LateralRestraints.xSections(j).RestrainedFlanges = enu_RestrainedFlanges.Superior OrElse .LateralRestraints.xSections(j).RestrainedFlanges = enu_RestrainedFlanges.Inferior Then
                                             lFreeLTB = True
@@ -1151,11 +1151,11 @@ Public Class frm_Eurocodes
     ''' interaction option: index 0 is selected and the combo is locked. Other sections, and the
     ''' Eurocode choice, unlock it. During Load lBuild is set, so the forced index reaches only the
     ''' combo; afterwards it also fires the BucklingMN handler. The method reads
-    ''' tabMembers(indMemberEnCours).
+    ''' tabMembers(indMemberEnCours); with no current member the combo is unlocked.
     ''' </summary>
     Private Sub MAJ_ANF()
         'gestion formule de flambement N-M
-        If MyECFactors.RecommendedValues = Enum_RecommendesValues.NationalAnnexe Then
+        If MyECFactors.RecommendedValues = Enum_RecommendesValues.NationalAnnexe AndAlso indMemberEnCours > -1 Then
             'France : profils creux : seule formule possible formule A311
             Select Case tabMembers(indMemberEnCours).Section.TypeOfProfile
                 Case enu_TypeOfProfile.CHS_Catalogue, enu_TypeOfProfile.SHS_Catalogue,

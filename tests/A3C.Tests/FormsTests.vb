@@ -230,6 +230,77 @@ Public Class FormsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Fenêtre CHS mixte : fy imposé, puis aucun profilé choisi dans la liste ; un fy valide tapé ne
+    ''' rend pas OK, qu'il faut un profilé pour valider (comme la case fy imposé).
+    ''' </summary>
+    <Fact>
+    Public Sub CHSCompositeDialog_ValidFyWithoutAProfile_KeepsOKDisabled()
+        TestEnvironment.NewSteelMember()
+        Dim Saved As cls_Member = tabMembers(indMemberEnCours)
+        tabMembers(indMemberEnCours) = CompositeCalculationTests.Column(Enum_ElementTypes.CHS_I, 1000.0)
+        Try
+            Using f As New frm_Composite_CHS
+                f.Show()
+                f.chk_FyImposed.Checked = True
+                f.lst_CHS_Profile.ClearSelected()
+                f.txt_fy.Text = "300"
+                Assert.False(f.btn_OK.Enabled)
+            End Using
+        Finally
+            tabMembers(indMemberEnCours) = Saved
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Outils > Coefficients nationaux (valeurs par défaut) sans aucune barre ouverte : l'annexe
+    ''' nationale choisie laisse la formule d'interaction libre, sans lire de barre.
+    ''' </summary>
+    <Fact>
+    Public Sub DefaultFactorsWindow_NationalAnnexWithNoMember_LeavesTheInteractionFree()
+        TestEnvironment.Prepare()
+        Dim Saved As New List(Of cls_Member)(tabMembers), SavedIndex As Integer = indMemberEnCours
+        tabMembers.Clear() : indMemberEnCours = -1
+        Try
+            indComandWindow = Enu_Fenetre.CoefficientsPartielsParDefaut
+            Using f As New frm_Eurocodes
+                f.Show()
+                f.cmb_RecommendedValues.SelectedIndex = Enum_RecommendesValues.NationalAnnexe
+                Assert.True(f.cmb_BucklingMN.Enabled)
+            End Using
+        Finally
+            tabMembers.AddRange(Saved) : indMemberEnCours = SavedIndex
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Valeurs par défaut appliquées à toutes les barres (OK puis Oui) : la barre maintenue d'une seule
+    ''' semelle à mi-portée (déversement libre) passe à LTBeamN, sans facteur de correction.
+    ''' </summary>
+    <Fact>
+    Public Sub DefaultFactorsWindow_ApplyToAll_FreeLTBMemberTakesLTBeamN()
+        TestEnvironment.NewSteelMember()
+        Dim m As cls_Member = tabMembers(indMemberEnCours)
+        m.BendingAxis = Enum_BendingAxis.yy
+        m.LateralRestraints.IsContinue = False
+        m.LateralRestraints.AddRestraints()
+        m.LateralRestraints.xSections(1).RestrainedFlanges = enu_RestrainedFlanges.Superior
+        Dim SavedFactors As strucEurocodesFactors = EurocodesFactors, SavedDefaults As strucEurocodesFactors = EurocodesFactorsDefaut
+        EurocodesFactors.LTBAnslysis = Enum_LTBAnalysis.EN1993
+        EurocodesFactors.CorrectionFactor = True
+        Try
+            indComandWindow = Enu_Fenetre.CoefficientsPartielsParDefaut
+            Using f As New frm_Eurocodes
+                f.Show()
+                ModalWatcher.Run(Sub() f.btn_OK.PerformClick(), DialogResult.Yes)
+            End Using
+            Assert.Equal(Enum_LTBAnalysis.LTBeamN, m.ECFactors.LTBAnslysis)
+            Assert.False(m.ECFactors.CorrectionFactor)
+        Finally
+            EurocodesFactors = SavedFactors : EurocodesFactorsDefaut = SavedDefaults
+        End Try
+    End Sub
+
     Private Shared Function Field(Of T)(ByVal f As Form, ByVal Name As String) As T
         Return CType(f.GetType().GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), T)
     End Function
@@ -242,17 +313,18 @@ End Class
 
 ''' <summary>
 ''' Ferme toute fenêtre modale (MsgBox, ShowDialog) ouverte pendant Action et rend leurs titres, pour
-''' qu'un message attendu ou fautif n'arrête pas les tests sous Xvfb.
+''' qu'un message attendu ou fautif n'arrête pas les tests sous Xvfb ; Answer, s'il est donné, est la
+''' réponse de la fenêtre.
 ''' </summary>
 Friend Module ModalWatcher
 
-    Public Function Run(ByVal Action As Action) As List(Of String)
+    Public Function Run(ByVal Action As Action, Optional ByVal Answer As DialogResult = DialogResult.None) As List(Of String)
         Dim Shown As New List(Of String)
         Using Watch As New Timer With {.Interval = 200}
             AddHandler Watch.Tick, Sub()
                                        For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
                                            Shown.Add(f.Text)
-                                           f.Close()
+                                           If Answer = DialogResult.None Then f.Close() Else f.DialogResult = Answer
                                        Next
                                    End Sub
             Watch.Start()
