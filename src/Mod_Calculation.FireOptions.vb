@@ -179,9 +179,8 @@ Partial Module Mod_Calculation
                     d_Iso = Load_DefinitionType1_Thickness(i_Protection, MyMember.Fire.CommercialProduct.Name, TabDuration(0), CInt(MaxTimeSteel), MinThickness)
 
                     If MyFire.Options = Enum_FireDesignOptions.Resistance Then
-                        ' In resistance mode the same duration loader fills l_LoadLevels.
-                        ' l_LoadLevels(MyFire.ind_Resistance) later supplies the requested class
-                        ' for a commercial product.
+                        ' In resistance mode the same duration loader fills l_LoadLevels, the
+                        ' product's own list from which the fire dialog takes the requested class.
                         Load_DefinitionType1_Duration(i_Protection, MyFire.CommercialProduct.Name, l_LoadLevels)
                     End If
 
@@ -422,9 +421,9 @@ Partial Module Mod_Calculation
                                 ' Duration table, indexed by ind_Resistance.
                                 AddLigneNDC(TABW2 & Bloc.Item("RESISTANCE") & "\T60\GR" & Duration(MyFire.ind_Resistance) & "\g")
                             ElseIf MyFire.TypeFireProduct = Enum_TypeFireProduct.Commercial Then
-                                ' For a commercial product the class comes from the product's own
-                                ' list. Mid from position 1 returns the whole number as text.
-                                AddLigneNDC(TABW2 & Bloc.Item("RESISTANCE") & "\T60\GR" & Mid(l_LoadLevels(MyFire.ind_Resistance), 1) & "\g")
+                                ' For a commercial product the class, picked from the product's own
+                                ' list, is stored by ind_Resistance as well.
+                                AddLigneNDC(TABW2 & Bloc.Item("RESISTANCE") & "\T60\GR" & Duration(MyFire.ind_Resistance) & "\g")
                             End If
 
                         Else
@@ -707,8 +706,7 @@ Partial Module Mod_Calculation
                         If MyFire.Options = Enum_FireDesignOptions.Resistance Then
 
                             ' In resistance mode the requested duration comes from Duration for a
-                            ' generic material, or from the product's l_LoadLevels for a
-                            ' commercial product.
+                            ' generic material and for a commercial product alike.
                             MaximumTimeSteel = 0
 
                             If MyFire.TypeFireProduct = Enum_TypeFireProduct.Generic Then
@@ -717,9 +715,7 @@ Partial Module Mod_Calculation
 
                             ElseIf MyFire.TypeFireProduct = Enum_TypeFireProduct.Commercial Then
 
-                                ' Int truncates the class text from l_LoadLevels to a whole number
-                                ' of the same scale as Duration's result.
-                                MaximumTimeSteel = Int(Mid(l_LoadLevels(MyFire.ind_Resistance), 1))
+                                MaximumTimeSteel = Duration(MyFire.ind_Resistance)
 
                             End If
 

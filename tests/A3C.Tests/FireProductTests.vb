@@ -9,14 +9,14 @@ Public Class FireProductTests
 
     <Fact>
     Public Sub CommercialProduct_LateralTorsionalBucklingOfTheSegment()
-        ' IPE 300, L = 6 m, maintiens à 0, 3 et 6 m ; G + 0.5Q = 5 + 0.5 x 10 kN/m ; R30, 4 faces
+        ' IPE 300, L = 6 m, maintiens à 0, 3 et 6 m ; G + 0.5Q = 5 + 0.5 x 10 kN/m ; R90 (durées du produit : R60, R90), 4 faces
         Dim s As cls_Section = SteelCalculationTests.IPE300()
         Dim m As cls_Member = SteelCalculationTests.Beam(10.0, False)
         m.LateralRestraints.AddRestraints()
         With m.Fire
             .lCalculation = True
             .Options = Enum_FireDesignOptions.Resistance
-            .ind_Resistance = Enum_FireResistance.R30
+            .ind_Resistance = Enum_FireResistance.R90
             .FireExposure = Enum_FireExposure.FourSides
             .lIntermediateRestraints = True
             .Protection = Enum_FireProtection.Contour
@@ -78,7 +78,7 @@ Public Class FireProductTests
         With m.Fire
             .lCalculation = True
             .Options = Enum_FireDesignOptions.Resistance
-            .ind_Resistance = Enum_FireResistance.R30
+            .ind_Resistance = Enum_FireResistance.R90
             .FireExposure = Enum_FireExposure.FourSides
             .Protection = Enum_FireProtection.Contour
             .TypeFireProduct = Enum_TypeFireProduct.Commercial
