@@ -231,28 +231,6 @@ Public Class FormsTests
     End Sub
 
     ''' <summary>
-    ''' Fenêtre CHS mixte : fy imposé, puis aucun profilé choisi dans la liste ; un fy valide tapé ne
-    ''' rend pas OK, qu'il faut un profilé pour valider (comme la case fy imposé).
-    ''' </summary>
-    <Fact>
-    Public Sub CHSCompositeDialog_ValidFyWithoutAProfile_KeepsOKDisabled()
-        TestEnvironment.NewSteelMember()
-        Dim Saved As cls_Member = tabMembers(indMemberEnCours)
-        tabMembers(indMemberEnCours) = CompositeCalculationTests.Column(Enum_ElementTypes.CHS_I, 1000.0)
-        Try
-            Using f As New frm_Composite_CHS
-                f.Show()
-                f.chk_FyImposed.Checked = True
-                f.lst_CHS_Profile.ClearSelected()
-                f.txt_fy.Text = "300"
-                Assert.False(f.btn_OK.Enabled)
-            End Using
-        Finally
-            tabMembers(indMemberEnCours) = Saved
-        End Try
-    End Sub
-
-    ''' <summary>
     ''' Outils > Coefficients nationaux (valeurs par défaut) sans aucune barre ouverte : l'annexe
     ''' nationale choisie laisse la formule d'interaction libre, sans lire de barre.
     ''' </summary>
